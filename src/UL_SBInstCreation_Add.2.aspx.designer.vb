@@ -1,0 +1,4 @@
+Partial Public Class UL_SBInstCreation_Add
+    Inherits System.Web.UI.Page
+
+End Class

@@ -11,24 +11,6 @@ Imports System.Xml
 Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
 
 #Region "GlobalDeclarations"
-    Private StrSeperator As String          'sep of keywords
-    Private StrErrMsg As String             'err msg frm gen
-    Private blnAllowOverride As Boolean          'override allowed
-    Private StrRtnErrMsg As String          'err msg frm add
-    Private StrDetXmlSchema As String       'Xml of details fields
-    Private dsFlds As DataSet               'to add the datarow
-    Private objXmlMsg As TTXMLMessage.clsXMLMessage
-    Private ColnEntVar() As Collection
-    Private objTdll As TTDeveloper.StrManip
-    Private objOMan As OM_ProductEntity
-
-    Protected WithEvents HdnDynTlBrChange As HtmlInputHidden
-    Protected WithEvents ToolTxt As HtmlInputHidden
-    Protected WithEvents TTNPrdID As TTtext.FRW.TTtext
-    Protected WithEvents CBOAcctTxnEntrySeq As DropDownList
-    Protected WithEvents CBOPrdCatgry As DropDownList
-    Protected WithEvents CBOBalnType As DropDownList
-    Protected WithEvents CBOPrdType As DropDownList
 #End Region
 
 #Region "OM Properties"

@@ -230,7 +230,7 @@ Public Class OM_DepInstLdgr
             End If
             strSetlmntOptnXML = objXMLMsg.FuncSetXMLString(ColnEntVar, dsFlds, strerrmsg)
 
-            strErrCode = "-1"
+            If strErrCode <> "0" Then strErrCode = "-1"
             Return strSetlmntOptnXML & "<ErrStatus>" & strErrCode & "</ErrStatus>"
 
         Catch ex As Exception

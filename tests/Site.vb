@@ -15,7 +15,7 @@ Public Class Site
         Return Send(If(Path.StartsWith("http"), Path, BaseUrl & Path), Nothing)
     End Function
 
-    Private Function Send(Url As String, Body As String) As String
+    Public Function Send(Url As String, Body As String) As String
         Dim req = CType(WebRequest.Create(Url), HttpWebRequest)
         req.CookieContainer = Cookies
         If Body IsNot Nothing Then

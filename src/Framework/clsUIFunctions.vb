@@ -40,5 +40,11 @@ End Class
 
 Namespace DAL_WELNONO
     Public Class clsWELNONO
+        ''' <summary>GetIt from the browser: the screen's collection in OutCollection (Nothing when none) and its page.</summary>
+        Public Function FnGetItCommonForAJAX(GetItVal As String, ScreenID As String, UsrId As String, JobRole As String, ByRef OutCollection As Collection, Delimiter As String) As String
+            OutCollection = New clsUIFunctions().FnGetItCommon(GetItVal, ScreenID, UsrId, JobRole)
+            If OutCollection Is Nothing Then Return ""
+            Return OutCollection("PageType")
+        End Function
     End Class
 End Namespace

@@ -1,0 +1,1 @@
+<%@ WebService Class="WELNONO.OM_DepInstLdgr" %>

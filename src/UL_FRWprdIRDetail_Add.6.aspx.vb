@@ -293,21 +293,26 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             Dim strKeyArr() As String = Split(KeyWords, StrSeperator)
             Dim icount As Integer = strKeyArr.Length - 1
-            ' Parts 0 to 2 are not field values. Part 3 fills all four reference boxes, and each
-            ' later part is applied only if the key string has that many parts.
+            ' Parts 0 to 2 are not field values. Parts 3 to 9 fill the seven key fields in order, and
+            ' each part is applied only if the key string has that many parts.
             For i As Integer = 3 To icount
                 Select Case i
                     Case 3
                         CType(TXTRefid, TextBox).Text = strKeyArr(3).ToString
-                        CType(TXTRefAcctID, TextBox).Text = strKeyArr(3).ToString
-                        CType(TXTBorrwid, TextBox).Text = strKeyArr(3).ToString
-                        CType(TXTClamno, TextBox).Text = strKeyArr(3).ToString
                     Case 4
-                        CBOCyID.Items.FindByValue(strKeyArr(4).ToString).Selected = True
+                        CType(TXTRefAcctID, TextBox).Text = strKeyArr(4).ToString
                     Case 5
-                        CBOIRType.Items.FindByValue(strKeyArr(5).ToString).Selected = True
+                        CType(TXTBorrwid, TextBox).Text = strKeyArr(5).ToString
                     Case 6
-                        TTDEffDate.Text = strKeyArr(6).ToString
+                        CType(TXTClamno, TextBox).Text = strKeyArr(6).ToString
+                    Case 7
+                        CBOCyID.ClearSelection()
+                        CBOCyID.Items.FindByValue(strKeyArr(7).ToString).Selected = True
+                    Case 8
+                        CBOIRType.ClearSelection()
+                        CBOIRType.Items.FindByValue(strKeyArr(8).ToString).Selected = True
+                    Case 9
+                        TTDEffDate.Text = strKeyArr(9).ToString
                 End Select
             Next
             If strKeyArr.Length > 1 Then

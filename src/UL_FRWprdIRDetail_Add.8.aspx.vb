@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports WELNONOFRW.FRW.Global_asax
+Imports WELNONO.Global_asax
 Imports WELNONOFRW.FRW.CurrentPageContext
 Imports System.Web.UI
 Imports System.Web.UI.WebControls

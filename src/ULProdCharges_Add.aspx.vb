@@ -24,6 +24,14 @@ Partial Public Class UL_ProdCharges_Add
     Dim IsChildPage As Boolean
 
     Protected WithEvents HdnPageQryStrVal As System.Web.UI.HtmlControls.HtmlInputHidden
+
+    ''Slots of HdnPageQryStrVal ("MID|SCR|MPT|ACR") read by FnRetPageHdnVal
+    Enum enmPageCtlIndex
+        MenuId = 1
+        ScreenID = 2
+        MenuPath = 3
+        AccessRights = 4
+    End Enum
 #End Region
 
 #Region "Page Unload"

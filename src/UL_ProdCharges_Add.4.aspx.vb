@@ -10,7 +10,6 @@ Imports System.Xml
 Imports System.Xml.XPath
 Imports System.Web.HttpServerUtility
 Imports System.Math
-Imports System.String
 Imports System.Convert
 Imports Microsoft.VisualBasic.DateTime
 Imports Microsoft.VisualBasic.ControlChars

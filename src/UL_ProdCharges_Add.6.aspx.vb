@@ -76,6 +76,7 @@ Partial Class UL_ProdCharges_Add
                     Case 4
                         ' The currency combo must already be filled, or FindByValue has nothing to
                         ' select.
+                        CBOCyID.ClearSelection()
                         CBOCyID.Items.FindByValue(KeyWordArr(4).ToString()).Selected = True
                     Case 5
                         TXTChrgID.Text = KeyWordArr(5).ToString()
@@ -305,9 +306,9 @@ Partial Class UL_ProdCharges_Add
             lCol = dsFlds.Tables("SAM_tPrdChrgDetl").Columns
             With lCol
                 .Add("ChrgType", Type.GetType("System.String"))
-                ' ChrgAmt is Double and ChargeDetails_GridRecCnt is Int32. Every other field is a
-                ' string.
-                .Add("ChrgAmt", Type.GetType("System.Double"))
+                ' ChargeDetails_GridRecCnt is Int32. Every other field is a string, ChrgAmt too, as
+                ' the View page that shares this dataset writes it as text.
+                .Add("ChrgAmt", Type.GetType("System.String"))
                 .Add("DurSlabID", Type.GetType("System.String"))
                 .Add("AmtSlabID", Type.GetType("System.String"))
                 .Add("PercSlabID", Type.GetType("System.String"))

@@ -432,7 +432,7 @@ Partial Public Class UL_ProdCharges_View
 
 
     'Function to get the tagged caption value for the controls from resource file 
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Dim CaptionNode As XmlNodeList : Dim NameNode As XmlNode
         Dim blnGetCaptn As Boolean
         Try

@@ -261,7 +261,7 @@ Partial Public Class UL_ProdCharges_View
             dsFlds.Tables("TBLCONTROL").Rows.Add(drow)
             dcols = dsFlds.Tables("TBLCONTROL").Columns
             With dcols
-                .Add("Opbrid", Type.GetType("System.String"))
+                .Add("OpbrId", Type.GetType("System.String"))
                 .Add("ChrgTyp", Type.GetType("System.String"))
                 .Add("PKID", Type.GetType("System.String"))
                 .Add("ChargeDetails_GrdXml", Type.GetType("System.String"))

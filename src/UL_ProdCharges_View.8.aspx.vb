@@ -515,7 +515,7 @@ Partial Public Class UL_ProdCharges_View
         ' The dataset is serialized only after FnAssignToDataset and the evDateTime stamp, so the
         ' middle tier gets the current control values. Element 1 of the reply is merged back into
         ' dsFlds, and element 0 is this function's return value.
-        Dim strFromXML() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, , StrErrMsg), blnAllowOverride)
+        Dim strFromXML() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
         objXmlMsg.FuncGetXMLString(strFromXML(1), ColnEntVar, dsFlds, StrRtnErrMsg, strDetXmlSchema)
 
 		FnExecuteValues = strFromXML(0)
@@ -536,7 +536,7 @@ Partial Public Class UL_ProdCharges_View
 		FnAssignToDataset()
 		FnChangeColValues("evDateTime",Format(Now.Date,Global_asax.DateFormat) & "   " & Now.TimeOfDay.ToString, False)
 
-        Dim strFromXML() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, , StrErrMsg), CtlName, EventName)
+        Dim strFromXML() As String = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName)
         objXmlMsg.FuncGetXMLString(strFromXML(1), ColnEntVar, dsFlds, StrRtnErrMsg, strDetXmlSchema)
 
 		FnUIEventRtnFuncs = strFromXML(0)
@@ -555,7 +555,7 @@ Partial Public Class UL_ProdCharges_View
 		FnChangeColValues("evDateTime",Format(Now.Date,Global_asax.DateFormat) & "   " & Now.TimeOfDay.ToString, False)
         ' Unlike the insert/update and UI event paths, FnAssignToDataset is not called here, so
         ' the dataset is sent as it currently stands.
-        Dim strFromXML() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, , StrErrMsg))
+        Dim strFromXML() As String = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
         objXmlMsg.FuncGetXMLString(strFromXML(1), ColnEntVar, dsFlds, StrRtnErrMsg, strDetXmlSchema)
 
 		FnPageInitFuncs = strFromXML(0)

@@ -34,7 +34,7 @@ Public Class Site
     ''' <summary>The fields the page's form would post: inputs, checked boxes, text areas and selected options.</summary>
     Public Function Fields() As Dictionary(Of String, String)
         Dim f As New Dictionary(Of String, String)
-        For Each m As Match In Regex.Matches(Html, "<input\b[^>]*>", RegexOptions.IgnoreCase)
+        For Each m As Match In Regex.Matches(Html, "<input\b(?:[^>""']|""[^""]*""|'[^']*')*>", RegexOptions.IgnoreCase)
             Dim name = Attr(m.Value, "name"), type = If(Attr(m.Value, "type"), "text").ToLower()
             If name Is Nothing OrElse {"button", "submit", "image", "reset"}.Contains(type) OrElse Attr(m.Value, "disabled") IsNot Nothing Then Continue For
             If (type = "checkbox" OrElse type = "radio") AndAlso Attr(m.Value, "checked") Is Nothing Then Continue For

@@ -11,14 +11,12 @@ Imports System.Security.Cryptography
 Imports System.Web.Security.FormsAuthentication
 Imports Microsoft.Security.Application
 Imports VB = Microsoft.VisualBasic
-Imports System.String
 Imports System.Math
 Imports System.Transactions
 Imports TTSession
 Imports System.Web.UI.HtmlControls
 Imports System.Convert
 Imports System.Web.Configuration
-Imports System.Enum
 Imports System.Activator
 Imports System.AppDomain
 Imports System.BitConverter

@@ -109,7 +109,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 ' The caption XML and the schema below are built only on first load and kept in
                 ' ViewState; postbacks restore them at 219 instead of rebuilding.
                 StrXmlCaption = FnXMLforCaption()
-                Dim objXmlDoc As New Xml.XmlDocument
+                Dim objXmlDoc As New System.Xml.XmlDocument
                 objXmlDoc.LoadXml(StrXmlCaption)
 
                 ProcAsgnValToCaptn(objXmlDoc)

@@ -392,7 +392,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
         Try
-            Dim ZoDoc As New Xml.XmlDocument
+            Dim ZoDoc As New System.Xml.XmlDocument
             ZoDoc.LoadXml(XMLStr)
             Dim Zn_RootElmnt As XmlElement
             ' Takes the first element with this name anywhere in the document. If there is none
@@ -416,7 +416,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
     '**************************************************************************************************
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String 'Function to convert the String into XML Doc and Get Value from the specified Tag
         Try
-            Dim ZoDoc As New Xml.XmlDocument
+            Dim ZoDoc As New System.Xml.XmlDocument
             ZoDoc.LoadXml(Str)
             Dim CollTagCollection As XmlNodeList 'Declare nodelist
             CollTagCollection = ZoDoc.GetElementsByTagName(TagName)  'Get all the tags of the required tag name

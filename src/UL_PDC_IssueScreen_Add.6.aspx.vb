@@ -460,7 +460,8 @@ Partial Class UL_PDC_IssueScreen_Add
                     Case 20
                         CType(TTNTotalChequeAmount, TextBox).Text = StrArr(20).ToString
                     Case 21
-                        CBOChequeStatus.Items.FindByValue(StrArr(21).ToString).Selected = False
+                        CBOChequeStatus.ClearSelection()
+                        CBOChequeStatus.Items.FindByValue(StrArr(21).ToString).Selected = True
 
                     Case 22
                         TTDChequeDt.Text = StrArr(22).ToString

@@ -140,7 +140,12 @@ Partial Public Class UL_PDC_IssueScreen_Add
             Dim drSAM_tMICRTEST As DataRow = dsFlds.Tables("SAM_tMICRTEST").Rows(0)
             ' The stored MICR_TYPE must match an item value in CBOMICRTYPE, or FindByValue returns
             ' Nothing and this line throws.
+            Me.CBOMICRTYPE.ClearSelection()
             Me.CBOMICRTYPE.Items.FindByValue(FnChkDBNull(drSAM_tMICRTEST("MICR_TYPE"), "String")).Selected = True
+            CType(Me.TXTMICRNO, TextBox).Text = FnChkDBNull(drSAM_tMICRTEST("MICRNO"), "String")
+            CType(Me.TXTBRSPrdId, TextBox).Text = FnChkDBNull(drSAM_tMICRTEST("ProductId"), "String")
+            CType(Me.TXTBRSAcctId, TextBox).Text = FnChkDBNull(drSAM_tMICRTEST("AcctId"), "String")
+            CType(Me.TXTECSAccttype, TextBox).Text = FnChkDBNull(drSAM_tMICRTEST("ECSAccountType"), "String")
             drSAM_tMICRTEST = Nothing
 
         Catch

@@ -79,8 +79,8 @@ Partial Public Class UL_PDC_IssueScreen_Add
     ''' Both grids use the same root-namespace Grid type. Global is required here because a Grid
     ''' declared inside WELNONO or an imported namespace would otherwise shadow it.
     ''' </summary>
-    Protected WithEvents GRDBankDetails As Global.Grid
-    Protected WithEvents GRDDetails As Global.Grid
+    Protected WithEvents GRDBankDetails As Global.WELNONO.Grid
+    Protected WithEvents GRDDetails As Global.WELNONO.Grid
     Protected WithEvents btnAddToGRDBankDetails As Global.System.Web.UI.HtmlControls.HtmlInputButton
     Protected WithEvents btnAddToGRDDetails As Global.System.Web.UI.HtmlControls.HtmlInputButton
     Protected WithEvents TTFTXTAcctID As Global.System.Web.UI.HtmlControls.HtmlInputButton

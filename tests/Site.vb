@@ -98,7 +98,7 @@ Public Class Site
     Public Function Message() As String
         Dim m = Regex.Match(Html, "FnDispMsg\('(.*?)',", RegexOptions.Singleline)
         If Not m.Success Then Return ""
-        Return String.Join(" ", Regex.Matches(m.Groups(1).Value, "<MSGVALUE>(.*?)</MSGVALUE>", RegexOptions.IgnoreCase).Cast(Of Match).Select(Function(x) x.Groups(1).Value))
+        Return String.Join(" ", Regex.Matches(Regex.Unescape(m.Groups(1).Value), "<MSGVALUE>(.*?)</MSGVALUE>", RegexOptions.IgnoreCase).Cast(Of Match).Select(Function(x) x.Groups(1).Value))
     End Function
 End Class
 

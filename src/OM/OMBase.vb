@@ -275,13 +275,14 @@ Namespace Global.OM_DEPOSITS
 #End Region
 
 #Region "Life cycle"
-        Public Overridable Function FnInitPage(Xml As String) As String()
+        Public Overridable Function FnInitPage(Xml As String, Optional blnAllowOverride As Object = Nothing) As String()
             FnLoad(Xml)
             Return FnReply(True)
         End Function
 
-        ''' <summary>N: an empty record for a key that does not exist; M, V, H: the authorised record; G: the draft; U: the unauthorised record.</summary>
-        Public Overridable Function FnFetchFrmDB(Xml As String) As String()
+        ''' <summary>(Some pages pass blnAllowOverride to every call; only FnSetToDB has a use for it.)
+        ''' N: an empty record for a key that does not exist; M, V, H: the authorised record; G: the draft; U: the unauthorised record.</summary>
+        Public Overridable Function FnFetchFrmDB(Xml As String, Optional blnAllowOverride As Object = Nothing) As String()
             FnLoad(Xml)
             Dim tag = FnEnt("evOprtnTag")
             If tag = "N" Then
@@ -357,7 +358,7 @@ Namespace Global.OM_DEPOSITS
         End Function
 
         ''' <summary>D: deletes every version of the record.</summary>
-        Public Overridable Function FnDeleteFrmDB(Xml As String) As String()
+        Public Overridable Function FnDeleteFrmDB(Xml As String, Optional blnAllowOverride As Object = Nothing) As String()
             FnLoad(Xml)
             If FnStatuses().Count = 0 Then Return FnFail("Record does not exist")
             FnDeleteTier("")
@@ -366,13 +367,14 @@ Namespace Global.OM_DEPOSITS
         End Function
 
         ''' <summary>A control's event on the screen; the screen's rules answer through the dataset, TBLOMTASK and evTaskName.</summary>
-        Public Overridable Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String) As String()
+        Public Overridable Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String, Optional blnAllowOverride As Object = Nothing) As String()
             FnLoad(Xml)
             Return FnReply(True)
         End Function
 
-        ''' <summary>The items of a list (text, value) for a purpose, from SAM_tListItem.</summary>
+        ''' <summary>The items of a list (text, value) for a purpose: CY the currencies, the others from SAM_tListItem.</summary>
         Public Overridable Function FnRtnListItem(Purpose As String, Xml As String) As String
+            If UCase(Purpose) = "CY" Then Return FnListXml(Db.Table("SELECT CyName, CyId FROM SAM_tCurrency ORDER BY CyId"))
             Return FnListXml(Db.Table("SELECT ItemText, ItemValue FROM SAM_tListItem WHERE UPPER(Purpose) = UPPER(@p0) ORDER BY SlNo", Purpose))
         End Function
 

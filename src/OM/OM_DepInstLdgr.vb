@@ -53,7 +53,7 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
         End Function
 
         ''' <summary>The account id entered: the holder and the customer of the authorised account.</summary>
-        Public Overrides Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String) As String()
+        Public Overrides Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String, Optional blnAllowOverride As Object = Nothing) As String()
             FnLoad(Xml)
             If UCase(CtlName) = "TXTACCTID" Then
                 Dim msg = FnAccount()
@@ -62,16 +62,5 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
             Return FnReply(True)
         End Function
 
-        Public Overloads Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String, AllowOverride As Boolean) As String()
-            Return FnCallFrmUIEvent(Xml, CtlName, EventName)
-        End Function
-
-        Public Overloads Function FnFetchFrmDB(Xml As String, AllowOverride As Boolean) As String()
-            Return FnFetchFrmDB(Xml)
-        End Function
-
-        Public Overloads Function FnDeleteFrmDB(Xml As String, AllowOverride As Boolean) As String()
-            Return FnDeleteFrmDB(Xml)
-        End Function
     End Class
 End Namespace

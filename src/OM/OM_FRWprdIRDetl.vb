@@ -50,28 +50,6 @@ Namespace Global.OM_DEPOSITS.OM_DEPOSITS
             Return ""
         End Function
 
-        ''' <summary>The currencies come from SAM_tCurrency; the other purposes from the list items.</summary>
-        Public Overrides Function FnRtnListItem(Purpose As String, Xml As String) As String
-            If UCase(Purpose) = "CY" Then Return FnListXml(Db.Table("SELECT CyName, CyId FROM SAM_tCurrency ORDER BY CyId"))
-            Return MyBase.FnRtnListItem(Purpose, Xml)
-        End Function
 
-#Region "The page passes blnAllowOverride to every call"
-        Public Overloads Function FnFetchFrmDB(Xml As String, blnAllowOverride As Object) As String()
-            Return FnFetchFrmDB(Xml)
-        End Function
-
-        Public Overloads Function FnDeleteFrmDB(Xml As String, blnAllowOverride As Object) As String()
-            Return FnDeleteFrmDB(Xml)
-        End Function
-
-        Public Overloads Function FnInitPage(Xml As String, blnAllowOverride As Object) As String()
-            Return FnInitPage(Xml)
-        End Function
-
-        Public Overloads Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String, blnAllowOverride As Object) As String()
-            Return FnCallFrmUIEvent(Xml, CtlName, EventName)
-        End Function
-#End Region
     End Class
 End Namespace

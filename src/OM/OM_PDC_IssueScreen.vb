@@ -28,19 +28,6 @@ Namespace Global.OM_DEPOSITS.OM_DEPOSITS
             Return KeyColumns.Select(Function(k) CObj(FnVal("SAM_tPDC", k))).Concat(More).ToArray()
         End Function
 
-#Region "Calls in the page's form"
-        Public Overloads Function FnInitPage(Xml As String, blnAllowOverride As Object) As String()
-            Return FnInitPage(Xml)
-        End Function
-
-        Public Overloads Function FnFetchFrmDB(Xml As String, blnAllowOverride As Object) As String()
-            Return FnFetchFrmDB(Xml)
-        End Function
-
-        Public Overloads Function FnDeleteFrmDB(Xml As String, blnAllowOverride As Object) As String()
-            Return FnDeleteFrmDB(Xml)
-        End Function
-#End Region
 
 #Region "Rules"
         ''' <summary>The loan account's member name and EMI from its schedule; Nothing when there is no such account.</summary>
@@ -92,7 +79,7 @@ Namespace Global.OM_DEPOSITS.OM_DEPOSITS
         End Function
 
         ''' <summary>N: the account, bank, amount and range are checked and the series is issued into the Details grid.</summary>
-        Public Overrides Function FnFetchFrmDB(Xml As String) As String()
+        Public Overrides Function FnFetchFrmDB(Xml As String, Optional blnAllowOverride As Object = Nothing) As String()
             FnLoad(Xml)
             If FnEnt("evOprtnTag") <> "N" Then Return MyBase.FnFetchFrmDB(Xml)
             Dim msg = FnCheckNew()

@@ -53,10 +53,5 @@ Namespace Global.OM_DEPOSITS.OM_DEPOSITS
             Return FnCheckKey()
         End Function
 
-        ''' <summary>CY lists the currencies; the other purposes come from SAM_tListItem.</summary>
-        Public Overrides Function FnRtnListItem(Purpose As String, Xml As String) As String
-            If UCase(Purpose) = "CY" Then Return FnListXml(Db.Table("SELECT CyName, CyId FROM SAM_tCurrency ORDER BY CyId"))
-            Return MyBase.FnRtnListItem(Purpose, Xml)
-        End Function
     End Class
 End Namespace

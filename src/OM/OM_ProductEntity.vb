@@ -22,7 +22,7 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
         End Function
 
         ''' <summary>Each check box enables the fields it governs and clears them when unchecked.</summary>
-        Public Overrides Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String) As String()
+        Public Overrides Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String, Optional blnAllowOverride As Object = Nothing) As String()
             FnLoad(Xml)
             Select Case UCase(CtlName)
                 Case "CHKISMINBALN"

@@ -343,7 +343,7 @@ Partial Public Class UL_ProductEnt_View
             LVLBPrdShrtDesc.Text = FnAsgnCaptn(xmlDoc, "Short Desc.", "PrdShrtDesc", objTdll.FNReadResource(strMenuid & "_" & "PrdShrtDesc", strlang, "CAPTION"))
             LMULPrdDesc.Text = FnAsgnCaptn(xmlDoc, "Description", "PrdDesc", objTdll.FNReadResource(strMenuid & "_" & "PrdDesc", strlang, "CAPTION"))
             LVLBPrdTopLvl.Text = FnAsgnCaptn(xmlDoc, "Top Level", "PrdTopLvl", objTdll.FNReadResource(strMenuid & "_" & "PrdTopLvl", strlang, "CAPTION"))
-            LCBOPrdType.Text = FnAsgnCaptn(xmlDoc, "Only for Repatriate", "PrdType", objTdll.FNReadResource(strMenuid & "_" & "PrdType", strlang, "CAPTION"))
+            LCBOPrdType.Text = FnAsgnCaptn(xmlDoc, "Type", "PrdType", objTdll.FNReadResource(strMenuid & "_" & "PrdType", strlang, "CAPTION"))
             LCBOPrdCatgry.Text = FnAsgnCaptn(xmlDoc, "Category", "PrdCatgry", objTdll.FNReadResource(strMenuid & "_" & "PrdCatgry", strlang, "CAPTION"))
 
             LVLBNoofWithDrwl.Text = FnAsgnCaptn(xmlDoc, "No. of withdrawal", "NoofWithDrwl", objTdll.FNReadResource(strMenuid & "_" & "NoofWithDrwl", strlang, "CAPTION"))

@@ -81,6 +81,7 @@ Public Class ProductEntTests
         site.Toolbar("V", Fields("TTNPrdID", 9106))
         Assert.Contains("/UL_ProductEnt_View.aspx", site.Address)
         Assert.Matches("<input[^>]*value=""Viewed product""[^>]*name=""VLBPrdName""[^>]*disabled", site.Html)
+        Assert.Contains("<span id=""LCBOPrdType"">Type</span>", site.Html)
     End Sub
 
     <Fact>

@@ -184,13 +184,14 @@ Partial Public Class UL_FDInstCreation_Add
                     ' 30-day month gives the 30th.
                     NPermit = CType(TTNPerdMnth, TextBox).Text
                     MatDate = TTDDepEffDt.Text
-                    ' Empty or non-numeric period text, or date text that cannot be parsed, makes
-                    ' DateAdd throw. The Catch below passes that on.
-                    EffDate = DateAdd("M", NPermit, MatDate)
+                    ' The dates are dd/MM/yyyy text: read and compared in that format, so that a
+                    ' blank or unreadable period, date or maturity date refuses with the alert below.
+                    Dim dtEff As Date
+                    EffDate = If(IsNumeric(NPermit) AndAlso Date.TryParseExact(MatDate, Global_asax.DateFormat, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtEff), Format(DateAdd("M", NPermit, dtEff), Global_asax.DateFormat), "")
                     ' If the label no longer matches, confirmation is refused. The user is
                     ' alerted, the maturity amount label is emptied, and the function exits before
                     ' the tag, session or storage is changed.
-                    If LBLMatDt.Text <> EffDate Then
+                    If EffDate = "" OrElse LBLMatDt.Text <> EffDate Then
                         ClientScript.RegisterStartupScript(GetType(String), "alert", "alert('Deposit Effective Date is Modified.!');", True)
                         LBLMatAmt.Text = ""
                         Exit Function

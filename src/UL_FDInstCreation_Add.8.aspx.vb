@@ -222,9 +222,9 @@ Partial Public Class UL_FDInstCreation_Add
 
         Dim CountMsgType As Integer
         Try
-            Dim ObjXDoc As New Xml.XmlDocument
+            Dim ObjXDoc As New XmlDocument
             ObjXDoc.LoadXml(StrXML)
-            Dim XNod As Xml.XmlNode
+            Dim XNod As XmlNode
             XNod = ObjXDoc.SelectSingleNode("ERRMSG")
             CountMsgType = XNod.SelectNodes(MsgType).Count
             If CountMsgType > 0 Then
@@ -242,7 +242,7 @@ Partial Public Class UL_FDInstCreation_Add
     ''' </summary>
     Private Function FnMsgBoxSettings(ByVal XDoc As XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim Temp As Xml.XmlElement = XDoc.SelectSingleNode("ERRMSG")("MSGBOXSET")
+            Dim Temp As XmlElement = XDoc.SelectSingleNode("ERRMSG")("MSGBOXSET")
             StrBtnType = Temp("BTNTYPE").InnerText
             StrDefFocus = Temp("DEFFOCUS").InnerText
             StrDefEvent = Temp("DEFEVENT").InnerText
@@ -255,8 +255,8 @@ Partial Public Class UL_FDInstCreation_Add
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Dim MsgBoxtype, MsgDefaultFocus, MsgDefaultEvent, StrMsgToShuttle As String
         Try
-            Dim ObjXDoc As New Xml.XmlDocument
-            Dim XNod As Xml.XmlNode
+            Dim ObjXDoc As New XmlDocument
+            Dim XNod As XmlNode
             Dim StrFinalMsg As String
             ObjXDoc.LoadXml(StrRtnErrMsg)
             XNod = ObjXDoc.SelectSingleNode("ERRMSG")
@@ -388,7 +388,7 @@ Partial Public Class UL_FDInstCreation_Add
     Private Function FnGetTagValue(ByVal Str As String, ByVal TagName As String) As String
         Try
             Dim ObjXdoc As XmlDocument
-            Dim Xnodlist As Xml.XmlNodeList
+            Dim Xnodlist As XmlNodeList
 
             ObjXdoc = New XmlDocument
             ObjXdoc.LoadXml(Str)

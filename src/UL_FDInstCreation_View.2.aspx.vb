@@ -54,6 +54,14 @@ Partial Public Class UL_FDInstCreation_View
     ''' </summary>
     Private StrOpenPageName As String = "UL_FDInstCreation_View.aspx"
     Private StrAddPageName As String = "UL_FDInstCreation_Add.aspx"
+    ' The 1-based slots of HdnPageQryStrVal (MID|SCR|MPT|ACR).
+    Private Enum EnumHdnVal
+        MID = 1
+        SCRID = 2
+        MPT = 3
+        Menupath = 3
+        ACR = 4
+    End Enum
 
 #End Region
 

@@ -253,7 +253,7 @@ Partial Public Class UL_FDInstCreation_View
                         Dim blnIS_BRExp As Boolean
                         blnIS_BRExp = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
                         If blnIS_BRExp Then
-                            StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource(" ", strlang, "MSG"))
+                            StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnTyp = "yesno"
                             StrDefEvent = "yes"
                             StrDefFocus = "no"

@@ -34,7 +34,7 @@ Public Class Site
     ''' <summary>The fields the page's form would post: inputs, checked boxes, text areas and selected options.</summary>
     Public Function Fields() As Dictionary(Of String, String)
         Dim f As New Dictionary(Of String, String)
-        For Each m As Match In Regex.Matches(Html, "<input\b[^>]*>", RegexOptions.IgnoreCase)
+        For Each m As Match In Regex.Matches(Html, "<input\b(?:[^>""']|""[^""]*""|'[^']*')*>", RegexOptions.IgnoreCase)
             Dim name = Attr(m.Value, "name"), type = If(Attr(m.Value, "type"), "text").ToLower()
             If name Is Nothing OrElse {"button", "submit", "image", "reset"}.Contains(type) OrElse Attr(m.Value, "disabled") IsNot Nothing Then Continue For
             If (type = "checkbox" OrElse type = "radio") AndAlso Attr(m.Value, "checked") Is Nothing Then Continue For
@@ -98,7 +98,7 @@ Public Class Site
     Public Function Message() As String
         Dim m = Regex.Match(Html, "FnDispMsg\('(.*?)',", RegexOptions.Singleline)
         If Not m.Success Then Return ""
-        Return String.Join(" ", Regex.Matches(m.Groups(1).Value, "<MSGVALUE>(.*?)</MSGVALUE>", RegexOptions.IgnoreCase).Cast(Of Match).Select(Function(x) x.Groups(1).Value))
+        Return String.Join(" ", Regex.Matches(Regex.Unescape(m.Groups(1).Value), "<MSGVALUE>(.*?)</MSGVALUE>", RegexOptions.IgnoreCase).Cast(Of Match).Select(Function(x) x.Groups(1).Value))
     End Function
 End Class
 

@@ -1,0 +1,306 @@
+Imports System.Globalization
+Imports System.Text.RegularExpressions
+
+''' <summary>Fixed-deposit account opening (UL_FDInstCreation_Add / _View, OM_DepAcctCreation), through the pages.</summary>
+Public Class FDInstCreationTests
+    Private Const Prd As Integer = 901
+    Private Const Nominee As String = "<ROWS><ROW><Nomin_BrID>001</Nomin_BrID><NominID>C002</NominID><Title_DEP_tApplntNomneeDetl>Mrs</Title_DEP_tApplntNomneeDetl>" &
+        "<Initial_DEP_tApplntNomneeDetl /><ApplnLName>Asha Menon</ApplnLName><IsMinor>N</IsMinor><DOB_DEP_tApplntNomneeDetl>03/11/1975</DOB_DEP_tApplntNomneeDetl>" &
+        "<NominReln>Wife</NominReln><GuardBr_ID /><GuardID_DEP_tNominGuardnLnk /><RelnID /></ROW></ROWS>"
+    ''' <summary>The product, its charge and its rates (when the product charges and interest-rate screens' tables exist).</summary>
+    Private Shared ReadOnly RatesReady As Boolean = Setup()
+    Private Shared ReadOnly ChargesReady As Boolean = CBool(TestDb.Scalar("SELECT to_regclass('sam_tprdchrghdr') IS NOT NULL"))
+
+    Private Shared Function Setup() As Boolean
+        WELNONO.Db.Exec("INSERT INTO SAM_tProductMst (PrdID, PrdName, PrdType, RecStatus) VALUES (@p0, 'FD test product', 'FD', 'A') ON CONFLICT DO NOTHING", Prd)
+        If CBool(TestDb.Scalar("SELECT to_regclass('sam_tprdchrghdr') IS NOT NULL")) Then
+            WELNONO.Db.Exec("INSERT INTO SAM_tPrdChrgHdr (PrdID, CyID, ChrgID, RecStatus) VALUES (@p0, 'INR', 'STAMP', 'A') ON CONFLICT DO NOTHING", Prd)
+        End If
+        If Not CBool(TestDb.Scalar("SELECT to_regclass('sam_tprdirhdr') IS NOT NULL AND to_regclass('sam_tprdirdetl') IS NOT NULL")) Then Return False
+        WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRHdr (PrdID, CyID, IRType, EffDate, RecStatus) VALUES (@p0, 'INR', 'N', '01/01/2020', 'A') ON CONFLICT DO NOTHING", Prd)
+        For Each line In {New Object() {1, 6.5, "0-12", "0-100000"}, New Object() {2, 7.0, "0-12", ""}, New Object() {3, 7.5, "12-60", ""}}
+            WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRDetl (PrdID, CyID, IRType, EffDate, SlNo, ROI, DurSlabID, AmtSlabID, RecStatus) VALUES (@p0, 'INR', 'N', '01/01/2020', @p1, @p2, @p3, @p4, 'A') ON CONFLICT DO NOTHING",
+                            Prd, line(0), line(1), line(2), line(3))
+        Next
+        Return True
+    End Function
+
+    Private Shared Function D(ParamArray kv() As String) As Dictionary(Of String, String)
+        Dim r As New Dictionary(Of String, String)
+        For i = 0 To kv.Length - 1 Step 2
+            r(kv(i)) = kv(i + 1)
+        Next
+        Return r
+    End Function
+
+    ''' <summary>A control's event as the browser posts it (__doPostBack).</summary>
+    Private Shared Function Ev(Site As Site, Target As String, ParamArray kv() As String) As String
+        Dim f = D(kv)
+        f("__EVENTTARGET") = Target
+        Return Site.Post(f)
+    End Function
+
+    ''' <summary>The value of an input, disabled or not.</summary>
+    Private Shared Function Value(Site As Site, Id As String) As String
+        Dim tag = Regex.Match(Site.Html, "<input\b[^>]*\bid=""" & Id & """[^>]*>").Value
+        Return System.Net.WebUtility.HtmlDecode(Regex.Match(tag, "\bvalue=""([^""]*)""").Groups(1).Value)
+    End Function
+
+    Private Shared Function Keys(Acct As String, ParamArray kv() As String) As Dictionary(Of String, String)
+        Return D({"TXTBrID", "001", "LBLPrdID", CStr(Prd), "TXTAcctID", Acct}.Concat(kv).ToArray())
+    End Function
+
+    Private Shared Function Stored(Sql As String, Acct As String, Optional Status As String = "U") As Object
+        Return TestDb.Scalar(Sql & " WHERE BrID = '001' AND PrdID = @p0 AND AcctID = @p1 AND RecStatus = @p2", CStr(Prd), Acct, Status)
+    End Function
+
+    ''' <summary>N on the screen from the menu: the new account's id.</summary>
+    Private Shared Function NewAccount(Site As Site) As String
+        Site.OpenScreen("Fixed deposit account opening")
+        Site.Toolbar("N", D("TXTBrID", "001", "LBLPrdID", CStr(Prd), "CBOINTTYPE", "Q", "CBOACTION", "R"))
+        Return Value(Site, "TXTAcctID")
+    End Function
+
+    ''' <summary>Amount and period, then the maturity: BTNMaturityAmt, or typed in when there are no rates to work it out with.</summary>
+    Private Shared Sub Maturity(Site As Site, Amount As String, Months As String)
+        If RatesReady Then
+            Ev(Site, "BTNMaturityAmt", "TTNDepAmt", Amount, "TTNPerdMnth", Months, "TTNPerdDays", "0")
+        Else
+            Dim eff = Date.ParseExact(Site.Fields()("TTDDepEffDt"), "dd/MM/yyyy", CultureInfo.InvariantCulture)
+            Site.Post(D("TTNDepAmt", Amount, "TTNPerdMnth", Months, "TTNPerdDays", "0", "LBLMatDt", eff.AddMonths(CInt(Months)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture), "LBLMatAmt", Amount))
+        End If
+    End Sub
+
+    ''' <summary>An account for C001 confirmed (unauthorised) through the screen.</summary>
+    Private Shared Function Confirmed(Site As Site, Optional Amount As String = "50000") As String
+        Dim acct = NewAccount(Site)
+        Ev(Site, "TXTCusID", "TXTCusID", "C001")
+        Maturity(Site, Amount, "12")
+        Site.Toolbar("C")
+        Return acct
+    End Function
+
+    Private Shared Function Approved(Site As Site) As String
+        Dim acct = Confirmed(Site)
+        Site.Toolbar("A", Keys(acct))
+        Return acct
+    End Function
+
+    <Fact>
+    Public Sub OpenAccountWithNomineeIsStoredUnauthorised()
+        Dim site As New Site
+        Dim acct = NewAccount(site)
+        Assert.Equal("FD test product", site.Fields()("DLBLPrdID"))
+        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        Assert.Equal("Mr Ravi Kumar", site.Fields()("LBLApplntLName"))
+        Assert.Equal("ABCPK1234D", site.Fields()("LBLPanNo"))
+        Ev(site, "TXTNominID", "TXTNominID", "C002")
+        Assert.Equal("Asha Menon", site.Fields()("TXTApplnLName"))
+        Dim charge = Regex.Match(site.Html, "name=""(CKLChargeID\$\d+)"" value=""STAMP""").Groups(1).Value
+        site.Post(D("GRDNominDtls", Nominee))
+        Maturity(site, "50000", "12")
+        If RatesReady Then
+            Assert.Equal("6.5", site.Fields()("HDNROI"))
+            Assert.Equal("53330.08", site.Fields()("LBLMatAmt"))
+        End If
+        site.Toolbar("C", If(ChargesReady, D(charge, "STAMP"), D()))
+        Assert.Equal("Record saved and waiting for authorisation", site.Message())
+        Assert.Equal("C001", Stored("SELECT CusID FROM DEP_tDepAcctMst", acct))
+        Assert.Equal("C002", Stored("SELECT NominID FROM DEP_tApplntNomneeDetl", acct))
+        Assert.Equal("Wife", Stored("SELECT NominReln FROM DEP_tAcctNominLnk", acct))
+        If ChargesReady Then Assert.Equal("STAMP", Stored("SELECT ChargeID FROM Dep_tAcctCharges", acct))
+    End Sub
+
+    <Fact>
+    Public Sub ApproveAndReject()
+        Dim site As New Site
+        Dim acct = Confirmed(site)
+        site.Toolbar("A", Keys(acct))
+        Assert.Equal("Record authorised", site.Message())
+        Assert.Equal("C001", Stored("SELECT CusID FROM DEP_tDepAcctMst", acct, "A"))
+        acct = Confirmed(site)
+        site.Toolbar("R", Keys(acct, "MULRejRemarks", "Wrong amount"))
+        Assert.Equal("Record rejected", site.Message())
+        Assert.Equal("Wrong amount", Stored("SELECT MULRejRemarks FROM DEP_tDepAcctMst", acct, "R"))
+    End Sub
+
+    <Fact>
+    Public Sub ModifyIsConfirmedForAuthorisation()
+        Dim site As New Site
+        Dim acct = Approved(site)
+        site.Toolbar("M", Keys(acct))
+        Assert.Equal("C001", site.Fields()("TXTCusID"))
+        Maturity(site, "80000", "12")
+        site.Toolbar("C")
+        Assert.Equal(80000.0, Stored("SELECT DepAmt FROM DEP_tDepAcctMst", acct))
+        Assert.Equal(50000.0, Stored("SELECT DepAmt FROM DEP_tDepAcctMst", acct, "A"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheAccount()
+        Dim site As New Site
+        Dim acct = Approved(site)
+        site.Toolbar("D", Keys(acct))
+        Assert.Equal("Record deleted", site.Message())
+        Assert.Equal(0L, TestDb.Scalar("SELECT count(*) FROM DEP_tDepAcctMst WHERE PrdID = @p0 AND AcctID = @p1", CStr(Prd), acct))
+    End Sub
+
+    <Fact>
+    Public Sub ViewOpensTheViewPageAndTheScreenReopensOnIt()
+        Dim site As New Site
+        Dim acct = Approved(site)
+        site.Toolbar("V", Keys(acct))
+        Assert.Contains("/UL_FDInstCreation_View.aspx", site.Address)
+        Assert.Equal("C001", Value(site, "VLBCusID"))
+        ' Back to the screen from the menu: Add shows the viewed record from the View page's dataset.
+        site.Get(System.Net.WebUtility.HtmlDecode(Regex.Match(site.Get("/UI_MainMenu.aspx"), "<a href=""([^""]*)"">Fixed deposit account opening</a>").Groups(1).Value))
+        Assert.Contains("/UL_FDInstCreation_Add.aspx", site.Address)
+        Assert.Equal("C001", Value(site, "TXTCusID"))
+    End Sub
+
+    <Fact>
+    Public Sub DraftIsSavedAndFetchedBack()
+        Dim site As New Site
+        Dim acct = NewAccount(site)
+        Ev(site, "TXTCusID", "TXTCusID", "C002")
+        site.Toolbar("F", D("TTNDepAmt", "1000"))
+        Assert.Equal("Record saved as draft", site.Message())
+        site.OpenScreen("Fixed deposit account opening")
+        site.Toolbar("G", Keys(acct))
+        Assert.Equal("C002", site.Fields()("TXTCusID"))
+        Assert.Equal("1000", site.Fields()("TTNDepAmt"))
+    End Sub
+
+    <Fact>
+    Public Sub GetUnauthorisedShowsTheConfirmedRecord()
+        Dim site As New Site
+        Dim acct = Confirmed(site, "70000")
+        site.OpenScreen("Fixed deposit account opening")
+        site.Toolbar("U", Keys(acct))
+        Assert.Equal("70000", Value(site, "TTNDepAmt"))
+        Assert.Equal("U", Regex.Match(site.Html, "id=""sbRecStatus"">(\w*)<").Groups(1).Value)
+    End Sub
+
+    <Fact>
+    Public Sub HistoryShowsTheAuthorisedRecord()
+        Dim site As New Site
+        Dim acct = Approved(site)
+        site.Toolbar("H", Keys(acct))
+        Assert.Equal("Ravi Kumar", Value(site, "DTXTCusID"))
+        Assert.Equal("A", Regex.Match(site.Html, "id=""sbRecStatus"">(\w*)<").Groups(1).Value)
+    End Sub
+
+    <Fact>
+    Public Sub CancelClearsTheScreenAndClearAfterAdd()
+        Dim site As New Site
+        NewAccount(site)
+        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.Toolbar("L")
+        Assert.Equal("", Value(site, "TXTCusID"))
+        site.Toolbar("Z")
+        Assert.Equal("", Value(site, "TXTAcctID"))
+    End Sub
+
+    <Fact>
+    Public Sub PrintIsAudited()
+        Dim site As New Site
+        Dim acct = Approved(site)
+        Dim before = CLng(TestDb.Scalar("SELECT count(*) FROM SAM_tAuditTrail WHERE MnuId = '105' AND Action = 'Print'"))
+        site.Toolbar("P", Keys(acct))
+        Assert.DoesNotContain("TTErrPage", site.Address)
+        Assert.Equal(before + 1, TestDb.Scalar("SELECT count(*) FROM SAM_tAuditTrail WHERE MnuId = '105' AND Action = 'Print'"))
+    End Sub
+
+    <Fact>
+    Public Sub AddressFromTheDialogIsStored()
+        Dim site As New Site
+        Dim acct = NewAccount(site)
+        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        Ev(site, "ADDApplnAddr")
+        Assert.Contains("showModalDialog('/Includes/UL_Address.aspx'", site.Html)
+        Dim addr = "<ADDRESS><ROW><Addr1>Flat 9, Lake View</Addr1><Addr2 /><City>Pune</City><PinCode>411001</PinCode></ROW></ADDRESS>"
+        Assert.Contains("id=""Addr1""", New Site().Get("/Includes/UL_Address.aspx"))
+        Ev(site, "CHKAcctLvlAddr", "CHKAcctLvlAddr", "on", "HDNApplicantAdd", addr)
+        Maturity(site, "50000", "12")
+        site.Toolbar("C")
+        Assert.Contains("Flat 9, Lake View", CStr(Stored("SELECT ApplnAddr FROM DEP_tDepAcctMst", acct)))
+    End Sub
+
+    <Fact>
+    Public Sub GetItOpensTheAccount()
+        Dim site As New Site
+        Dim acct = Approved(site)
+        site.OpenScreen("Fixed deposit account opening")
+        Ev(site, "btnGetIt", "txtGetIt", "FD,001," & Prd & "," & acct)
+        Assert.Equal("Ravi Kumar", Value(site, "DTXTCusID"))
+    End Sub
+
+    <Fact>
+    Public Sub UpAndCloseGoToTheMenu()
+        Dim site As New Site
+        site.OpenScreen("Fixed deposit account opening")
+        site.Get(site.Address & "&CHILD=YES")
+        Ev(site, "BtnParent")
+        Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
+        site.OpenScreen("Fixed deposit account opening")
+        Ev(site, "BtnClose")
+        Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
+    End Sub
+
+    <Fact>
+    Public Sub UnknownCustomerShowsItsMessage()
+        Dim site As New Site
+        NewAccount(site)
+        Ev(site, "TXTCusID", "TXTCusID", "C999")
+        Assert.Equal("Customer does not exist", site.Message())
+    End Sub
+
+    <Fact>
+    Public Sub ConfirmAfterChangingTheEffectiveDateAsksToRecompute()
+        Dim site As New Site
+        NewAccount(site)
+        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        Maturity(site, "50000", "12")
+        site.Toolbar("C", D("TTDDepEffDt", "28/02/2001"))
+        Assert.Contains("alert('Deposit Effective Date is Modified.!')", site.Html)
+        site.Toolbar("C", D("TTNPerdMnth", ""))
+        Assert.Contains("alert('Deposit Effective Date is Modified.!')", site.Html)
+    End Sub
+
+    <Fact>
+    Public Sub MinorCustomerTakesAGuardian()
+        Dim site As New Site
+        NewAccount(site)
+        Ev(site, "TXTCusID", "TXTCusID", "C003")
+        Assert.Contains("FnTaskGroupsProp('TXTGuardID_DEP_tAcctGuardLnk','y'", site.Html)
+        Ev(site, "TXTGuardID_DEP_tAcctGuardLnk", "TXTGuardID_DEP_tAcctGuardLnk", "C002")
+        Assert.Equal("Asha Menon", site.Fields()("LBLMemLName"))
+    End Sub
+
+    <Fact>
+    Public Sub SignatureImagePageTakesTheAccount()
+        Dim site As New Site
+        Dim acct = Approved(site)
+        site.Toolbar("M", Keys(acct))
+        Ev(site, "IMGAppSign")
+        Assert.Contains("/Includes/UL_Image_add.aspx", site.Html)
+        Assert.Contains("account " & acct & ", customer C001", site.Get("/Includes/UL_Image_add.aspx"))
+    End Sub
+
+    ''' <summary>The rate is the slab line covering amount and period; the maturity compounds at the interest frequency.</summary>
+    <Fact>
+    Public Sub RateAndMaturityFollowAmountPeriodAndFrequency()
+        If Not RatesReady Then Return
+        Dim site As New Site
+        NewAccount(site)
+        Dim rate = Function(amount As String, months As String)
+                       Ev(site, "BTNMaturityAmt", "TTNDepAmt", amount, "TTNPerdMnth", months, "TTNPerdDays", "0")
+                       Return site.Fields()("HDNROI") & " " & site.Fields()("LBLMatAmt")
+                   End Function
+        Assert.Equal("6.5 53330.08", rate("50000", "12"))     ' 50000 (1 + 0.065/4)^4
+        Assert.Equal("7 214371.81", rate("200000", "12"))     ' a larger amount: the next slab line
+        Assert.Equal("7.5 58011.08", rate("50000", "24"))     ' a longer period
+        Ev(site, "BTNMaturityAmt", "TTNDepAmt", "50000", "TTNPerdMnth", "12", "CBOIntDev", "I", "TTNIntDevPerc", "0.5")
+        Assert.Equal("7", site.Fields()("HDNROI"))
+    End Sub
+End Class

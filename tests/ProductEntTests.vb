@@ -113,13 +113,13 @@ Public Class ProductEntTests
     <Fact>
     Public Sub CancelClearAndPrintEachWriteTheirAuditRow()
         site.OpenScreen("Product entry")
-        Dim before = CInt(Db.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE Action IN ('Cancel', 'Clear', 'Print')"))
+        Dim before = CInt(Db.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE MnuId = '101' AND Action IN ('Cancel', 'Clear', 'Print')"))
         site.Toolbar("N", Fields("TTNPrdID", 9109))
         site.Toolbar("Z")
         Assert.Matches("<input[^>]*name=""TTNPrdID""(?![^>]*disabled)", site.Html)
         site.Toolbar("L")
         site.Toolbar("P")
-        Assert.Equal(before + 3, CInt(Db.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE Action IN ('Cancel', 'Clear', 'Print')")))
+        Assert.Equal(before + 3, CInt(Db.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE MnuId = '101' AND Action IN ('Cancel', 'Clear', 'Print')")))
     End Sub
 
     <Fact>

@@ -16,7 +16,6 @@ Imports System.Web.HttpRequest
 Imports System.Web.SessionState.HttpSessionState
 Imports System.Data.Common
 Imports System.Data.SqlClient
-Imports System.Data.SqlDbType
 Imports TTSExt
 Imports TReportDatatxt
 Imports SubReportCL

@@ -158,7 +158,7 @@ Partial Public Class UL_PrdIRDetail_Add
             ' the fraction.
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             ArrXMLString = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            rtnVals = objXmlMsg.FuncGetXMLString(ArrXMLString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString(ArrXMLString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = ArrXMLString(0)
             ' Called only after the reply has been read, so the task names it reads come from this
             ' round trip.
@@ -175,7 +175,7 @@ Partial Public Class UL_PrdIRDetail_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             ArrXMLString = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            rtnVals = objXmlMsg.FuncGetXMLString(ArrXMLString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString(ArrXMLString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = ArrXMLString(0)
             FnExecuteTask(False)
 
@@ -194,7 +194,7 @@ Partial Public Class UL_PrdIRDetail_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             ArrXMLString = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
-            rtnVals = objXmlMsg.FuncGetXMLString(ArrXMLString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString(ArrXMLString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = ArrXMLString(0)
             FnExecuteTask(False)
 
@@ -212,7 +212,7 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             ArrXMLString = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            rtnVals = objXmlMsg.FuncGetXMLString(ArrXMLString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            objXmlMsg.FuncGetXMLString(ArrXMLString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPageInitFuncs = ArrXMLString(0)
             FnExecuteTask(False)
 

@@ -362,7 +362,7 @@ Partial Public Class UL_PrdIRDetail_Add
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents GRDGrdIRDET As Global.Grid
+    Protected WithEvents GRDGrdIRDET As Global.WELNONO.Grid
 
     '''<summary>
     '''HDNAmtSlabID control.

@@ -7,23 +7,16 @@ Public Class FDInstCreationTests
     Private Const Nominee As String = "<ROWS><ROW><Nomin_BrID>001</Nomin_BrID><NominID>C002</NominID><Title_DEP_tApplntNomneeDetl>Mrs</Title_DEP_tApplntNomneeDetl>" &
         "<Initial_DEP_tApplntNomneeDetl /><ApplnLName>Asha Menon</ApplnLName><IsMinor>N</IsMinor><DOB_DEP_tApplntNomneeDetl>03/11/1975</DOB_DEP_tApplntNomneeDetl>" &
         "<NominReln>Wife</NominReln><GuardBr_ID /><GuardID_DEP_tNominGuardnLnk /><RelnID /></ROW></ROWS>"
-    ''' <summary>The product, its charge and its rates (when the product charges and interest-rate screens' tables exist).</summary>
-    Private Shared ReadOnly RatesReady As Boolean = Setup()
-    Private Shared ReadOnly ChargesReady As Boolean = CBool(TestDb.Scalar("SELECT to_regclass('sam_tprdchrghdr') IS NOT NULL"))
-
-    Private Shared Function Setup() As Boolean
+    ''' <summary>The product, its charge and its rates (6.5 up to 12 months and 100000, 7 up to 12 months, 7.5 from 12 to 60 months).</summary>
+    Shared Sub New()
         WELNONO.Db.Exec("INSERT INTO SAM_tProductMst (PrdID, PrdName, PrdType, RecStatus) VALUES (@p0, 'FD test product', 'FD', 'A') ON CONFLICT DO NOTHING", Prd)
-        If CBool(TestDb.Scalar("SELECT to_regclass('sam_tprdchrghdr') IS NOT NULL")) Then
-            WELNONO.Db.Exec("INSERT INTO SAM_tPrdChrgHdr (PrdID, CyID, ChrgID, RecStatus) VALUES (@p0, 'INR', 'STAMP', 'A') ON CONFLICT DO NOTHING", Prd)
-        End If
-        If Not CBool(TestDb.Scalar("SELECT to_regclass('sam_tprdirhdr') IS NOT NULL AND to_regclass('sam_tprdirdetl') IS NOT NULL")) Then Return False
-        WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRHdr (PrdID, CyID, IRType, EffDate, RecStatus) VALUES (@p0, 'INR', 'N', '01/01/2020', 'A') ON CONFLICT DO NOTHING", Prd)
-        For Each line In {New Object() {1, 6.5, "0-12", "0-100000"}, New Object() {2, 7.0, "0-12", ""}, New Object() {3, 7.5, "12-60", ""}}
-            WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRDetl (PrdID, CyID, IRType, EffDate, SlNo, ROI, DurSlabID, AmtSlabID, RecStatus) VALUES (@p0, 'INR', 'N', '01/01/2020', @p1, @p2, @p3, @p4, 'A') ON CONFLICT DO NOTHING",
-                            Prd, line(0), line(1), line(2), line(3))
+        WELNONO.Db.Exec("INSERT INTO SAM_tPrdChrgHdr (PrdID, CyID, ChrgID, RecStatus) VALUES (@p0, 'INR', 'STAMP', 'A') ON CONFLICT DO NOTHING", CStr(Prd))
+        WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRHdr (PrdID, CyID, IRType, EffDate, DurSlabType, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', 'M', 'A') ON CONFLICT DO NOTHING", CDbl(Prd))
+        For Each line In {New Object() {1, 6.5, 0, 12, 100000.0}, New Object() {2, 7.0, 0, 12, Nothing}, New Object() {3, 7.5, 12, 60, Nothing}}
+            WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRDetl (PrdID, CyID, IRType, EffDate, SlNo, ROI, DurFrom, DurTo, AmtTo, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', @p1, @p2, @p3, @p4, CAST(@p5 AS double precision), 'A') ON CONFLICT DO NOTHING",
+                            CDbl(Prd), line(0), line(1), line(2), line(3), line(4))
         Next
-        Return True
-    End Function
+    End Sub
 
     Private Shared Function D(ParamArray kv() As String) As Dictionary(Of String, String)
         Dim r As New Dictionary(Of String, String)
@@ -61,14 +54,9 @@ Public Class FDInstCreationTests
         Return Value(Site, "TXTAcctID")
     End Function
 
-    ''' <summary>Amount and period, then the maturity: BTNMaturityAmt, or typed in when there are no rates to work it out with.</summary>
+    ''' <summary>Amount and period, then the maturity: BTNMaturityAmt.</summary>
     Private Shared Sub Maturity(Site As Site, Amount As String, Months As String)
-        If RatesReady Then
-            Ev(Site, "BTNMaturityAmt", "TTNDepAmt", Amount, "TTNPerdMnth", Months, "TTNPerdDays", "0")
-        Else
-            Dim eff = Date.ParseExact(Site.Fields()("TTDDepEffDt"), "dd/MM/yyyy", CultureInfo.InvariantCulture)
-            Site.Post(D("TTNDepAmt", Amount, "TTNPerdMnth", Months, "TTNPerdDays", "0", "LBLMatDt", eff.AddMonths(CInt(Months)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture), "LBLMatAmt", Amount))
-        End If
+        Ev(Site, "BTNMaturityAmt", "TTNDepAmt", Amount, "TTNPerdMnth", Months, "TTNPerdDays", "0")
     End Sub
 
     ''' <summary>An account for C001 confirmed (unauthorised) through the screen.</summary>
@@ -99,16 +87,14 @@ Public Class FDInstCreationTests
         Dim charge = Regex.Match(site.Html, "name=""(CKLChargeID\$\d+)"" value=""STAMP""").Groups(1).Value
         site.Post(D("GRDNominDtls", Nominee))
         Maturity(site, "50000", "12")
-        If RatesReady Then
-            Assert.Equal("6.5", site.Fields()("HDNROI"))
-            Assert.Equal("53330.08", site.Fields()("LBLMatAmt"))
-        End If
-        site.Toolbar("C", If(ChargesReady, D(charge, "STAMP"), D()))
+        Assert.Equal("6.5", site.Fields()("HDNROI"))
+        Assert.Equal("53330.08", site.Fields()("LBLMatAmt"))
+        site.Toolbar("C", D(charge, "STAMP"))
         Assert.Equal("Record saved and waiting for authorisation", site.Message())
         Assert.Equal("C001", Stored("SELECT CusID FROM DEP_tDepAcctMst", acct))
         Assert.Equal("C002", Stored("SELECT NominID FROM DEP_tApplntNomneeDetl", acct))
         Assert.Equal("Wife", Stored("SELECT NominReln FROM DEP_tAcctNominLnk", acct))
-        If ChargesReady Then Assert.Equal("STAMP", Stored("SELECT ChargeID FROM Dep_tAcctCharges", acct))
+        Assert.Equal("STAMP", Stored("SELECT ChargeID FROM Dep_tAcctCharges", acct))
     End Sub
 
     <Fact>
@@ -290,7 +276,6 @@ Public Class FDInstCreationTests
     ''' <summary>The rate is the slab line covering amount and period; the maturity compounds at the interest frequency.</summary>
     <Fact>
     Public Sub RateAndMaturityFollowAmountPeriodAndFrequency()
-        If Not RatesReady Then Return
         Dim site As New Site
         NewAccount(site)
         Dim rate = Function(amount As String, months As String)

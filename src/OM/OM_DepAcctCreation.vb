@@ -237,31 +237,23 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
         End Function
 
         ''' <summary>
-        ''' TBLCONTROL.ROI: the authorised rate table of the product interest-rate screen (SAM_tPrdIRHdr) for the product and
-        ''' currency with the latest effective date on or before the deposit's, its first slab line (SAM_tPrdIRDetl, by SlNo)
-        ''' whose duration slab covers the period in months and whose amount slab covers the amount, plus or minus the
-        ''' interest deviation. A slab id "a-b" covers a to b, "n" covers up to n, blank covers all. "" or the message.
+        ''' TBLCONTROL.ROI: from the authorised rates of the product interest-rate screen (SAM_tPrdIRHdr / SAM_tPrdIRDetl) for the
+        ''' product and currency with the latest effective date on or before the deposit's, the first slab line whose period
+        ''' (in the header's unit: D days, M months, Y years) and amount bounds hold the deposit, plus or minus the interest
+        ''' deviation. "" or the message.
         ''' </summary>
         Protected Function FnRateOfInterest() As String
             Dim effDt As Date
             If Not FnDate(FnVal(Mst, "DepEffDt"), effDt) Then Return "Enter the effective date as " & Global_asax.DateFormat
             Dim amt = FnNum(Mst, "DepAmt"), months = FnNum(Mst, "PerdMnth") + FnNum(Mst, "PerdDays") / 30
             If amt <= 0 OrElse months <= 0 Then Return "Enter the deposit amount and period"
-            If Not CBool(Db.Scalar("SELECT to_regclass('sam_tprdirhdr') IS NOT NULL AND to_regclass('sam_tprdirdetl') IS NOT NULL")) Then Return "Interest rates are not defined"
-            Dim prd = FnVal(Mst, "PrdID"), cy = FnVal(Mst, "AcctCyID")
-            Dim best As DataRow = Nothing, bestDt As Date
-            For Each h As DataRow In Db.Table("SELECT IRType, EffDate FROM SAM_tPrdIRHdr WHERE CAST(PrdID AS text) = @p0 AND CyID = @p1 AND RecStatus = 'A'", prd, cy).Rows
-                Dim d As Date
-                If FnDate(CStr(h("EffDate")), d) AndAlso d <= effDt AndAlso (best Is Nothing OrElse d > bestDt) Then best = h : bestDt = d
-            Next
-            Dim rate As Double = -1
-            If best IsNot Nothing Then
-                For Each l As DataRow In Db.Table("SELECT ROI, DurSlabID, AmtSlabID FROM SAM_tPrdIRDetl WHERE CAST(PrdID AS text) = @p0 AND CyID = @p1 AND IRType = @p2 AND EffDate = @p3 AND RecStatus = 'A' ORDER BY SlNo",
-                                                  prd, cy, best("IRType"), best("EffDate")).Rows
-                    If FnInSlab(l("DurSlabID"), months) AndAlso FnInSlab(l("AmtSlabID"), amt) Then rate = FnToNum(l("ROI")) : Exit For
-                Next
-            End If
-            If rate < 0 Then Return "Interest rate is not defined for this product, currency, amount and period"
+            Dim roi = Db.Scalar("SELECT d.ROI FROM SAM_tPrdIRHdr h JOIN SAM_tPrdIRDetl d ON d.PrdID = h.PrdID AND d.CyID = h.CyID AND d.IRType = h.IRType " &
+                "AND d.EffDate = h.EffDate AND d.RecStatus = h.RecStatus WHERE h.RecStatus = 'A' AND h.PrdID = @p0 AND h.CyID = @p1 " &
+                "AND to_date(h.EffDate, 'DD/MM/YYYY') <= @p2 AND (CASE h.DurSlabType WHEN 'D' THEN @p3 * 30 WHEN 'Y' THEN @p3 / 12 ELSE @p3 END) BETWEEN d.DurFrom AND d.DurTo " &
+                "AND @p4 BETWEEN COALESCE(d.AmtFrom, 0) AND COALESCE(d.AmtTo, @p4) ORDER BY to_date(h.EffDate, 'DD/MM/YYYY') DESC, d.SlNo LIMIT 1",
+                FnNum(Mst, "PrdID"), FnVal(Mst, "AcctCyID"), effDt, months, amt)
+            If roi Is Nothing Then Return "Interest rate is not defined for this product, currency, amount and period"
+            Dim rate = CDbl(roi)
             Select Case FnVal(Mst, "IntDev")
                 Case "I" : rate += FnNum(Mst, "IntDevPerc")
                 Case "D" : rate -= FnNum(Mst, "IntDevPerc")
@@ -269,14 +261,6 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
             FnRow("TBLCONTROL")("ROI") = Math.Round(rate, 4).ToString(CultureInfo.InvariantCulture)
             FnRow("TBLCONTROL")("RateofInt") = FnRow("TBLCONTROL")("ROI")
             Return ""
-        End Function
-
-        Private Shared Function FnInSlab(Slab As Object, Value As Double) As Boolean
-            Dim s = If(IsDBNull(Slab), "", Trim(CStr(Slab)))
-            If s = "" Then Return True
-            Dim p = s.Split("-"c)
-            Dim lo = If(p.Length > 1, FnToNum(p(0)), 0), hi = FnToNum(p(p.Length - 1))
-            Return lo <= Value AndAlso Value <= hi
         End Function
 
         Protected Shared Function FnToNum(Value As Object) As Double

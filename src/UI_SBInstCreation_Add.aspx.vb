@@ -127,7 +127,7 @@ Partial Public Class UL_SBInstCreation_Add
                 Call ProcAsgnEntValues()
                 StrXmlCaption = FnXMLforCaption()
 
-                Dim xmlcaption As Xml.XmlDocument = New Xml.XmlDocument
+                Dim xmlcaption As XmlDocument = New XmlDocument
                 xmlcaption.LoadXml(StrXmlCaption)
                 Call ProcAsgnValToCaptn(xmlcaption)
                 StrXmlCaption = xmlcaption.InnerXml

@@ -11,6 +11,277 @@ Imports WELNONOFRW.FRW.TTXMLMessage
 Partial Public Class UL_SBInstCreation_View
     Inherits System.Web.UI.Page
 
+#Region "Page Specific Methods"
+
+    ''' <summary>
+    ''' Copies the key fields, the account type and the charges into the session, with the parent
+    ''' page action: the first letter of the tag kept in ViewState, else of evOprtnTag; "G" is kept as "N".
+    ''' </summary>
+    Function FnAsgnSessionVar()
+        Try
+            Session("BrID") = TXTBrID.Text.ToString
+            Session("AccType") = CBOAccType.SelectedItem.Value.ToString
+            Session("PrdID") = LBLPrdID.Text.ToString
+            Session("AcctID") = TXTAcctID.Text.ToString
+            Session("ChargeID") = FnGetFromChkLst(CKLChargeID)
+            If Not ViewState("OprtnTagTemp") = Nothing Then
+                If Left(ViewState("OprtnTagTemp"), 1) = "G" Then
+                    Session("ParentPgAction") = "N"
+                Else
+                    Session("ParentPgAction") = Left(ViewState("OprtnTagTemp"), 1)
+                End If
+            Else
+                If Left(FnRtnColValue("evOprtnTag"), 1) = "G" Then
+                    Session("ParentPgAction") = "N"
+                Else
+                    Session("ParentPgAction") = Left(FnRtnColValue("evOprtnTag"), 1)
+                End If
+            End If
+        Catch
+            Throw
+        End Try
+    End Function
+
+    ''' <summary>A view screen (StrScrType "V") takes the tag "V", any other the parent page's action.</summary>
+    Function FnRetSessionVar()
+        Try
+            If StrScrType = "V" Then
+                ToolTxt.Value = "V"
+            Else
+                ToolTxt.Value = Session("ParentPgAction")
+            End If
+            FnChangeColValues("evOprtnTag", ToolTxt.Value, False)
+            FnAssignToDataset()
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnSaveValues()
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim arrdata As String()
+            arrdata = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(arrdata(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnSaveValues = arrdata(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnRetValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim arrdata As String()
+            arrdata = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(arrdata(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnRetValues = arrdata(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnGetUnauthorised() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim arrdata As String()
+            arrdata = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(arrdata(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetUnauthorised = arrdata(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnGetHistoryValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim arrdata As String()
+            arrdata = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(arrdata(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetHistoryValues = arrdata(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnGetDraftValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim arrdata As String()
+            arrdata = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(arrdata(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnGetDraftValues = arrdata(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    Function FnDeleteValues() As String
+        Try
+            FnAssignToDataset()
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, False)
+            Dim arrdata As String()
+            arrdata = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(arrdata(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnDeleteValues = arrdata(0)
+            FnExecuteTask(False)
+        Catch
+            Throw
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Session(SCR + "CALLED") = SCR ~ E ~ parent toolbar action ~ branch ~ product ~ account
+    ''' (~ the GetIt separator, six parts, none after the account).
+    ''' </summary>
+    Function ProcAsgnKeyFldValToSes()
+        Try
+            Dim pkTV As String
+            pkTV = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Session(pkTV + "CALLED") = pkTV + StrSeperator
+            Session(pkTV + "CALLED") += "E" + StrSeperator
+            Session(pkTV + "CALLED") += Session(pkTV + "PrntTlBarAXN") + StrSeperator
+            Session(pkTV + "CALLED") += TXTBrID.Text.ToString + StrSeperator
+            Session(pkTV + "CALLED") += LBLPrdID.Text.ToString + StrSeperator
+            Session(pkTV + "CALLED") += TXTAcctID.Text.ToString
+        Catch
+            Throw
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A fresh dataset "DETAIL" of one-row tables with the columns FnRetriveFromDs reads and
+    ''' FnClearDataset clears. All String but the grid's record count, as FnClearDataset writes "".
+    ''' </summary>
+    Function FnInitDataset()
+        Try
+            dsFlds = New DataSet
+            dsFlds.DataSetName = "DETAIL"
+            Dim tables As String(,) = {
+                {"DEP_tDepAcctMst", "DBrID,BrID,PrdID,DAcctID,AcctID,AltID,AccType,DAcctBrID,AcctBrID,CusID,ApplntLName,AcctLvlAddr,SplAcctType,NoofAllowPersn,Remarks,DepDt,DAcctCyID,AcctCyID,SettlemntPur,AcctStatmnt,DeliveryMode,DDCNo,AreaCd,MinBalnWaiver,PrdSplRateID,IntDev,IntDevPerc"},
+                {"CUS_tCusMst", "DOB_CUS_tCusMst,PanNo,MemLName"},
+                {"TBLCONTROL", "ApplnAddr,HdnDate,param,ROI,HDNAddr,HdnNom,OprtnBranch,NominDtls_GrdXml,NominDtls_TotXml,NominDtls_DelRows,NominDtls_GridRecCnt,IfExists,NomAddrs,intparam,RateofInt"},
+                {"DEP_tAcctGuardLnk", "DGuardBrID,GuardBrID,GuardID_DEP_tAcctGuardLnk,GuardnReln"},
+                {"DEP_tApplntNomneeDetl", "Nomin_BrID,NominID,Title_DEP_tApplntNomneeDetl,Initial_DEP_tApplntNomneeDetl,ApplnLName,IsMinor,DOB_DEP_tApplntNomneeDetl"},
+                {"DEP_tAcctNominLnk", "NominReln"},
+                {"DEP_tNominGuardnLnk", "DGuardBr_ID,GuardBr_ID,GuardID_DEP_tNominGuardnLnk,RelnID"},
+                {"Dep_tAcctCharges", "ChargeID"},
+                {"TBLCONTROLDEF", "HDU_PK_ID,URL,DynTlBrChange,DisableAll"},
+                {"TBLOMTASK", "CTLID,ENABLE,VISIBLE,READONLY,ROWHIDE,CLEARCTL,FOCUSTOCTRL"}}
+            For i As Integer = 0 To tables.GetLength(0) - 1
+                Dim dt As DataTable = dsFlds.Tables.Add(tables(i, 0))
+                dt.Rows.Add(dt.NewRow())
+                For Each col As String In tables(i, 1).Split(","c)
+                    dt.Columns.Add(col, If(col = "NominDtls_GridRecCnt", GetType(System.Int32), GetType(System.String)))
+                Next
+            Next
+        Catch
+            Throw
+        End Try
+    End Function
+
+    ''' <summary>Row 0 of each table from the controls: the inverse of FnRetriveFromDs.</summary>
+    Function FnAssignToDataset()
+        Try
+            For Each dt As DataTable In dsFlds.Tables
+                If dt.Rows.Count <= 0 Then dt.Rows.Add(dt.NewRow())
+            Next
+            With dsFlds.Tables("DEP_tDepAcctMst").Rows(0)
+                .Item("DBrID") = DTXTBrID.Text.ToString
+                .Item("BrID") = TXTBrID.Text.ToString
+                .Item("PrdID") = LBLPrdID.Text.ToString
+                .Item("DAcctID") = DTXTAcctID.Text.ToString
+                .Item("AcctID") = TXTAcctID.Text.ToString
+                .Item("AltID") = VLBAltID.Text.ToString
+                .Item("AccType") = CBOAccType.SelectedItem.Value.ToString
+                .Item("DAcctBrID") = DVLBAcctBrID.Text.ToString
+                .Item("AcctBrID") = VLBAcctBrID.Text.ToString
+                .Item("CusID") = VLBCusID.Text.ToString
+                .Item("ApplntLName") = VLBApplntLName.Text.ToString
+                .Item("AcctLvlAddr") = FnRtnBlnValue(CHKAcctLvlAddr)
+                .Item("SplAcctType") = CBOSplAcctType.SelectedItem.Value.ToString
+                .Item("NoofAllowPersn") = VLBNoofAllowPersn.Text.ToString
+                .Item("Remarks") = objEncoder.Encode(MULRemarks.Text.ToString)
+                .Item("DepDt") = VLBDepDt.Text.ToString
+                .Item("DAcctCyID") = DVLBAcctCyID.Text.ToString
+                .Item("AcctCyID") = VLBAcctCyID.Text.ToString
+                .Item("SettlemntPur") = CBOSettlemntPur.SelectedItem.Value.ToString
+                .Item("AcctStatmnt") = CBOAcctStatmnt.SelectedItem.Value.ToString
+                .Item("DeliveryMode") = CBODeliveryMode.SelectedItem.Value.ToString
+                .Item("DDCNo") = VLBDDCNo.Text.ToString
+                .Item("AreaCd") = VLBAreaCd.Text.ToString
+                .Item("MinBalnWaiver") = FnRtnBlnValue(CHKMinBalnWaiver)
+                .Item("PrdSplRateID") = CBOPrdSplRateID.SelectedItem.Value.ToString
+                .Item("IntDev") = CBOIntDev.SelectedItem.Value.ToString
+                .Item("IntDevPerc") = VLBIntDevPerc.Text.ToString
+            End With
+            With dsFlds.Tables("CUS_tCusMst").Rows(0)
+                .Item("DOB_CUS_tCusMst") = VLBDOB_CUS_tCusMst.Text.ToString
+                .Item("PanNo") = VLBPanNo.Text.ToString
+                .Item("MemLName") = VLBMemLName.Text.ToString
+            End With
+            With dsFlds.Tables("TBLCONTROL").Rows(0)
+                .Item("ApplnAddr") = HDNApplicantAdd.Value.ToString
+                .Item("HdnDate") = HDNHdnDate.Value.ToString
+                .Item("param") = HDNparam.Value.ToString
+                .Item("ROI") = HDNROI.Value.ToString
+                .Item("HDNAddr") = HDNHDNAddr.Value.ToString
+                .Item("HdnNom") = HDNHdnNom.Value.ToString
+                .Item("OprtnBranch") = HDNOprtnBranch.Value.ToString
+                .Item("NominDtls_GrdXml") = GRDNominDtls.GetGridXml
+                .Item("NominDtls_TotXml") = GRDNominDtls.GetTotXml
+                .Item("NominDtls_DelRows") = GRDNominDtls.GetDelRows
+                .Item("NominDtls_GridRecCnt") = GRDNominDtls.GetRecCnt
+                .Item("IfExists") = HDNIfExists.Value.ToString
+                .Item("NomAddrs") = HDNNomAddr.Value.ToString
+            End With
+            With dsFlds.Tables("DEP_tAcctGuardLnk").Rows(0)
+                .Item("DGuardBrID") = DVLBGuardBrID.Text.ToString
+                .Item("GuardBrID") = VLBGuardBrID.Text.ToString
+                .Item("GuardID_DEP_tAcctGuardLnk") = VLBGuardID_DEP_tAcctGuardLnk.Text.ToString
+                .Item("GuardnReln") = VLBGuardnReln.Text.ToString
+            End With
+            With dsFlds.Tables("DEP_tApplntNomneeDetl").Rows(0)
+                .Item("Nomin_BrID") = VLBNomin_BrID.Text.ToString
+                .Item("NominID") = VLBNominID.Text.ToString
+                .Item("Title_DEP_tApplntNomneeDetl") = VLBTitle_DEP_tApplntNomneeDetl.Text.ToString
+                .Item("Initial_DEP_tApplntNomneeDetl") = VLBInitial_DEP_tApplntNomneeDetl.Text.ToString
+                .Item("ApplnLName") = VLBApplnLName.Text.ToString
+                .Item("IsMinor") = FnRtnBlnValue(CHKIsMinor)
+                .Item("DOB_DEP_tApplntNomneeDetl") = VLBDOB_DEP_tApplntNomneeDetl.Text.ToString
+            End With
+            dsFlds.Tables("DEP_tAcctNominLnk").Rows(0).Item("NominReln") = VLBNominReln.Text.ToString
+            With dsFlds.Tables("DEP_tNominGuardnLnk").Rows(0)
+                .Item("DGuardBr_ID") = DVLBGuardBr_ID.Text.ToString
+                .Item("GuardBr_ID") = VLBGuardBr_ID.Text.ToString
+                .Item("GuardID_DEP_tNominGuardnLnk") = VLBGuardID_DEP_tNominGuardnLnk.Text.ToString
+                .Item("RelnID") = VLBRelnID.Text.ToString
+            End With
+            dsFlds.Tables("Dep_tAcctCharges").Rows(0).Item("ChargeID") = FnGetFromChkLst(CKLChargeID)
+            With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
+                .Item("HDU_PK_ID") = HDN_HDU_PK_ID.Value.ToString
+                .Item("URL") = HDN_URL.Value.ToString
+                .Item("DynTlBrChange") = HdnDynTlBrChange.Value.ToString
+                .Item("DisableAll") = HDNDisableAll.Value.ToString
+            End With
+            ProcClearOMTaskDS(dsFlds)
+        Catch
+            Throw
+        End Try
+    End Function
+#End Region
+
     Public Function FnEnableSubCtls(ByVal Enabled As Boolean)
         Try
         Catch ex As Exception

@@ -123,7 +123,17 @@ Partial Public Class UL_RDInstCreation_Add
                     FnInitDataset()
                     procInitEntVar()
                 Else
-                    GetDsfldsFrmSession()
+                    ' The View page keeps its own all-String dataset under the same session key: the
+                    ' stored values are copied into Add's tables (a blank stays empty in a number column).
+                    Dim dsStored As DataSet = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "Dsflds")
+                    FnInitDataset()
+                    For Each dtAdd As DataTable In dsFlds.Tables
+                        Dim dtStored As DataTable = dsStored.Tables(dtAdd.TableName)
+                        If dtStored Is Nothing OrElse dtStored.Rows.Count = 0 Then Continue For
+                        For Each dc As DataColumn In dtAdd.Columns
+                            If dtStored.Columns.Contains(dc.ColumnName) AndAlso (dc.DataType Is GetType(String) OrElse IsNumeric(dtStored.Rows(0)(dc.ColumnName))) Then dtAdd.Rows(0)(dc) = dtStored.Rows(0)(dc.ColumnName)
+                        Next
+                    Next
                 End If
 
                 ProcAsgnEntValues()

@@ -283,7 +283,7 @@ Partial Public Class UL_RDInstCreation_Add
     'Output: Return value of Caption if Value Assigned
 
 #Region "FnAsgnCaptn"
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Try
             Dim xmlNodLst As XmlNodeList
             Dim xmlNod As XmlNode

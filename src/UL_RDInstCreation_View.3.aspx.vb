@@ -101,7 +101,11 @@ Partial Public Class UL_RDInstCreation_View
                 If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
                     FnInitDataset() : procInitEntVar()
                 Else
-                    GetDsfldsFrmSession()
+                    ' The record comes from Add's dataset (Double columns) under the same session key:
+                    ' its values are read into View's own all-String tables, which View writes "" into.
+                    FnInitDataset()
+                    For Each dtView As DataTable In dsFlds.Tables : dtView.Rows.Clear() : Next
+                    dsFlds.ReadXml(New IO.StringReader(CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "Dsflds"), DataSet).GetXml()), XmlReadMode.IgnoreSchema)
                 End If
                 ProcAsgnEntValues()
                 StrXmlCaption = FnXMLforCaption()

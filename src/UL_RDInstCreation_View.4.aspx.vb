@@ -291,9 +291,10 @@ Partial Public Class UL_RDInstCreation_View
                                        FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), _
                                        "Print")
                     End If
-                    ' Print only audits and sets the tag. Nothing is printed and there is no
-                    ' redirect on this page.
+                    ' Print only audits. Nothing is printed and there is no redirect on this page;
+                    ' the tag goes back to the mode saved at entry, as after Execute.
                     FnChangeColValues("evOprtnTag", Action)
+                    FnChangeColValues("evOprtnTag", CStr(ViewState("PreTBAction")))
                 Case "H"
                     If blnFrmShowMsg = False Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), _

@@ -766,7 +766,7 @@ Partial Public Class UL_RDInstCreation_View
 
             ' The first argument joins screen ID, user ID and the current time of day, so it
             ' differs on every call.
-            dsMenu = ObjOmMgr.FnGetChildMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, "C", Session("evUsrId"), strParntMnuID, Session("evJobRole"))
+            dsMenu = ObjOmMgr.FnGetChildMnuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, "C", Session("evUsrId"), strParntMnuID, Session("evJobRole"))
 
             ' The DataSet name becomes the root element of the XML from GetXml.
             dsMenu.DataSetName = "menubars"

@@ -11,7 +11,7 @@ Partial Public Class UL_RDInstCreation_View
     ''' HdnPageQryStrVal, so for screen "12" the branch label reads resource "12_BrID". The key
     ''' appears twice on each line, and both copies must change together.
     ''' </summary>
-    Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As Xml.XmlDocument)
+    Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As System.Xml.XmlDocument)
         Try
             '------ Assign Value to the Captions 
 

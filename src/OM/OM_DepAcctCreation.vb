@@ -124,7 +124,7 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
 
         Protected Overrides Function FnValidate() As String
             If FnCustomer(FnVal(Mst, "CusID")) Is Nothing Then Return "Customer does not exist"
-            Return FnFDValidate()
+            Return If(FnRDEntry(), FnRDValidate(), FnFDValidate())
         End Function
 
         ''' <summary>Currencies from the currency master, the charges from the product charges, the rest from the list items.</summary>
@@ -141,13 +141,14 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
         Public Overrides Function FnCallFrmUIEvent(Xml As String, CtlName As String, EventName As String, Optional blnAllowOverride As Object = Nothing) As String()
             FnLoad(Xml)
             ' The View page (no interest type on it) shows the stored rate and interest parameters as they are.
-            If Not FnRow(Mst).Table.Columns.Contains("CBOINTTYPE") Then Return FnReply(True)
+            If Not FnRow(Mst).Table.Columns.Contains("CBOINTTYPE") AndAlso Not FnRDEntry() Then Return FnReply(True)
+            Dim rd = FnRDEvent(CtlName) : If rd IsNot Nothing Then Return rd
             Select Case UCase(CtlName)
                 Case "TXTCUSID"
                     Dim cus = FnCustomer(FnVal(Mst, "CusID"))
                     If cus Is Nothing Then Return FnFail("Customer does not exist")
                     Dim row = FnRow(Mst)
-                    row("DCusID") = cus("CusName")
+                    If row.Table.Columns.Contains("DCusID") Then row("DCusID") = cus("CusName")
                     row("ApplntLName") = Trim(cus("Title") & " " & cus("CusName"))
                     FnRow("CUS_tCusMst")("DOB_CUS_tCusMst") = cus("DOB")
                     FnRow("CUS_tCusMst")("PanNo") = cus("PANNo")

@@ -4,43 +4,13 @@ Imports System.Text.RegularExpressions
 ''' <summary>Fixed-deposit account opening (UL_FDInstCreation_Add / _View, OM_DepAcctCreation), through the pages.</summary>
 Public Class FDInstCreationTests
     Private Const Prd As Integer = 901
-    Private Const Nominee As String = "<ROWS><ROW><Nomin_BrID>001</Nomin_BrID><NominID>C002</NominID><Title_DEP_tApplntNomneeDetl>Mrs</Title_DEP_tApplntNomneeDetl>" &
-        "<Initial_DEP_tApplntNomneeDetl /><ApplnLName>Asha Menon</ApplnLName><IsMinor>N</IsMinor><DOB_DEP_tApplntNomneeDetl>03/11/1975</DOB_DEP_tApplntNomneeDetl>" &
-        "<NominReln>Wife</NominReln><GuardBr_ID /><GuardID_DEP_tNominGuardnLnk /><RelnID /></ROW></ROWS>"
-    ''' <summary>The product, its charge and its rates (6.5 up to 12 months and 100000, 7 up to 12 months, 7.5 from 12 to 60 months).</summary>
     Shared Sub New()
-        WELNONO.Db.Exec("INSERT INTO SAM_tProductMst (PrdID, PrdName, PrdType, RecStatus) VALUES (@p0, 'FD test product', 'FD', 'A') ON CONFLICT DO NOTHING", Prd)
+        SeedDepositProduct(Prd, "FD test product", "FD")
         WELNONO.Db.Exec("INSERT INTO SAM_tPrdChrgHdr (PrdID, CyID, ChrgID, RecStatus) VALUES (@p0, 'INR', 'STAMP', 'A') ON CONFLICT DO NOTHING", CStr(Prd))
-        WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRHdr (PrdID, CyID, IRType, EffDate, DurSlabType, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', 'M', 'A') ON CONFLICT DO NOTHING", CDbl(Prd))
-        For Each line In {New Object() {1, 6.5, 0, 12, 100000.0}, New Object() {2, 7.0, 0, 12, Nothing}, New Object() {3, 7.5, 12, 60, Nothing}}
-            WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRDetl (PrdID, CyID, IRType, EffDate, SlNo, ROI, DurFrom, DurTo, AmtTo, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', @p1, @p2, @p3, @p4, CAST(@p5 AS double precision), 'A') ON CONFLICT DO NOTHING",
-                            CDbl(Prd), line(0), line(1), line(2), line(3), line(4))
-        Next
     End Sub
 
-    Private Shared Function D(ParamArray kv() As String) As Dictionary(Of String, String)
-        Dim r As New Dictionary(Of String, String)
-        For i = 0 To kv.Length - 1 Step 2
-            r(kv(i)) = kv(i + 1)
-        Next
-        Return r
-    End Function
-
-    ''' <summary>A control's event as the browser posts it (__doPostBack).</summary>
-    Private Shared Function Ev(Site As Site, Target As String, ParamArray kv() As String) As String
-        Dim f = D(kv)
-        f("__EVENTTARGET") = Target
-        Return Site.Post(f)
-    End Function
-
-    ''' <summary>The value of an input, disabled or not.</summary>
-    Private Shared Function Value(Site As Site, Id As String) As String
-        Dim tag = Regex.Match(Site.Html, "<input\b[^>]*\bid=""" & Id & """[^>]*>").Value
-        Return System.Net.WebUtility.HtmlDecode(Regex.Match(tag, "\bvalue=""([^""]*)""").Groups(1).Value)
-    End Function
-
     Private Shared Function Keys(Acct As String, ParamArray kv() As String) As Dictionary(Of String, String)
-        Return D({"TXTBrID", "001", "LBLPrdID", CStr(Prd), "TXTAcctID", Acct}.Concat(kv).ToArray())
+        Return Pairs({"TXTBrID", "001", "LBLPrdID", CStr(Prd), "TXTAcctID", Acct}.Concat(kv).ToArray())
     End Function
 
     Private Shared Function Stored(Sql As String, Acct As String, Optional Status As String = "U") As Object
@@ -50,19 +20,19 @@ Public Class FDInstCreationTests
     ''' <summary>N on the screen from the menu: the new account's id.</summary>
     Private Shared Function NewAccount(Site As Site) As String
         Site.OpenScreen("Fixed deposit account opening")
-        Site.Toolbar("N", D("TXTBrID", "001", "LBLPrdID", CStr(Prd), "CBOINTTYPE", "Q", "CBOACTION", "R"))
-        Return Value(Site, "TXTAcctID")
+        Site.Toolbar("N", Pairs("TXTBrID", "001", "LBLPrdID", CStr(Prd), "CBOINTTYPE", "Q", "CBOACTION", "R"))
+        Return Site.Value("TXTAcctID")
     End Function
 
     ''' <summary>Amount and period, then the maturity: BTNMaturityAmt.</summary>
     Private Shared Sub Maturity(Site As Site, Amount As String, Months As String)
-        Ev(Site, "BTNMaturityAmt", "TTNDepAmt", Amount, "TTNPerdMnth", Months, "TTNPerdDays", "0")
+        Site.PostEvent("BTNMaturityAmt", "TTNDepAmt", Amount, "TTNPerdMnth", Months, "TTNPerdDays", "0")
     End Sub
 
     ''' <summary>An account for C001 confirmed (unauthorised) through the screen.</summary>
     Private Shared Function Confirmed(Site As Site, Optional Amount As String = "50000") As String
         Dim acct = NewAccount(Site)
-        Ev(Site, "TXTCusID", "TXTCusID", "C001")
+        Site.PostEvent("TXTCusID", "TXTCusID", "C001")
         Maturity(Site, Amount, "12")
         Site.Toolbar("C")
         Return acct
@@ -79,17 +49,17 @@ Public Class FDInstCreationTests
         Dim site As New Site
         Dim acct = NewAccount(site)
         Assert.Equal("FD test product", site.Fields()("DLBLPrdID"))
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
         Assert.Equal("Mr Ravi Kumar", site.Fields()("LBLApplntLName"))
         Assert.Equal("ABCPK1234D", site.Fields()("LBLPanNo"))
-        Ev(site, "TXTNominID", "TXTNominID", "C002")
+        site.PostEvent("TXTNominID", "TXTNominID", "C002")
         Assert.Equal("Asha Menon", site.Fields()("TXTApplnLName"))
         Dim charge = Regex.Match(site.Html, "name=""(CKLChargeID\$\d+)"" value=""STAMP""").Groups(1).Value
-        site.Post(D("GRDNominDtls", Nominee))
+        site.Post(Pairs("GRDNominDtls", Nominee))
         Maturity(site, "50000", "12")
         Assert.Equal("6.5", site.Fields()("HDNROI"))
         Assert.Equal("53330.08", site.Fields()("LBLMatAmt"))
-        site.Toolbar("C", D(charge, "STAMP"))
+        site.Toolbar("C", Pairs(charge, "STAMP"))
         Assert.Equal("Record saved and waiting for authorisation", site.Message())
         Assert.Equal("C001", Stored("SELECT CusID FROM DEP_tDepAcctMst", acct))
         Assert.Equal("C002", Stored("SELECT NominID FROM DEP_tApplntNomneeDetl", acct))
@@ -137,19 +107,19 @@ Public Class FDInstCreationTests
         Dim acct = Approved(site)
         site.Toolbar("V", Keys(acct))
         Assert.Contains("/UL_FDInstCreation_View.aspx", site.Address)
-        Assert.Equal("C001", Value(site, "VLBCusID"))
+        Assert.Equal("C001", site.Value("VLBCusID"))
         ' Back to the screen from the menu: Add shows the viewed record from the View page's dataset.
         site.Get(System.Net.WebUtility.HtmlDecode(Regex.Match(site.Get("/UI_MainMenu.aspx"), "<a href=""([^""]*)"">Fixed deposit account opening</a>").Groups(1).Value))
         Assert.Contains("/UL_FDInstCreation_Add.aspx", site.Address)
-        Assert.Equal("C001", Value(site, "TXTCusID"))
+        Assert.Equal("C001", site.Value("TXTCusID"))
     End Sub
 
     <Fact>
     Public Sub DraftIsSavedAndFetchedBack()
         Dim site As New Site
         Dim acct = NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C002")
-        site.Toolbar("F", D("TTNDepAmt", "1000"))
+        site.PostEvent("TXTCusID", "TXTCusID", "C002")
+        site.Toolbar("F", Pairs("TTNDepAmt", "1000"))
         Assert.Equal("Record saved as draft", site.Message())
         site.OpenScreen("Fixed deposit account opening")
         site.Toolbar("G", Keys(acct))
@@ -163,7 +133,7 @@ Public Class FDInstCreationTests
         Dim acct = Confirmed(site, "70000")
         site.OpenScreen("Fixed deposit account opening")
         site.Toolbar("U", Keys(acct))
-        Assert.Equal("70000", Value(site, "TTNDepAmt"))
+        Assert.Equal("70000", site.Value("TTNDepAmt"))
         Assert.Equal("U", Regex.Match(site.Html, "id=""sbRecStatus"">(\w*)<").Groups(1).Value)
     End Sub
 
@@ -172,7 +142,7 @@ Public Class FDInstCreationTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.Toolbar("H", Keys(acct))
-        Assert.Equal("Ravi Kumar", Value(site, "DTXTCusID"))
+        Assert.Equal("Ravi Kumar", site.Value("DTXTCusID"))
         Assert.Equal("A", Regex.Match(site.Html, "id=""sbRecStatus"">(\w*)<").Groups(1).Value)
     End Sub
 
@@ -180,11 +150,11 @@ Public Class FDInstCreationTests
     Public Sub CancelClearsTheScreenAndClearAfterAdd()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
         site.Toolbar("L")
-        Assert.Equal("", Value(site, "TXTCusID"))
+        Assert.Equal("", site.Value("TXTCusID"))
         site.Toolbar("Z")
-        Assert.Equal("", Value(site, "TXTAcctID"))
+        Assert.Equal("", site.Value("TXTAcctID"))
     End Sub
 
     <Fact>
@@ -201,12 +171,12 @@ Public Class FDInstCreationTests
     Public Sub AddressFromTheDialogIsStored()
         Dim site As New Site
         Dim acct = NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
-        Ev(site, "ADDApplnAddr")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("ADDApplnAddr")
         Assert.Contains("showModalDialog('/Includes/UL_Address.aspx'", site.Html)
         Dim addr = "<ADDRESS><ROW><Addr1>Flat 9, Lake View</Addr1><Addr2 /><City>Pune</City><PinCode>411001</PinCode></ROW></ADDRESS>"
         Assert.Contains("id=""Addr1""", New Site().Get("/Includes/UL_Address.aspx"))
-        Ev(site, "CHKAcctLvlAddr", "CHKAcctLvlAddr", "on", "HDNApplicantAdd", addr)
+        site.PostEvent("CHKAcctLvlAddr", "CHKAcctLvlAddr", "on", "HDNApplicantAdd", addr)
         Maturity(site, "50000", "12")
         site.Toolbar("C")
         Assert.Contains("Flat 9, Lake View", CStr(Stored("SELECT ApplnAddr FROM DEP_tDepAcctMst", acct)))
@@ -217,8 +187,8 @@ Public Class FDInstCreationTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.OpenScreen("Fixed deposit account opening")
-        Ev(site, "btnGetIt", "txtGetIt", "FD,001," & Prd & "," & acct)
-        Assert.Equal("Ravi Kumar", Value(site, "DTXTCusID"))
+        site.PostEvent("btnGetIt", "txtGetIt", "FD,001," & Prd & "," & acct)
+        Assert.Equal("Ravi Kumar", site.Value("DTXTCusID"))
     End Sub
 
     <Fact>
@@ -226,10 +196,10 @@ Public Class FDInstCreationTests
         Dim site As New Site
         site.OpenScreen("Fixed deposit account opening")
         site.Get(site.Address & "&CHILD=YES")
-        Ev(site, "BtnParent")
+        site.PostEvent("BtnParent")
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
         site.OpenScreen("Fixed deposit account opening")
-        Ev(site, "BtnClose")
+        site.PostEvent("BtnClose")
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
     End Sub
 
@@ -237,7 +207,7 @@ Public Class FDInstCreationTests
     Public Sub UnknownCustomerShowsItsMessage()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C999")
+        site.PostEvent("TXTCusID", "TXTCusID", "C999")
         Assert.Equal("Customer does not exist", site.Message())
     End Sub
 
@@ -245,11 +215,11 @@ Public Class FDInstCreationTests
     Public Sub ConfirmAfterChangingTheEffectiveDateAsksToRecompute()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
         Maturity(site, "50000", "12")
-        site.Toolbar("C", D("TTDDepEffDt", "28/02/2001"))
+        site.Toolbar("C", Pairs("TTDDepEffDt", "28/02/2001"))
         Assert.Contains("alert('Deposit Effective Date is Modified.!')", site.Html)
-        site.Toolbar("C", D("TTNPerdMnth", ""))
+        site.Toolbar("C", Pairs("TTNPerdMnth", ""))
         Assert.Contains("alert('Deposit Effective Date is Modified.!')", site.Html)
     End Sub
 
@@ -257,9 +227,9 @@ Public Class FDInstCreationTests
     Public Sub MinorCustomerTakesAGuardian()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C003")
+        site.PostEvent("TXTCusID", "TXTCusID", "C003")
         Assert.Contains("FnTaskGroupsProp('TXTGuardID_DEP_tAcctGuardLnk','y'", site.Html)
-        Ev(site, "TXTGuardID_DEP_tAcctGuardLnk", "TXTGuardID_DEP_tAcctGuardLnk", "C002")
+        site.PostEvent("TXTGuardID_DEP_tAcctGuardLnk", "TXTGuardID_DEP_tAcctGuardLnk", "C002")
         Assert.Equal("Asha Menon", site.Fields()("LBLMemLName"))
     End Sub
 
@@ -268,7 +238,7 @@ Public Class FDInstCreationTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.Toolbar("M", Keys(acct))
-        Ev(site, "IMGAppSign")
+        site.PostEvent("IMGAppSign")
         Assert.Contains("/Includes/UL_Image_add.aspx", site.Html)
         Assert.Contains("account " & acct & ", customer C001", site.Get("/Includes/UL_Image_add.aspx"))
     End Sub
@@ -279,13 +249,13 @@ Public Class FDInstCreationTests
         Dim site As New Site
         NewAccount(site)
         Dim rate = Function(amount As String, months As String)
-                       Ev(site, "BTNMaturityAmt", "TTNDepAmt", amount, "TTNPerdMnth", months, "TTNPerdDays", "0")
+                       site.PostEvent("BTNMaturityAmt", "TTNDepAmt", amount, "TTNPerdMnth", months, "TTNPerdDays", "0")
                        Return site.Fields()("HDNROI") & " " & site.Fields()("LBLMatAmt")
                    End Function
         Assert.Equal("6.5 53330.08", rate("50000", "12"))     ' 50000 (1 + 0.065/4)^4
         Assert.Equal("7 214371.81", rate("200000", "12"))     ' a larger amount: the next slab line
         Assert.Equal("7.5 58011.08", rate("50000", "24"))     ' a longer period
-        Ev(site, "BTNMaturityAmt", "TTNDepAmt", "50000", "TTNPerdMnth", "12", "CBOIntDev", "I", "TTNIntDevPerc", "0.5")
+        site.PostEvent("BTNMaturityAmt", "TTNDepAmt", "50000", "TTNPerdMnth", "12", "CBOIntDev", "I", "TTNIntDevPerc", "0.5")
         Assert.Equal("7", site.Fields()("HDNROI"))
     End Sub
 End Class

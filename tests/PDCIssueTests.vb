@@ -3,13 +3,6 @@ Imports System.Web
 
 ''' <summary>Post-dated cheque issue (menu "Post-dated cheque issue"), through the pages as the browser posts them.</summary>
 Public Class PDCIssueTests
-    Private Shared Function F(ParamArray kv() As String) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i = 0 To kv.Length - 1 Step 2
-            d(kv(i)) = kv(i + 1)
-        Next
-        Return d
-    End Function
 
     ''' <summary>The value a field shows, disabled or not.</summary>
     Private Shared Function Shown(site As Site, Name As String) As String
@@ -25,22 +18,22 @@ Public Class PDCIssueTests
         Return CInt(TestDb.Scalar("SELECT COUNT(*) FROM SAM_tPDC WHERE BrID = '001' AND AcctID = @p0 AND RecStatus = @p1", Acct, Status))
     End Function
 
-    Private Shared ReadOnly Keys As Dictionary(Of String, String) = F("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", "L001")
+    Private Shared ReadOnly Keys As Dictionary(Of String, String) = Pairs("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", "L001")
 
     ''' <summary>The screen opened, the account looked up and the series of cheques 100001-100012 issued (N), not yet confirmed.</summary>
     Private Shared Function NewSeries(Optional Acct As String = "L001") As Site
         TestDb.Scalar("DELETE FROM SAM_tPDC WHERE AcctID = @p0", Acct)
         Dim site As New Site
         site.OpenScreen("Post-dated cheque issue")
-        site.Post(F("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", Acct, "__EVENTTARGET", "TXTAcctID"))
-        site.Toolbar("N", F("TTNFromChequeNo", "100001", "TTNToChequeNo", "100012", "TTNAmount", "5000", "TXTBankName", "State Bank",
+        site.Post(Pairs("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", Acct, "__EVENTTARGET", "TXTAcctID"))
+        site.Toolbar("N", Pairs("TTNFromChequeNo", "100001", "TTNToChequeNo", "100012", "TTNAmount", "5000", "TXTBankName", "State Bank",
                             "TXTDraweeBranch", "Pune", "CBOChequeType", "Local", "CBOChequeStatus", "RCV", "TTDChequeDt", "05/01/2027"))
         Return site
     End Function
 
     Private Shared Function Issued() As Site
         Dim site = NewSeries()
-        site.Toolbar("C", F("TTDPDCReceiptDt", "15/12/2026"))
+        site.Toolbar("C", Pairs("TTDPDCReceiptDt", "15/12/2026"))
         Return site
     End Function
 
@@ -55,14 +48,14 @@ Public Class PDCIssueTests
     Public Sub IssueStoresOneUnauthorisedRowPerCheque()
         Dim site As New Site
         site.OpenScreen("Post-dated cheque issue")
-        site.Post(F("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", "L001", "__EVENTTARGET", "TXTAcctID"))
+        site.Post(Pairs("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", "L001", "__EVENTTARGET", "TXTAcctID"))
         Assert.Equal("Ravi Kumar", Shown(site, "TXTMemLName"))
         Assert.Equal("5000", Shown(site, "TTNEMIAmt"))
         site = NewSeries()
         Assert.Equal(12, Cheques(site))
         Assert.Equal("60000", Shown(site, "TTNTotalChequeAmount"))
         Assert.Equal("05/12/2027", Shown(site, "TTDToChequeDt"))
-        site.Toolbar("C", F("TTDPDCReceiptDt", "15/12/2026"))
+        site.Toolbar("C", Pairs("TTDPDCReceiptDt", "15/12/2026"))
         Assert.Contains("12 cheques saved and waiting for authorisation", site.Message())
         Assert.Equal(12, Rows("L001", "U"))
         Assert.Equal("05/04/2027", TestDb.Scalar("SELECT ChequeDt FROM SAM_tPDC WHERE AcctID = 'L001' AND ChequeNo = '100004'"))
@@ -94,7 +87,7 @@ Public Class PDCIssueTests
         site.Toolbar("M", Keys)
         Assert.Equal(12, Cheques(site))
         Assert.Equal("15/12/2026", Shown(site, "TTDPDCReceiptDt"))
-        site.Toolbar("C", F("TTDPDCReceiptDt", "20/12/2026"))
+        site.Toolbar("C", Pairs("TTDPDCReceiptDt", "20/12/2026"))
         Assert.Equal("Y", Regex.Match(site.Html, "<td id=""sbRecModifiedStatus"">(\w*)<").Groups(1).Value)
         Assert.Equal(12, Rows("L001", "A"))
         Assert.Equal(12L, TestDb.Scalar("SELECT COUNT(*) FROM SAM_tPDC WHERE AcctID = 'L001' AND RecStatus = 'U' AND PDCReceiptDt = '20/12/2026'"))
@@ -135,7 +128,7 @@ Public Class PDCIssueTests
         site.Toolbar("Z")
         site.Toolbar("G", Keys)
         Assert.Equal(12, Cheques(site))
-        site.Toolbar("C", F("TTDPDCReceiptDt", "16/12/2026"))
+        site.Toolbar("C", Pairs("TTDPDCReceiptDt", "16/12/2026"))
         Assert.Equal(12, Rows("L001", "U"))
     End Sub
 
@@ -146,7 +139,7 @@ Public Class PDCIssueTests
         Assert.Equal(0, Cheques(site))
         Assert.Equal("", Shown(site, "TXTAcctID"))
         Assert.DoesNotMatch("name=""TXTAcctID""[^>]*disabled", site.Html)
-        site.Post(F("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", "L001", "__EVENTTARGET", "TXTAcctID"))
+        site.Post(Pairs("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", "L001", "__EVENTTARGET", "TXTAcctID"))
         site.Toolbar("L")
         Assert.Equal("", Shown(site, "TXTMemLName"))
     End Sub
@@ -163,7 +156,7 @@ Public Class PDCIssueTests
     <Fact>
     Public Sub GetItOpensTheSeriesForModification()
         Dim site = Authorised()
-        site.Post(F("txtGetIt", "pdc,001,HL01,L001", "btnGetIt", ""))
+        site.Post(Pairs("txtGetIt", "pdc,001,HL01,L001", "btnGetIt", ""))
         Assert.Contains("UL_PDC_IssueScreen_Add.aspx", site.Address)
         Assert.Equal("L001", Shown(site, "TXTAcctID"))
         Assert.Equal(12, Cheques(site))
@@ -173,10 +166,10 @@ Public Class PDCIssueTests
     Public Sub UpAndCloseLeadBackToTheMenu()
         Dim site As New Site
         site.OpenScreen("Post-dated cheque issue")
-        site.Post(F("BtnClose", ""))
+        site.Post(Pairs("BtnClose", ""))
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
         site.Get(site.Address & "&CHILD=YES")
-        site.Post(F("BtnParent", ""))
+        site.Post(Pairs("BtnParent", ""))
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
     End Sub
 
@@ -189,7 +182,7 @@ Public Class PDCIssueTests
         TestDb.Scalar("DELETE FROM SAM_tPDC WHERE AcctID = 'L001'")
         Dim site As New Site
         site.OpenScreen("Post-dated cheque issue")
-        site.Toolbar("N", F("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", Acct, "TTNFromChequeNo", "100001", "TTNToChequeNo", ToNo,
+        site.Toolbar("N", Pairs("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", Acct, "TTNFromChequeNo", "100001", "TTNToChequeNo", ToNo,
                             "TTNAmount", Amount, "TXTBankName", "State Bank", "TXTMICRNO", MICR))
         Assert.Contains(Expected, site.Message())
         Assert.Equal(0, Cheques(site))
@@ -200,7 +193,7 @@ Public Class PDCIssueTests
         TestDb.Scalar("DELETE FROM SAM_tPDC WHERE AcctID = 'L003'")
         Dim site As New Site
         site.OpenScreen("Post-dated cheque issue")
-        site.Toolbar("N", F("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", "L003", "TTNFromChequeNo", "7", "TTNToChequeNo", "10", "TTNAmount", "2500",
+        site.Toolbar("N", Pairs("TXTBrID", "001", "TXTPrdID", "HL01", "TXTAcctID", "L003", "TTNFromChequeNo", "7", "TTNToChequeNo", "10", "TTNAmount", "2500",
                             "CHKMulti_Bank", "on", "GRDBankDetails", "<ROWS><ROW><BankName>Bank A</BankName><DraweeBranch>X</DraweeBranch></ROW>" &
                             "<ROW><BankName>Bank B</BankName><DraweeBranch>Y</DraweeBranch></ROW></ROWS>"))
         site.Toolbar("C")
@@ -212,7 +205,7 @@ Public Class PDCIssueTests
         Dim site = NewSeries()
         Dim grid = Shown(site, "GRDDetails")
         Dim row = Regex.Match(grid, "<ROW>.*?</ROW>", RegexOptions.Singleline).Value
-        site.Toolbar("C", F("GRDDetails", grid.Replace("</ROWS>", row & "</ROWS>")))
+        site.Toolbar("C", Pairs("GRDDetails", grid.Replace("</ROWS>", row & "</ROWS>")))
         Assert.Contains("Cheque number 100001 is repeated", site.Message())
         Assert.Equal(0, Rows("L001", "U"))
     End Sub

@@ -5,14 +5,6 @@ Imports WELNONO
 Public Class ProductEntTests
     Private ReadOnly site As New Site
 
-    Private Shared Function Fields(ParamArray pairs() As String) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i = 0 To pairs.Length - 1 Step 2
-            d(pairs(i)) = pairs(i + 1)
-        Next
-        Return d
-    End Function
-
     Private Shared Function Status(PrdID As Integer) As String
         Return String.Join(",", Db.Table("SELECT RecStatus FROM SAM_tProductMst WHERE PrdID = @p0 ORDER BY RecStatus", CDbl(PrdID)).Rows.Cast(Of DataRow).Select(Function(r) r(0)))
     End Function
@@ -20,13 +12,13 @@ Public Class ProductEntTests
     ''' <summary>Opens the screen from the menu and adds a product (N, then C), which is stored unauthorised.</summary>
     Private Sub Create(PrdID As Integer, Optional Name As String = "Fixed one year")
         site.OpenScreen("Product entry")
-        site.Toolbar("N", Fields("TTNPrdID", PrdID))
-        site.Toolbar("C", Fields("TXTPrdName", Name, "CBOPrdType", "FD", "CHKIsMinBaln", "on", "TTNMinBalnAmt", "1,000"))
+        site.Toolbar("N", Pairs("TTNPrdID", PrdID))
+        site.Toolbar("C", Pairs("TXTPrdName", Name, "CBOPrdType", "FD", "CHKIsMinBaln", "on", "TTNMinBalnAmt", "1,000"))
     End Sub
 
     Private Sub Approve(PrdID As Integer)
         site.Toolbar("Z")
-        site.Toolbar("U", Fields("TTNPrdID", PrdID))
+        site.Toolbar("U", Pairs("TTNPrdID", PrdID))
         site.Toolbar("A")
     End Sub
 
@@ -44,10 +36,10 @@ Public Class ProductEntTests
         Approve(9102)
         Assert.Equal("A", Status(9102))
         site.Toolbar("Z")
-        site.Toolbar("N", Fields("TTNPrdID", 9103))
-        site.Toolbar("C", Fields("TXTPrdName", "Another"))
+        site.Toolbar("N", Pairs("TTNPrdID", 9103))
+        site.Toolbar("C", Pairs("TXTPrdName", "Another"))
         site.Toolbar("Z")
-        site.Toolbar("U", Fields("TTNPrdID", 9103))
+        site.Toolbar("U", Pairs("TTNPrdID", 9103))
         site.Toolbar("R")
         Assert.Equal("R", Status(9103))
     End Sub
@@ -57,9 +49,9 @@ Public Class ProductEntTests
         Create(9104)
         Approve(9104)
         site.Toolbar("Z")
-        site.Toolbar("M", Fields("TTNPrdID", 9104))
+        site.Toolbar("M", Pairs("TTNPrdID", 9104))
         Assert.Contains("value=""Fixed one year""", site.Html)
-        site.Toolbar("C", Fields("TXTPrdName", "Fixed two years"))
+        site.Toolbar("C", Pairs("TXTPrdName", "Fixed two years"))
         Assert.Equal("A,U", Status(9104))
         Assert.Equal("Fixed two years", Db.Scalar("SELECT PrdName FROM SAM_tProductMst WHERE PrdID = 9104 AND RecStatus = 'U'"))
     End Sub
@@ -68,7 +60,7 @@ Public Class ProductEntTests
     Public Sub DeleteRemovesTheProduct()
         Create(9105)
         site.Toolbar("Z")
-        site.Toolbar("D", Fields("TTNPrdID", 9105))
+        site.Toolbar("D", Pairs("TTNPrdID", 9105))
         Assert.Contains("Record deleted", site.Message())
         Assert.Equal("", Status(9105))
     End Sub
@@ -78,7 +70,7 @@ Public Class ProductEntTests
         Create(9106, "Viewed product")
         Approve(9106)
         site.Toolbar("Z")
-        site.Toolbar("V", Fields("TTNPrdID", 9106))
+        site.Toolbar("V", Pairs("TTNPrdID", 9106))
         Assert.Contains("/UL_ProductEnt_View.aspx", site.Address)
         Assert.Matches("<input[^>]*value=""Viewed product""[^>]*name=""VLBPrdName""[^>]*disabled", site.Html)
         Assert.Contains("<span id=""LCBOPrdType"">Type</span>", site.Html)
@@ -87,11 +79,11 @@ Public Class ProductEntTests
     <Fact>
     Public Sub DraftIsSavedAndGotBack()
         site.OpenScreen("Product entry")
-        site.Toolbar("N", Fields("TTNPrdID", 9107))
-        site.Toolbar("F", Fields("TXTPrdName", "Half done"))
+        site.Toolbar("N", Pairs("TTNPrdID", 9107))
+        site.Toolbar("F", Pairs("TXTPrdName", "Half done"))
         Assert.Equal("F", Status(9107))
         site.Toolbar("Z")
-        site.Toolbar("G", Fields("TTNPrdID", 9107))
+        site.Toolbar("G", Pairs("TTNPrdID", 9107))
         Assert.Contains("value=""Half done""", site.Html)
     End Sub
 
@@ -100,13 +92,13 @@ Public Class ProductEntTests
         Create(9108, "First name")
         Approve(9108)
         site.Toolbar("Z")
-        site.Toolbar("M", Fields("TTNPrdID", 9108))
-        site.Toolbar("C", Fields("TXTPrdName", "Second name"))
+        site.Toolbar("M", Pairs("TTNPrdID", 9108))
+        site.Toolbar("C", Pairs("TXTPrdName", "Second name"))
         site.Toolbar("Z")
-        site.Toolbar("U", Fields("TTNPrdID", 9108))
+        site.Toolbar("U", Pairs("TTNPrdID", 9108))
         Assert.Contains("value=""Second name""", site.Html)
         site.Toolbar("Z")
-        site.Toolbar("H", Fields("TTNPrdID", 9108))
+        site.Toolbar("H", Pairs("TTNPrdID", 9108))
         Assert.Contains("value=""First name""", site.Html)
     End Sub
 
@@ -114,7 +106,7 @@ Public Class ProductEntTests
     Public Sub CancelClearAndPrintEachWriteTheirAuditRow()
         site.OpenScreen("Product entry")
         Dim before = CInt(Db.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE MnuId = '101' AND Action IN ('Cancel', 'Clear', 'Print')"))
-        site.Toolbar("N", Fields("TTNPrdID", 9109))
+        site.Toolbar("N", Pairs("TTNPrdID", 9109))
         site.Toolbar("Z")
         Assert.Matches("<input[^>]*name=""TTNPrdID""(?![^>]*disabled)", site.Html)
         site.Toolbar("L")
@@ -125,10 +117,10 @@ Public Class ProductEntTests
     <Fact>
     Public Sub CheckBoxesEnableAndDisableTheFieldsTheyGovern()
         site.OpenScreen("Product entry")
-        site.Toolbar("N", Fields("TTNPrdID", 9110))
-        site.Post(Fields("CHKIsReqMonthBaln", "on", "__EVENTTARGET", "CHKIsReqMonthBaln"))
+        site.Toolbar("N", Pairs("TTNPrdID", 9110))
+        site.Post(Pairs("CHKIsReqMonthBaln", "on", "__EVENTTARGET", "CHKIsReqMonthBaln"))
         Assert.Matches("(?i)FnTaskGroupsProp\('TTNMonthBalnDays','y'", site.Html)
-        site.Post(Fields("CHKIsReqMonthBaln", Nothing, "__EVENTTARGET", "CHKIsReqMonthBaln"))
+        site.Post(Pairs("CHKIsReqMonthBaln", Nothing, "__EVENTTARGET", "CHKIsReqMonthBaln"))
         Assert.Matches("(?i)FnTaskGroupsProp\('CBOBalnType','n'", site.Html)
     End Sub
 
@@ -136,16 +128,16 @@ Public Class ProductEntTests
     Public Sub GetItOpensTheProductByCode()
         Create(9111, "Found by code")
         Approve(9111)
-        site.Post(Fields("txtGetIt", "pe,9111", "btnGetIt", ""))
+        site.Post(Pairs("txtGetIt", "pe,9111", "btnGetIt", ""))
         Assert.Contains("value=""Found by code""", site.Html)
     End Sub
 
     <Fact>
     Public Sub UpAndCloseReturnToTheMenu()
         site.OpenScreen("Product entry")
-        site.Post(Fields("BtnParent", ""))
+        site.Post(Pairs("BtnParent", ""))
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
-        site.Post(Fields("BtnClose", ""))
+        site.Post(Pairs("BtnClose", ""))
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
     End Sub
 
@@ -153,10 +145,10 @@ Public Class ProductEntTests
     Public Sub MistakesShowTheirMessage()
         Create(9112)
         site.Toolbar("Z")
-        site.Toolbar("N", Fields("TTNPrdID", 9112))
+        site.Toolbar("N", Pairs("TTNPrdID", 9112))
         Assert.Contains("Record already exists", site.Message())
         site.Toolbar("Z")
-        site.Toolbar("M", Fields("TTNPrdID", 9199))
+        site.Toolbar("M", Pairs("TTNPrdID", 9199))
         Assert.Contains("Record does not exist", site.Message())
     End Sub
 End Class

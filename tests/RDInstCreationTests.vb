@@ -4,42 +4,12 @@ Imports System.Text.RegularExpressions
 Public Class RDInstCreationTests
     Private Const Prd As Integer = 902
     Private Const Screen As String = "Recurring deposit account opening"
-    Private Const Nominee As String = "<ROWS><ROW><Nomin_BrID>001</Nomin_BrID><NominID>C002</NominID><Title_DEP_tApplntNomneeDetl>Mrs</Title_DEP_tApplntNomneeDetl>" &
-        "<Initial_DEP_tApplntNomneeDetl /><ApplnLName>Asha Menon</ApplnLName><IsMinor>N</IsMinor><DOB_DEP_tApplntNomneeDetl>03/11/1975</DOB_DEP_tApplntNomneeDetl>" &
-        "<NominReln>Wife</NominReln><GuardBr_ID /><GuardID_DEP_tNominGuardnLnk /><RelnID /></ROW></ROWS>"
-    ''' <summary>The product and its rates (6.5 up to 12 months and 100000, 7 up to 12 months, 7.5 from 12 to 60 months).</summary>
     Shared Sub New()
-        WELNONO.Db.Exec("INSERT INTO SAM_tProductMst (PrdID, PrdName, PrdType, RecStatus) VALUES (@p0, 'RD test product', 'RD', 'A') ON CONFLICT DO NOTHING", Prd)
-        WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRHdr (PrdID, CyID, IRType, EffDate, DurSlabType, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', 'M', 'A') ON CONFLICT DO NOTHING", CDbl(Prd))
-        For Each line In {New Object() {1, 6.5, 0, 12, 100000.0}, New Object() {2, 7.0, 0, 12, Nothing}, New Object() {3, 7.5, 12, 60, Nothing}}
-            WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRDetl (PrdID, CyID, IRType, EffDate, SlNo, ROI, DurFrom, DurTo, AmtTo, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', @p1, @p2, @p3, @p4, CAST(@p5 AS double precision), 'A') ON CONFLICT DO NOTHING",
-                            CDbl(Prd), line(0), line(1), line(2), line(3), line(4))
-        Next
+        SeedDepositProduct(Prd, "RD test product", "RD")
     End Sub
 
-    Private Shared Function D(ParamArray kv() As String) As Dictionary(Of String, String)
-        Dim r As New Dictionary(Of String, String)
-        For i = 0 To kv.Length - 1 Step 2
-            r(kv(i)) = kv(i + 1)
-        Next
-        Return r
-    End Function
-
-    ''' <summary>A control's event as the browser posts it (__doPostBack).</summary>
-    Private Shared Function Ev(Site As Site, Target As String, ParamArray kv() As String) As String
-        Dim f = D(kv)
-        f("__EVENTTARGET") = Target
-        Return Site.Post(f)
-    End Function
-
-    ''' <summary>The value of an input, disabled or not.</summary>
-    Private Shared Function Value(Site As Site, Id As String) As String
-        Dim tag = Regex.Match(Site.Html, "<input\b[^>]*\bid=""" & Id & """[^>]*>").Value
-        Return System.Net.WebUtility.HtmlDecode(Regex.Match(tag, "\bvalue=""([^""]*)""").Groups(1).Value)
-    End Function
-
     Private Shared Function Keys(Acct As String, ParamArray kv() As String) As Dictionary(Of String, String)
-        Return D({"TXTBrID", "001", "LBLPrdID", CStr(Prd), "TXTAcctID", Acct}.Concat(kv).ToArray())
+        Return Pairs({"TXTBrID", "001", "LBLPrdID", CStr(Prd), "TXTAcctID", Acct}.Concat(kv).ToArray())
     End Function
 
     Private Shared Function Stored(Sql As String, Acct As String, Optional Status As String = "U") As Object
@@ -53,20 +23,20 @@ Public Class RDInstCreationTests
     ''' <summary>N on the screen from the menu: the new account's id.</summary>
     Private Shared Function NewAccount(Site As Site) As String
         Site.OpenScreen(Screen)
-        Site.Toolbar("N", D("TXTBrID", "001", "LBLPrdID", CStr(Prd)))
-        Return Value(Site, "TXTAcctID")
+        Site.Toolbar("N", Pairs("TXTBrID", "001", "LBLPrdID", CStr(Prd)))
+        Return Site.Value("TXTAcctID")
     End Function
 
     ''' <summary>Instalment and months, then BTNMaturityAmt: "rate deposit maturity-date maturity-amount".</summary>
     Private Shared Function Maturity(Site As Site, Instalment As String, Months As String) As String
-        Ev(Site, "BTNMaturityAmt", "TTNInstallAmt", Instalment, "TTNPerdMnth", Months)
-        Return String.Join(" ", Value(Site, "HDNROI"), Value(Site, "LBLDepAmt"), Value(Site, "LBLMatDt"), Value(Site, "LBLMatAmt"))
+        Site.PostEvent("BTNMaturityAmt", "TTNInstallAmt", Instalment, "TTNPerdMnth", Months)
+        Return String.Join(" ", Site.Value("HDNROI"), Site.Value("LBLDepAmt"), Site.Value("LBLMatDt"), Site.Value("LBLMatAmt"))
     End Function
 
     ''' <summary>An account for C001 confirmed (unauthorised) through the screen.</summary>
     Private Shared Function Confirmed(Site As Site, Optional Instalment As String = "1000") As String
         Dim acct = NewAccount(Site)
-        Ev(Site, "TXTCusID", "TXTCusID", "C001")
+        Site.PostEvent("TXTCusID", "TXTCusID", "C001")
         Maturity(Site, Instalment, "12")
         Site.Toolbar("C")
         Return acct
@@ -83,14 +53,14 @@ Public Class RDInstCreationTests
         Dim site As New Site
         Dim acct = NewAccount(site)
         Assert.Equal("RD test product", site.Fields()("DLBLPrdID"))
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
         Assert.Equal("Mr Ravi Kumar", site.Fields()("LBLApplntLName"))
-        Ev(site, "TXTNominID", "TXTNominID", "C002")
+        site.PostEvent("TXTNominID", "TXTNominID", "C002")
         Assert.Equal("Asha Menon", site.Fields()("TXTApplnLName"))
-        site.Post(D("GRDNominDtls", Nominee))
-        Ev(site, "BTNRateofInt", "TTNInstallAmt", "1000", "TTNPerdMnth", "12")
-        Assert.Equal("6.5", Value(site, "HDNROI"))
-        Dim effDt = Date.ParseExact(Value(site, "TTDDepEffDt_TEXT"), "dd/MM/yyyy", Nothing)
+        site.Post(Pairs("GRDNominDtls", Nominee))
+        site.PostEvent("BTNRateofInt", "TTNInstallAmt", "1000", "TTNPerdMnth", "12")
+        Assert.Equal("6.5", site.Value("HDNROI"))
+        Dim effDt = Date.ParseExact(site.Value("TTDDepEffDt_TEXT"), "dd/MM/yyyy", Nothing)
         Assert.Equal("6.5 12000 " & effDt.AddMonths(12).ToString("dd/MM/yyyy") & " 12428.65", Maturity(site, "1000", "12"))
         site.Toolbar("C")
         Assert.Equal("Record saved and waiting for authorisation", site.Message())
@@ -141,20 +111,20 @@ Public Class RDInstCreationTests
         Dim acct = Approved(site)
         site.Toolbar("V", Keys(acct))
         Assert.Contains("/UL_RDInstCreation_View.aspx", site.Address)
-        Assert.Equal("1000", Value(site, "VLBInstallAmt"))
+        Assert.Equal("1000", site.Value("VLBInstallAmt"))
         site.Toolbar("P")
         site.Get(System.Net.WebUtility.HtmlDecode(Regex.Match(site.Get("/UI_MainMenu.aspx"), "<a href=""([^""]*)"">" & Screen & "</a>").Groups(1).Value))
         Assert.Contains("/UL_RDInstCreation_Add.aspx", site.Address)
-        Assert.Equal("C001", Value(site, "TXTCusID"))
-        Assert.Equal("1000", Value(site, "TTNInstallAmt"))
+        Assert.Equal("C001", site.Value("TXTCusID"))
+        Assert.Equal("1000", site.Value("TTNInstallAmt"))
     End Sub
 
     <Fact>
     Public Sub DraftIsSavedAndFetchedBack()
         Dim site As New Site
         Dim acct = NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C002")
-        site.Toolbar("F", D("TTNInstallAmt", "500"))
+        site.PostEvent("TXTCusID", "TXTCusID", "C002")
+        site.Toolbar("F", Pairs("TTNInstallAmt", "500"))
         Assert.Equal("Record saved as draft", site.Message())
         site.OpenScreen(Screen)
         site.Toolbar("G", Keys(acct))
@@ -168,7 +138,7 @@ Public Class RDInstCreationTests
         Dim acct = Confirmed(site, "3000")
         site.OpenScreen(Screen)
         site.Toolbar("U", Keys(acct))
-        Assert.Equal("3000", Value(site, "TTNInstallAmt"))
+        Assert.Equal("3000", site.Value("TTNInstallAmt"))
         Assert.Equal("U", StatusBar(site))
     End Sub
 
@@ -177,7 +147,7 @@ Public Class RDInstCreationTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.Toolbar("H", Keys(acct))
-        Assert.Equal("12000", Value(site, "LBLDepAmt"))
+        Assert.Equal("12000", site.Value("LBLDepAmt"))
         Assert.Equal("A", StatusBar(site))
     End Sub
 
@@ -185,11 +155,11 @@ Public Class RDInstCreationTests
     Public Sub CancelClearsTheScreenAndClearAfterAdd()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
         site.Toolbar("L")
-        Assert.Equal("", Value(site, "TXTCusID"))
+        Assert.Equal("", site.Value("TXTCusID"))
         site.Toolbar("Z")
-        Assert.Equal("", Value(site, "TXTAcctID"))
+        Assert.Equal("", site.Value("TXTAcctID"))
     End Sub
 
     <Fact>
@@ -206,11 +176,11 @@ Public Class RDInstCreationTests
     Public Sub AddressFromTheDialogIsStored()
         Dim site As New Site
         Dim acct = NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
-        Ev(site, "ADDApplnAddr")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("ADDApplnAddr")
         Assert.Contains("showModalDialog('/Includes/UL_Address.aspx'", site.Html)
         Dim addr = "<ADDRESS><ROW><Addr1>Flat 9, Lake View</Addr1><Addr2 /><City>Pune</City><PinCode>411001</PinCode></ROW></ADDRESS>"
-        Ev(site, "CHKAcctLvlAddr", "CHKAcctLvlAddr", "on", "HDNApplicantAdd", addr)
+        site.PostEvent("CHKAcctLvlAddr", "CHKAcctLvlAddr", "on", "HDNApplicantAdd", addr)
         Maturity(site, "1000", "12")
         site.Toolbar("C")
         Assert.Contains("Flat 9, Lake View", CStr(Stored("SELECT ApplnAddr FROM DEP_tDepAcctMst", acct)))
@@ -221,8 +191,8 @@ Public Class RDInstCreationTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.OpenScreen(Screen)
-        Ev(site, "btnGetIt", "txtGetIt", "RD,001," & Prd & "," & acct)
-        Assert.Equal("12000", Value(site, "LBLDepAmt"))
+        site.PostEvent("btnGetIt", "txtGetIt", "RD,001," & Prd & "," & acct)
+        Assert.Equal("12000", site.Value("LBLDepAmt"))
     End Sub
 
     <Fact>
@@ -230,10 +200,10 @@ Public Class RDInstCreationTests
         Dim site As New Site
         site.OpenScreen(Screen)
         site.Get(site.Address & "&CHILD=YES")
-        Ev(site, "BtnParent")
+        site.PostEvent("BtnParent")
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
         site.OpenScreen(Screen)
-        Ev(site, "BtnClose")
+        site.PostEvent("BtnClose")
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
     End Sub
 
@@ -242,9 +212,9 @@ Public Class RDInstCreationTests
     Public Sub ConfirmAfterChangingTheInstalmentAsksForTheMaturity()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
         Maturity(site, "1000", "12")
-        site.Toolbar("C", D("TTNInstallAmt", "1500"))
+        site.Toolbar("C", Pairs("TTNInstallAmt", "1500"))
         Assert.Equal("Calculate the maturity amount", site.Message())
     End Sub
 

@@ -8,39 +8,12 @@ Public Class RenewalDetailsTests
     Private Shared ReadOnly Today As Date = Date.ParseExact(CStr(TestDb.Scalar("SELECT BusnsDt FROM SAM_tBranch WHERE BrId = '001'")), "dd/MM/yyyy", CultureInfo.InvariantCulture)
     Private Shared ReadOnly OldMatDt As String = Today.AddMonths(12).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
 
-    ''' <summary>The product and its rates: 6.5 up to 12 months and 100000, 7 up to 12 months, 7.5 from 12 to 60 months.</summary>
     Shared Sub New()
-        WELNONO.Db.Exec("INSERT INTO SAM_tProductMst (PrdID, PrdName, PrdType, RecStatus) VALUES (@p0, 'Renewal test product', 'FD', 'A') ON CONFLICT DO NOTHING", Prd)
-        WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRHdr (PrdID, CyID, IRType, EffDate, DurSlabType, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', 'M', 'A') ON CONFLICT DO NOTHING", CDbl(Prd))
-        For Each line In {New Object() {1, 6.5, 0, 12, 100000.0}, New Object() {2, 7.0, 0, 12, Nothing}, New Object() {3, 7.5, 12, 60, Nothing}}
-            WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRDetl (PrdID, CyID, IRType, EffDate, SlNo, ROI, DurFrom, DurTo, AmtTo, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', @p1, @p2, @p3, @p4, CAST(@p5 AS double precision), @p6) ON CONFLICT DO NOTHING",
-                            CDbl(Prd), line(0), line(1), line(2), line(3), line(4), "A")
-        Next
+        SeedDepositProduct(Prd, "Renewal test product", "FD")
     End Sub
 
-    Private Shared Function D(ParamArray kv() As String) As Dictionary(Of String, String)
-        Dim r As New Dictionary(Of String, String)
-        For i = 0 To kv.Length - 1 Step 2
-            r(kv(i)) = kv(i + 1)
-        Next
-        Return r
-    End Function
-
-    ''' <summary>A control's event as the browser posts it (__doPostBack).</summary>
-    Private Shared Function Ev(Site As Site, Target As String, ParamArray kv() As String) As String
-        Dim f = D(kv)
-        f("__EVENTTARGET") = Target
-        Return Site.Post(f)
-    End Function
-
-    ''' <summary>The value of an input, disabled or not.</summary>
-    Private Shared Function Value(Site As Site, Id As String) As String
-        Dim tag = Regex.Match(Site.Html, "<input\b[^>]*\bid=""" & Id & "(_TEXT)?""[^>]*>").Value
-        Return System.Net.WebUtility.HtmlDecode(Regex.Match(tag, "\bvalue=""([^""]*)""").Groups(1).Value)
-    End Function
-
     Private Shared Function Keys(Acct As String, ParamArray kv() As String) As Dictionary(Of String, String)
-        Return D({"TXTBrID", "001", "TXTPrdID", CStr(Prd), "TXTOldAcctID", Acct}.Concat(kv).ToArray())
+        Return Pairs({"TXTBrID", "001", "TXTPrdID", CStr(Prd), "TXTOldAcctID", Acct}.Concat(kv).ToArray())
     End Function
 
     Private Shared Function Stored(Column As String, Acct As String, Optional Status As String = "U") As Object
@@ -67,7 +40,7 @@ Public Class RenewalDetailsTests
     Private Shared Function Confirmed(Site As Site, Optional Months As String = "12") As String
         Dim acct = Account()
         NewRenewal(Site, acct)
-        Ev(Site, "BTNMaturityAmt", "TTNPerdMnth", Months)
+        Site.PostEvent("BTNMaturityAmt", "TTNPerdMnth", Months)
         Site.Toolbar("C")
         Return acct
     End Function
@@ -83,11 +56,11 @@ Public Class RenewalDetailsTests
         Dim site As New Site
         Dim acct = Account()
         NewRenewal(site, acct)
-        Assert.Equal("Mr Ravi Kumar", Value(site, "LBLApplntLName"))
-        Assert.Equal("53330.08", Value(site, "TTNDepAmt"))
-        Assert.Equal("50000", Value(site, "LBLOldDepAmt"))
-        Assert.Equal(OldMatDt, Value(site, "TTDDepEffDt"))
-        Ev(site, "BTNMaturityAmt", "TTNPerdMnth", "12", "CBOonMaturity", "I")
+        Assert.Equal("Mr Ravi Kumar", site.Value("LBLApplntLName"))
+        Assert.Equal("53330.08", site.Value("TTNDepAmt"))
+        Assert.Equal("50000", site.Value("LBLOldDepAmt"))
+        Assert.Equal(OldMatDt, site.Value("TTDDepEffDt"))
+        site.PostEvent("BTNMaturityAmt", "TTNPerdMnth", "12", "CBOonMaturity", "I")
         Assert.Equal("6.5", site.Fields()("HDNROI"))
         Assert.Equal("56881.95", site.Fields()("LBLMatAmt"))        ' 53330.08 (1 + 0.065/4)^4
         Assert.Equal(Today.AddMonths(24).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture), site.Fields()("LBLMatDt"))
@@ -116,8 +89,8 @@ Public Class RenewalDetailsTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.Toolbar("M", Keys(acct))
-        Assert.Equal("12", Value(site, "TTNPerdMnth"))
-        Ev(site, "BTNMaturityAmt", "TTNPerdMnth", "24")
+        Assert.Equal("12", site.Value("TTNPerdMnth"))
+        site.PostEvent("BTNMaturityAmt", "TTNPerdMnth", "24")
         site.Toolbar("C")
         Assert.Equal(24.0, Stored("PerdMnth", acct))
         Assert.Equal(12.0, Stored("PerdMnth", acct, "A"))
@@ -138,8 +111,8 @@ Public Class RenewalDetailsTests
         Dim acct = Approved(site)
         site.Toolbar("V", Keys(acct))
         Assert.Contains("/UL_RenewalDetails_View.aspx", site.Address)
-        Assert.Equal("56881.95", Value(site, "VLBMatAmt"))
-        Assert.Equal(acct, Value(site, "TXTOldAcctID"))
+        Assert.Equal("56881.95", site.Value("VLBMatAmt"))
+        Assert.Equal(acct, site.Value("TXTOldAcctID"))
     End Sub
 
     <Fact>
@@ -147,7 +120,7 @@ Public Class RenewalDetailsTests
         Dim site As New Site
         Dim acct = Account()
         NewRenewal(site, acct)
-        site.Toolbar("F", D("TTNaddDepAmt", "1000"))
+        site.Toolbar("F", Pairs("TTNaddDepAmt", "1000"))
         Assert.Equal("Record saved as draft", site.Message())
         site.OpenScreen("Deposit renewal")
         site.Toolbar("G", Keys(acct))
@@ -160,7 +133,7 @@ Public Class RenewalDetailsTests
         Dim acct = Confirmed(site, "24")
         site.OpenScreen("Deposit renewal")
         site.Toolbar("U", Keys(acct))
-        Assert.Equal("24", Value(site, "TTNPerdMnth"))
+        Assert.Equal("24", site.Value("TTNPerdMnth"))
         Assert.Equal("U", Regex.Match(site.Html, "id=""sbRecStatus"">(\w*)<").Groups(1).Value)
     End Sub
 
@@ -169,7 +142,7 @@ Public Class RenewalDetailsTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.Toolbar("H", Keys(acct))
-        Assert.Equal("56881.95", Value(site, "LBLMatAmt"))
+        Assert.Equal("56881.95", site.Value("LBLMatAmt"))
         Assert.Equal("A", Regex.Match(site.Html, "id=""sbRecStatus"">(\w*)<").Groups(1).Value)
     End Sub
 
@@ -178,9 +151,9 @@ Public Class RenewalDetailsTests
         Dim site As New Site
         NewRenewal(site, Account())
         site.Toolbar("L")
-        Assert.Equal("", Value(site, "LBLApplntLName"))
+        Assert.Equal("", site.Value("LBLApplntLName"))
         site.Toolbar("Z")
-        Assert.Equal("", Value(site, "TXTOldAcctID"))
+        Assert.Equal("", site.Value("TXTOldAcctID"))
     End Sub
 
     <Fact>
@@ -198,8 +171,8 @@ Public Class RenewalDetailsTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.OpenScreen("Deposit renewal")
-        Ev(site, "btnGetIt", "txtGetIt", "REN,001," & Prd & "," & acct)
-        Assert.Equal("56881.95", Value(site, "LBLMatAmt"))
+        site.PostEvent("btnGetIt", "txtGetIt", "REN,001," & Prd & "," & acct)
+        Assert.Equal("56881.95", site.Value("LBLMatAmt"))
     End Sub
 
     <Fact>
@@ -207,10 +180,10 @@ Public Class RenewalDetailsTests
         Dim site As New Site
         site.OpenScreen("Deposit renewal")
         site.Get(site.Address & "&CHILD=YES")
-        Ev(site, "BtnParent")
+        site.PostEvent("BtnParent")
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
         site.OpenScreen("Deposit renewal")
-        Ev(site, "BtnClose")
+        site.PostEvent("BtnClose")
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
     End Sub
 
@@ -220,11 +193,11 @@ Public Class RenewalDetailsTests
         Dim site As New Site
         Dim acct = Account()
         NewRenewal(site, acct)
-        Ev(site, "BTNMaturityAmt", "TTDDepEffDt", Today.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture))
+        site.PostEvent("BTNMaturityAmt", "TTDDepEffDt", Today.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture))
         site.Toolbar("C")
         Assert.StartsWith("The renewal takes effect before the deposit matures", site.Message())
         Assert.Null(Stored("MatAmt", acct))
-        site.Post(D("HdnErrMsgvalue", "Y", "btnHdnErrMsg", ""))
+        site.Post(Pairs("HdnErrMsgvalue", "Y", "btnHdnErrMsg", ""))
         Assert.Equal("Record saved and waiting for authorisation", site.Message())
         Assert.Equal("56881.95", Stored("MatAmt", acct))
     End Sub
@@ -241,10 +214,10 @@ Public Class RenewalDetailsTests
     Public Sub AdditionalDepositIsRenewedWithTheAmount()
         Dim site As New Site
         NewRenewal(site, Account())
-        Ev(site, "BTNROint", "TTNaddDepAmt", "50000")
+        site.PostEvent("BTNROint", "TTNaddDepAmt", "50000")
         Assert.Equal("7", site.Fields()("HDNROI"))                      ' 103330.08: the slab line above 100000
         Assert.Equal("", site.Fields()("LBLMatAmt"))
-        Ev(site, "BTNintparam")
+        site.PostEvent("BTNintparam")
         Assert.Equal("110755.28", site.Fields()("LBLMatAmt"))           ' 103330.08 (1 + 0.07/4)^4
         Assert.Contains("<IntAmt>7425.20</IntAmt>", site.Fields()("HDNintparameters"))
     End Sub

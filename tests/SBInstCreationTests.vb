@@ -4,9 +4,6 @@ Imports System.Text.RegularExpressions
 Public Class SBInstCreationTests
     Private Const Prd As Integer = 907
     Private Const Screen As String = "Savings account opening"
-    Private Const Nominee As String = "<ROWS><ROW><Nomin_BrID>001</Nomin_BrID><NominID>C002</NominID><Title_DEP_tApplntNomneeDetl>Mrs</Title_DEP_tApplntNomneeDetl>" &
-        "<Initial_DEP_tApplntNomneeDetl /><ApplnLName>Asha Menon</ApplnLName><IsMinor>N</IsMinor><DOB_DEP_tApplntNomneeDetl>03/11/1975</DOB_DEP_tApplntNomneeDetl>" &
-        "<NominReln>Wife</NominReln><GuardBr_ID /><GuardID_DEP_tNominGuardnLnk /><RelnID /></ROW></ROWS>"
     ''' <summary>The product, its charge and its savings rates: 3.5 (then 4) from 2020, and 9 from a date still to come.</summary>
     Shared Sub New()
         WELNONO.Db.Exec("INSERT INTO SAM_tProductMst (PrdID, PrdName, PrdType, RecStatus) VALUES (@p0, 'SB test product', 'SB', 'A') ON CONFLICT DO NOTHING", Prd)
@@ -18,33 +15,12 @@ Public Class SBInstCreationTests
         Next
     End Sub
 
-    Private Shared Function D(ParamArray kv() As String) As Dictionary(Of String, String)
-        Dim r As New Dictionary(Of String, String)
-        For i = 0 To kv.Length - 1 Step 2
-            r(kv(i)) = kv(i + 1)
-        Next
-        Return r
-    End Function
-
-    ''' <summary>A control's event as the browser posts it (__doPostBack).</summary>
-    Private Shared Function Ev(Site As Site, Target As String, ParamArray kv() As String) As String
-        Dim f = D(kv)
-        f("__EVENTTARGET") = Target
-        Return Site.Post(f)
-    End Function
-
-    ''' <summary>The value of an input, disabled or not.</summary>
-    Private Shared Function Value(Site As Site, Id As String) As String
-        Dim tag = Regex.Match(Site.Html, "<input\b[^>]*\bid=""" & Id & """[^>]*>").Value
-        Return System.Net.WebUtility.HtmlDecode(Regex.Match(tag, "\bvalue=""([^""]*)""").Groups(1).Value)
-    End Function
-
     Private Shared Function Status(Site As Site) As String
         Return Regex.Match(Site.Html, "id=""sbRecStatus"">(\w*)<").Groups(1).Value
     End Function
 
     Private Shared Function Keys(Acct As String, ParamArray kv() As String) As Dictionary(Of String, String)
-        Return D({"TXTBrID", "001", "LBLPrdID", CStr(Prd), "TXTAcctID", Acct}.Concat(kv).ToArray())
+        Return Pairs({"TXTBrID", "001", "LBLPrdID", CStr(Prd), "TXTAcctID", Acct}.Concat(kv).ToArray())
     End Function
 
     Private Shared Function Stored(Sql As String, Acct As String, Optional Status As String = "U") As Object
@@ -54,15 +30,15 @@ Public Class SBInstCreationTests
     ''' <summary>N on the screen from the menu: the new account's id.</summary>
     Private Shared Function NewAccount(Site As Site) As String
         Site.OpenScreen(Screen)
-        Site.Toolbar("N", D("TXTBrID", "001", "LBLPrdID", CStr(Prd)))
-        Return Value(Site, "TXTAcctID")
+        Site.Toolbar("N", Pairs("TXTBrID", "001", "LBLPrdID", CStr(Prd)))
+        Return Site.Value("TXTAcctID")
     End Function
 
     ''' <summary>An account for C001 confirmed (unauthorised) through the screen.</summary>
     Private Shared Function Confirmed(Site As Site) As String
         Dim acct = NewAccount(Site)
-        Ev(Site, "TXTCusID", "TXTCusID", "C001")
-        Site.Toolbar("C", D("CBOSettlemntPur", "SAL", "CBOAcctStatmnt", "M", "CBODeliveryMode", "E"))
+        Site.PostEvent("TXTCusID", "TXTCusID", "C001")
+        Site.Toolbar("C", Pairs("CBOSettlemntPur", "SAL", "CBOAcctStatmnt", "M", "CBODeliveryMode", "E"))
         Return acct
     End Function
 
@@ -77,15 +53,15 @@ Public Class SBInstCreationTests
         Dim site As New Site
         Dim acct = NewAccount(site)
         Assert.Equal("Main Branch", site.Fields()("DTXTBrID"))
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
         Assert.Equal("Mr Ravi Kumar", site.Fields()("LBLApplntLName"))
-        Ev(site, "TXTNominID", "TXTNominID", "C002")
+        site.PostEvent("TXTNominID", "TXTNominID", "C002")
         Assert.Equal("Asha Menon", site.Fields()("TXTApplnLName"))
         Dim charge = Regex.Match(site.Html, "name=""(CKLChargeID\$\d+)"" value=""CHQBOOK""").Groups(1).Value
-        site.Post(D("GRDNominDtls", Nominee))
-        Ev(site, "BTNRateofInt")
+        site.Post(Pairs("GRDNominDtls", Nominee))
+        site.PostEvent("BTNRateofInt")
         Assert.Equal("3.5", site.Fields()("HDNROI"))
-        site.Toolbar("C", D(charge, "CHQBOOK", "CBOSettlemntPur", "SAL", "CBOAcctStatmnt", "Q", "CBODeliveryMode", "E", "CHKMinBalnWaiver", "on"))
+        site.Toolbar("C", Pairs(charge, "CHQBOOK", "CBOSettlemntPur", "SAL", "CBOAcctStatmnt", "Q", "CBODeliveryMode", "E", "CHKMinBalnWaiver", "on"))
         Assert.Equal("Record saved and waiting for authorisation", site.Message())
         Assert.Equal("C001", Stored("SELECT CusID FROM DEP_tDepAcctMst", acct))
         Assert.Equal("SAL Q E Y 3.5", Stored("SELECT concat_ws(' ', SettlemntPur, AcctStatmnt, DeliveryMode, MinBalnWaiver, ROI) FROM DEP_tDepAcctMst", acct))
@@ -112,7 +88,7 @@ Public Class SBInstCreationTests
         Dim acct = Approved(site)
         site.Toolbar("M", Keys(acct))
         Assert.Equal("C001", site.Fields()("TXTCusID"))
-        site.Toolbar("C", D("CBOAcctStatmnt", "H"))
+        site.Toolbar("C", Pairs("CBOAcctStatmnt", "H"))
         Assert.Equal("H", Stored("SELECT AcctStatmnt FROM DEP_tDepAcctMst", acct))
         Assert.Equal("M", Stored("SELECT AcctStatmnt FROM DEP_tDepAcctMst", acct, "A"))
     End Sub
@@ -132,28 +108,28 @@ Public Class SBInstCreationTests
         Dim acct = Approved(site)
         site.Toolbar("V", Keys(acct))
         Assert.Contains("/UL_SBInstCreation_View.aspx", site.Address)
-        Assert.Equal("C001", Value(site, "VLBCusID"))
+        Assert.Equal("C001", site.Value("VLBCusID"))
         site.Toolbar("V", Keys("99999"))
         Assert.Equal("Record does not exist", site.Message())
         ' Back to the screen from the menu, it shows the viewed record; cancel on the View page goes back to it cleared.
         site.Get(System.Net.WebUtility.HtmlDecode(Regex.Match(site.Get("/UI_MainMenu.aspx"), "<a href=""([^""]*)"">" & Screen & "</a>").Groups(1).Value))
-        Assert.Equal("C001", Value(site, "TXTCusID"))
+        Assert.Equal("C001", site.Value("TXTCusID"))
         site.Toolbar("V", Keys(acct))
         site.Toolbar("Z")
         Assert.Contains("/UL_SBInstCreation_Add.aspx", site.Address)
-        Assert.Equal("", Value(site, "TXTCusID"))
+        Assert.Equal("", site.Value("TXTCusID"))
         ' Opened on its own, the View page starts from its own cleared dataset.
         site.Get(site.Address.Replace("_Add.aspx", "_View.aspx"))
         Assert.Contains("/UL_SBInstCreation_View.aspx", site.Address)
-        Assert.Equal("", Value(site, "VLBCusID"))
+        Assert.Equal("", site.Value("VLBCusID"))
     End Sub
 
     <Fact>
     Public Sub DraftIsSavedAndFetchedBack()
         Dim site As New Site
         Dim acct = NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C002")
-        site.Toolbar("F", D("CBODeliveryMode", "B"))
+        site.PostEvent("TXTCusID", "TXTCusID", "C002")
+        site.Toolbar("F", Pairs("CBODeliveryMode", "B"))
         Assert.Equal("Record saved as draft", site.Message())
         site.OpenScreen(Screen)
         site.Toolbar("G", Keys(acct))
@@ -167,7 +143,7 @@ Public Class SBInstCreationTests
         Dim acct = Confirmed(site)
         site.OpenScreen(Screen)
         site.Toolbar("U", Keys(acct))
-        Assert.Equal("C001", Value(site, "TXTCusID"))
+        Assert.Equal("C001", site.Value("TXTCusID"))
         Assert.Equal("U", Status(site))
     End Sub
 
@@ -176,7 +152,7 @@ Public Class SBInstCreationTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.Toolbar("H", Keys(acct))
-        Assert.Equal("Mr Ravi Kumar", Value(site, "LBLApplntLName"))
+        Assert.Equal("Mr Ravi Kumar", site.Value("LBLApplntLName"))
         Assert.Equal("A", Status(site))
     End Sub
 
@@ -184,9 +160,9 @@ Public Class SBInstCreationTests
     Public Sub ClearAfterAddAndPrintIsAudited()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
         site.Toolbar("L")
-        Assert.Equal("", Value(site, "TXTCusID"))
+        Assert.Equal("", site.Value("TXTCusID"))
         Dim before = CLng(TestDb.Scalar("SELECT count(*) FROM SAM_tAuditTrail WHERE MnuId = '107' AND Action = 'Print'"))
         site.Toolbar("P")
         Assert.DoesNotContain("TTErrPage", site.Address)
@@ -197,11 +173,11 @@ Public Class SBInstCreationTests
     Public Sub AddressFromTheDialogIsStored()
         Dim site As New Site
         Dim acct = NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C001")
-        Ev(site, "ADDApplnAddr")
+        site.PostEvent("TXTCusID", "TXTCusID", "C001")
+        site.PostEvent("ADDApplnAddr")
         Assert.Contains("showModalDialog('/Includes/UL_Address.aspx'", site.Html)
         Dim addr = "<ADDRESS><ROW><Addr1>Flat 9, Lake View</Addr1><Addr2 /><City>Pune</City><PinCode>411001</PinCode></ROW></ADDRESS>"
-        Ev(site, "CHKAcctLvlAddr", "CHKAcctLvlAddr", "on", "HDNApplicantAdd", addr)
+        site.PostEvent("CHKAcctLvlAddr", "CHKAcctLvlAddr", "on", "HDNApplicantAdd", addr)
         site.Toolbar("C")
         Assert.Contains("Flat 9, Lake View", CStr(Stored("SELECT ApplnAddr FROM DEP_tDepAcctMst", acct)))
     End Sub
@@ -211,8 +187,8 @@ Public Class SBInstCreationTests
         Dim site As New Site
         Dim acct = Approved(site)
         site.OpenScreen(Screen)
-        Ev(site, "btnGetIt", "txtGetIt", "SB,001," & Prd & "," & acct)
-        Assert.Equal("Mr Ravi Kumar", Value(site, "LBLApplntLName"))
+        site.PostEvent("btnGetIt", "txtGetIt", "SB,001," & Prd & "," & acct)
+        Assert.Equal("Mr Ravi Kumar", site.Value("LBLApplntLName"))
     End Sub
 
     <Fact>
@@ -220,10 +196,10 @@ Public Class SBInstCreationTests
         Dim site As New Site
         site.OpenScreen(Screen)
         site.Get(site.Address & "&CHILD=YES")
-        Ev(site, "BtnParent")
+        site.PostEvent("BtnParent")
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
         site.OpenScreen(Screen)
-        Ev(site, "BtnClose")
+        site.PostEvent("BtnClose")
         Assert.Contains("FnLinkUp('/UI_MainMenu.aspx')", site.Html)
     End Sub
 
@@ -231,7 +207,7 @@ Public Class SBInstCreationTests
     Public Sub UnknownCustomerShowsItsMessage()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "TXTCusID", "TXTCusID", "C999")
+        site.PostEvent("TXTCusID", "TXTCusID", "C999")
         Assert.Equal("Customer does not exist", site.Message())
     End Sub
 
@@ -240,9 +216,9 @@ Public Class SBInstCreationTests
     Public Sub RateFollowsTheOpeningDateAndDeviation()
         Dim site As New Site
         NewAccount(site)
-        Ev(site, "BTNRateofInt", "CBOIntDev", "I", "TTNIntDevPerc", "0.5")
+        site.PostEvent("BTNRateofInt", "CBOIntDev", "I", "TTNIntDevPerc", "0.5")
         Assert.Equal("4", site.Fields()("HDNROI"))
-        Ev(site, "BTNRateofInt", "TTDDepDt", "31/12/2019")
+        site.PostEvent("BTNRateofInt", "TTDDepDt", "31/12/2019")
         Assert.Equal("Interest rate is not defined for this product and currency", site.Message())
     End Sub
 End Class

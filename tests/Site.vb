@@ -94,6 +94,19 @@ Public Class Site
         Return Post(f)
     End Function
 
+    ''' <summary>A control's event as the browser posts it (__doPostBack), with some fields changed.</summary>
+    Public Function PostEvent(Target As String, ParamArray kv() As String) As String
+        Dim f = Pairs(kv)
+        f("__EVENTTARGET") = Target
+        Return Post(f)
+    End Function
+
+    ''' <summary>The value of an input (or of a date box's _TEXT input), disabled or not.</summary>
+    Public Function Value(Id As String) As String
+        Dim tag = Regex.Match(Html, "<input\b(?:[^>""']|""[^""]*"")*\bid=""" & Id & "(_TEXT)?""(?:[^>""']|""[^""]*"")*>").Value
+        Return HttpUtility.HtmlDecode(Regex.Match(tag, "\bvalue=""([^""]*)""").Groups(1).Value)
+    End Function
+
     ''' <summary>The text of the message box the page asks the browser to show, "" when none.</summary>
     Public Function Message() As String
         Dim m = Regex.Match(Html, "FnDispMsg\('(.*?)',", RegexOptions.Singleline)
@@ -102,8 +115,31 @@ Public Class Site
     End Function
 End Class
 
-''' <summary>Reads the database the site runs on.</summary>
+''' <summary>Reads the database the site runs on; builds form changes.</summary>
 Public Module TestDb
+    ''' <summary>A nominee grid row of the account screens: customer C002.</summary>
+    Public Const Nominee As String = "<ROWS><ROW><Nomin_BrID>001</Nomin_BrID><NominID>C002</NominID><Title_DEP_tApplntNomneeDetl>Mrs</Title_DEP_tApplntNomneeDetl>" &
+        "<Initial_DEP_tApplntNomneeDetl /><ApplnLName>Asha Menon</ApplnLName><IsMinor>N</IsMinor><DOB_DEP_tApplntNomneeDetl>03/11/1975</DOB_DEP_tApplntNomneeDetl>" &
+        "<NominReln>Wife</NominReln><GuardBr_ID /><GuardID_DEP_tNominGuardnLnk /><RelnID /></ROW></ROWS>"
+    ''' <summary>Form field changes from name, value pairs.</summary>
+    Public Function Pairs(ParamArray kv() As String) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)
+        For i = 0 To kv.Length - 1 Step 2
+            d(kv(i)) = kv(i + 1)
+        Next
+        Return d
+    End Function
+
+    ''' <summary>An authorised deposit product with rates from 01/01/2020: 6.5 up to 12 months and 100000, 7 up to 12 months, 7.5 from 12 to 60 months.</summary>
+    Public Sub SeedDepositProduct(Prd As Integer, Name As String, Type As String)
+        WELNONO.Db.Exec("INSERT INTO SAM_tProductMst (PrdID, PrdName, PrdType, RecStatus) VALUES (@p0, @p1, @p2, 'A') ON CONFLICT DO NOTHING", Prd, Name, Type)
+        WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRHdr (PrdID, CyID, IRType, EffDate, DurSlabType, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', 'M', 'A') ON CONFLICT DO NOTHING", CDbl(Prd))
+        For Each line In {New Object() {1, 6.5, 0, 12, 100000.0}, New Object() {2, 7.0, 0, 12, Nothing}, New Object() {3, 7.5, 12, 60, Nothing}}
+            WELNONO.Db.Exec("INSERT INTO SAM_tPrdIRDetl (PrdID, CyID, IRType, EffDate, SlNo, ROI, DurFrom, DurTo, AmtTo, RecStatus) VALUES (@p0, 'INR', 'FIX', '01/01/2020', @p1, @p2, @p3, @p4, CAST(@p5 AS double precision), 'A') ON CONFLICT DO NOTHING",
+                            CDbl(Prd), line(0), line(1), line(2), line(3), line(4))
+        Next
+    End Sub
+
     Public Function Scalar(Sql As String, ParamArray Values() As Object) As Object
         Return WELNONO.Db.Scalar(Sql, Values)
     End Function

@@ -7,6 +7,11 @@ Public Class UI_login
     Protected WithEvents btnLogin As Button
     Protected WithEvents lblMsg As Label
 
+    ''' <summary>Opening the sign-in page signs out: the session ends.</summary>
+    Private Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
+        If Not IsPostBack Then Session.Clear()
+    End Sub
+
     Private Sub btnLogin_Click(sender As Object, e As EventArgs) Handles btnLogin.Click
         Dim dt = Db.Table("SELECT u.UsrId, u.JobRole, u.LangId, b.BrId, b.BrName, b.BrCyId, b.DefLangId, b.BusnsDt, k.BnkName, k.CmpName, k.PrdDesc " &
                           "FROM SAM_tUser u JOIN SAM_tBranch b ON b.BrId = u.BrId CROSS JOIN SAM_tBank k WHERE UPPER(u.UsrId) = UPPER(@p0)", Trim(txtUsrId.Text))

@@ -54,12 +54,12 @@ Public Class FDInstCreationTests
         Assert.Equal("ABCPK1234D", site.Fields()("LBLPanNo"))
         site.PostEvent("TXTNominID", "TXTNominID", "C002")
         Assert.Equal("Asha Menon", site.Fields()("TXTApplnLName"))
-        Dim charge = Regex.Match(site.Html, "name=""(CKLChargeID\$\d+)"" value=""STAMP""").Groups(1).Value
+        Dim charge = Regex.Match(site.Html, "name=""(CKLChargeID\$\d+)"" /><label for=""CKLChargeID_\d+"">STAMP<").Groups(1).Value
         site.Post(Pairs("GRDNominDtls", Nominee))
         Maturity(site, "50000", "12")
         Assert.Equal("6.5", site.Fields()("HDNROI"))
         Assert.Equal("53330.08", site.Fields()("LBLMatAmt"))
-        site.Toolbar("C", Pairs(charge, "STAMP"))
+        site.Toolbar("C", Pairs(charge, "on"))
         Assert.Equal("Record saved and waiting for authorisation", site.Message())
         Assert.Equal("C001", Stored("SELECT CusID FROM DEP_tDepAcctMst", acct))
         Assert.Equal("C002", Stored("SELECT NominID FROM DEP_tApplntNomneeDetl", acct))

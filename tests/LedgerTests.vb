@@ -48,6 +48,7 @@ Public Class LedgerTests
     <Fact>
     Public Sub GetItGoesToTheScreenByCode()
         Assert.StartsWith("/UL_ProductEnt_Add.aspx?ACR=", CallWs("FnGetItForAJAX", "strGetItVal", "PE", "ScreenID", "DS401", "evUsrId", "ADMIN", "evJobRole", "ADM"))
+        Assert.StartsWith("/UL_ProductEnt_Add.aspx?ACR=", CallWs("FnGetItForAJAX", "strGetItVal", "pe", "ScreenID", "DS401", "evUsrId", "ADMIN", "evJobRole", "ADM"))
         Assert.Equal("", CallWs("FnGetItForAJAX", "strGetItVal", "NOSUCH", "ScreenID", "DS401", "evUsrId", "ADMIN", "evJobRole", "ADM"))
     End Sub
 
@@ -63,6 +64,7 @@ Public Class LedgerTests
         Account("L1")
         Dim fresh = CallWs("FnFetchFrmDB", "XMLString", Msg("DS401", "N", "L1"), "AllowOverride", "false", "StrSendToAudit", "Y")
         Assert.Contains("<CusID>C001</CusID>", fresh)
+        Assert.Contains("<DAcctID>Ravi Kumar</DAcctID>", fresh)
         Assert.Contains("<BOTotXML>TTBDepBusnsAct_TXTInstalment,TTBDepBusnsAct_TXTLate_Fee</BOTotXML>", fresh)
         Dim saved = CallWs("FnSetToDB", "XMLString", Msg("DS401", "C", "L1", 500), "AllowOverride", "false", "StrSendToAudit", "Y")
         Assert.EndsWith("<ErrStatus>-1</ErrStatus>", saved)

@@ -38,6 +38,8 @@ Public Class ProdChargesTests
         Dim site = Screen()
         site.Toolbar("N", Key("T1"))
         Assert.Equal("", site.Message())
+        Assert.Equal("Gold deposit", site.Value("DTXTPrdID"))
+        Assert.Contains("<select name=""CBOCyID"" disabled=""disabled""", site.Html)
         site.Toolbar("C", Grid(Line1, Line2))
         Assert.Contains("waiting for authorisation", site.Message())
         Assert.Equal("Gold deposit", Scalar("SELECT DPrdID FROM SAM_tPrdChrgHdr WHERE ChrgID = 'T1' AND RecStatus = 'U'"))

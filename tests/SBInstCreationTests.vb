@@ -57,11 +57,11 @@ Public Class SBInstCreationTests
         Assert.Equal("Mr Ravi Kumar", site.Fields()("LBLApplntLName"))
         site.PostEvent("TXTNominID", "TXTNominID", "C002")
         Assert.Equal("Asha Menon", site.Fields()("TXTApplnLName"))
-        Dim charge = Regex.Match(site.Html, "name=""(CKLChargeID\$\d+)"" value=""CHQBOOK""").Groups(1).Value
+        Dim charge = Regex.Match(site.Html, "name=""(CKLChargeID\$\d+)"" /><label for=""CKLChargeID_\d+"">CHQBOOK<").Groups(1).Value
         site.Post(Pairs("GRDNominDtls", Nominee))
         site.PostEvent("BTNRateofInt")
         Assert.Equal("3.5", site.Fields()("HDNROI"))
-        site.Toolbar("C", Pairs(charge, "CHQBOOK", "CBOSettlemntPur", "SAL", "CBOAcctStatmnt", "Q", "CBODeliveryMode", "E", "CHKMinBalnWaiver", "on"))
+        site.Toolbar("C", Pairs(charge, "on", "CBOSettlemntPur", "SAL", "CBOAcctStatmnt", "Q", "CBODeliveryMode", "E", "CHKMinBalnWaiver", "on"))
         Assert.Equal("Record saved and waiting for authorisation", site.Message())
         Assert.Equal("C001", Stored("SELECT CusID FROM DEP_tDepAcctMst", acct))
         Assert.Equal("SAL Q E Y 3.5", Stored("SELECT concat_ws(' ', SettlemntPur, AcctStatmnt, DeliveryMode, MinBalnWaiver, ROI) FROM DEP_tDepAcctMst", acct))

@@ -10,6 +10,15 @@ Public Class SignInTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub OpeningTheSignInPageSignsOut()
+        Dim site As New Site
+        site.SignIn()
+        site.Get("/UI_login.aspx")
+        site.Get("/UI_MainMenu.aspx")
+        Assert.Contains("/UI_login.aspx", site.Address)
+    End Sub
+
     <Theory>
     <InlineData("")>
     <InlineData("NOBODY")>

@@ -7,7 +7,7 @@ Public Class clsUIFunctions
     ''' <summary>"ACRONYM[,key,...]" typed in GetIt: the screen the job role may open, Nothing when none.</summary>
     Public Function FnGetItCommon(strWhereFld As String, PgScrId As String, evUsrId As String, evJobRole As String) As Collection
         Dim parts = Split(strWhereFld, FnGetDelimiter("GetIt"))
-        Dim dt = Db.Table("SELECT m.MId, m.ScrId, m.MenuPath, m.AccessRights, m.link, m.ScrAcronym FROM SAM_tMenu m JOIN SAM_tMenuRights r ON r.MId = m.MId AND r.JobRole = @p1 WHERE UPPER(m.ScrAcronym) = @p0", Trim(parts(0)), evJobRole)
+        Dim dt = Db.Table("SELECT m.MId, m.ScrId, m.MenuPath, m.AccessRights, m.link, m.ScrAcronym FROM SAM_tMenu m JOIN SAM_tMenuRights r ON r.MId = m.MId AND r.JobRole = @p1 WHERE UPPER(m.ScrAcronym) = UPPER(@p0)", Trim(parts(0)), evJobRole)
         If dt.Rows.Count = 0 Then Return Nothing
         Dim row = dt.Rows(0)
         Dim keys = String.Join(FnGetDelimiter("GetIt"), parts, 1, parts.Length - 1)

@@ -286,9 +286,18 @@ Namespace Global.OM_DEPOSITS
             FnLoad(Xml)
             Dim tag = FnEnt("evOprtnTag")
             If tag = "N" Then
+                Dim typed = dsFlds.Copy()
                 Dim msg = FnCheckNew()
                 If msg <> "" Then Return FnFail(msg)
+                Dim filled = dsFlds.Copy()
                 FnClearRecord()
+                ' What the check filled in (names of the keys and the like) stays.
+                For Each t In StoredTables.Where(Function(x) filled.Tables(x) IsNot Nothing AndAlso filled.Tables(x).Rows.Count > 0)
+                    For Each c As DataColumn In filled.Tables(t).Columns
+                        Dim v = filled.Tables(t).Rows(0)(c.Ordinal)
+                        If typed.Tables(t).Rows.Count = 0 OrElse Not v.Equals(typed.Tables(t).Rows(0)(c.Ordinal)) Then FnRow(t)(c.Ordinal) = v
+                    Next
+                Next
                 Return FnReply(True)
             End If
             Dim status = If(tag = "G", "F", If(tag = "U", "U", "A"))

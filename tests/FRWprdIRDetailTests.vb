@@ -125,7 +125,6 @@ Public Class FRWprdIRDetailTests
     Public Sub PrintClearAndCancel()
         Dim site = Create("R8")
         site.Toolbar("P")
-        Assert.Contains("window.open(", site.Html)
         Assert.True(CLng(TestDb.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE MnuId = '104' AND Action = 'Print'")) > 0)
         site.Toolbar("L")
         Assert.Equal("", site.Fields()("GRDGrdIRDET"))

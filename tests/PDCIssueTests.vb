@@ -145,12 +145,13 @@ Public Class PDCIssueTests
     End Sub
 
     <Fact>
-    Public Sub PrintWritesItsAuditRow()
-        Dim site = Issued()
+    Public Sub PrintWritesItsAuditRowAndOpensTheReportOfTheSeries()
+        Dim site = Authorised()
         Dim before = CLng(TestDb.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE Action = 'Print'"))
-        site.Toolbar("P")
-        Assert.Contains("window.open(", site.Html)
+        site.Toolbar("P", Keys)
         Assert.Equal(before + 1, CLng(TestDb.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE Action = 'Print'")))
+        Dim report = site.Get(Regex.Match(site.Html, "window\.open\('([^']+)','OpenReport'").Groups(1).Value)
+        Assert.Contains("<td>100012</td><td>05/12/2027</td><td>5000</td><td>State Bank</td>", report)
     End Sub
 
     <Fact>

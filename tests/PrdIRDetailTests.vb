@@ -115,7 +115,8 @@ Public Class PrdIRDetailTests
         site.OpenScreen("Product interest rates")
         site.Toolbar("N", Keys("07/01/2090"))
         site.Toolbar("P", Lines(TwoSlabs))
-        Assert.Contains("window.open(", site.Html)
+        Assert.Equal("Record does not exist", site.Message())
+        Assert.DoesNotContain("window.open(", site.Html)
         Assert.True(CLng(Db.Scalar("SELECT COUNT(*) FROM SAM_tAuditTrail WHERE MnuId = '103' AND Action = 'Print'")) > 0)
         site.Toolbar("L")
         Assert.Equal("", site.Fields()("GRDGrdIRDET"))
@@ -123,6 +124,19 @@ Public Class PrdIRDetailTests
         site.Toolbar("Z")
         Assert.Equal("", site.Fields()("TXTPrdID"))
         Assert.Equal("", site.Fields()("CBOCyID"))
+    End Sub
+
+    <Fact>
+    Public Sub PrintOpensTheReportOfEachStoredRateWithItsSlabLines()
+        For Each eff In {"09/01/2090", "10/01/2090"}
+            Create(eff)
+            Approve(eff)
+            site.Toolbar("P", Keys(eff))
+            Dim report = site.Get(Text.RegularExpressions.Regex.Match(site.Html, "window\.open\('([^']+)','OpenReport'").Groups(1).Value)
+            Assert.Contains("<td>" & eff & "</td>", report)
+            Assert.DoesNotContain(If(eff = "09/01/2090", "10/01/2090", "09/01/2090"), report)
+            Assert.Contains("<td>181-365</td><td>0-100000</td><td></td><td>7.25</td>", report)
+        Next
     End Sub
 
     <Fact>

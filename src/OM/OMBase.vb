@@ -339,9 +339,35 @@ Namespace Global.OM_DEPOSITS
                         Db.Exec("UPDATE " & t & " SET RecStatus = @p" & KeyColumns.Length & " WHERE " & FnKeyWhere() & " AND RecStatus = 'U'", keys)
                     Next
                     Return FnDone(tag, If(tag = "A", "Record authorised", "Record rejected"))
+                Case "P"
+                    Return FnPrint(Xml)
                 Case Else
                     Return FnExecute()
             End Select
+        End Function
+
+        ''' <summary>P: the authorised record, as V reads it (the stored tables and the grids' rows), handed to the report viewer;
+        ''' the page keeps what it shows and opens TBLCONTROLDEF.URL.</summary>
+        Private Function FnPrint(Xml As String) As String()
+            If Not FnFetch("A") Then Return FnFail("Record does not exist")
+            FnAfterFetch()
+            Dim report As New DataSet
+            For Each t In StoredTables
+                If dsFlds.Tables(t) IsNot Nothing Then report.Tables.Add(dsFlds.Tables(t).Copy())
+            Next
+            For Each c As DataColumn In dsFlds.Tables("TBLCONTROL").Columns
+                If Not c.ColumnName.EndsWith("_GrdXml") Then Continue For
+                Dim rows = FnGridRows(c.ColumnName.Replace("_GrdXml", ""))
+                If rows.Tables.Count = 0 Then Continue For
+                rows.Tables(0).TableName = c.ColumnName.Replace("_GrdXml", "")
+                report.Tables.Add(rows.Tables(0).Copy())
+            Next
+            Dim title = CStr(If(Db.Scalar("SELECT MenuName FROM SAM_tMenu WHERE MId = @p0", FnEnt("evMnuId")), FnEnt("evScrId")))
+            Dim url = TReportsExt.ReportViewer.FnAddReport(title, report)
+            FnLoad(Xml)
+            FnRow("TBLCONTROLDEF")("URL") = url
+            StrErrMsg = objXmlMsg.FuncAppendMessage(StrErrMsg, "", "PROCESS", "Report opened")
+            Return FnReply(True)
         End Function
 
         ''' <summary>A screen's execute step (E); nothing to do by default.</summary>

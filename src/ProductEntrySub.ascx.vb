@@ -144,8 +144,11 @@ Partial Public Class UL_ProductEnt_View
                     FnInitDataset()
                     procInitEntVar()
                 Else
-                    'To read from session only when its not from postback
-                    GetDsfldsFrmSession()
+                    ' The record comes from Add's dataset (Double columns) under the same session key:
+                    ' its values are read into View's own all-String tables, which View writes "" into.
+                    FnInitDataset()
+                    For Each dtView As DataTable In dsFlds.Tables : dtView.Rows.Clear() : Next
+                    dsFlds.ReadXml(New IO.StringReader(CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "Dsflds"), DataSet).GetXml()), XmlReadMode.IgnoreSchema)
                 End If
 
                 ProcAsgnEntValues()

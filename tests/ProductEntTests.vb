@@ -151,4 +151,38 @@ Public Class ProductEntTests
         site.Toolbar("M", Pairs("TTNPrdID", 9199))
         Assert.Contains("Record does not exist", site.Message())
     End Sub
+
+    <Fact>
+    Public Sub ViewPagePrintThenClearAndCancelStayOnThePage()
+        Create(9113)
+        Approve(9113)
+        site.Toolbar("Z")
+        site.Toolbar("V", Pairs("TTNPrdID", 9113))
+        For Each letter In {"P", "L", "Z"}
+            site.Toolbar(letter)
+            Assert.Contains("/UL_ProductEnt_View.aspx", site.Address)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub InterestParametersAreBuiltStoredAndReadBack()
+        Dim params As New Dictionary(Of Integer, String)
+        For Each prd In {9114, 9115}
+            site.OpenScreen("Product entry")
+            site.Toolbar("N", Pairs("TTNPrdID", prd))
+            site.PostEvent("BTNIntParameters", "TXTPrdName", "Rated", "CHKIsIntDev", "on", "TTNMinIntSpread", If(prd = 9114, "0.5", "1.25"), "TTNMaxIntSpread", "2")
+            params(prd) = site.Value("HDNintparam")
+            Assert.Contains("<MinIntSpread>" & If(prd = 9114, "0.5", "1.25") & "</MinIntSpread>", params(prd))
+            site.Toolbar("C")
+            Approve(prd)
+        Next
+        Assert.NotEqual(params(9114), params(9115))
+        For Each prd In {9114, 9115}
+            For Each letter In {"M", "V"}
+                site.OpenScreen("Product entry")
+                site.Toolbar(letter, Pairs("TTNPrdID", prd))
+                Assert.Equal(params(prd).Replace(vbLf, ""), site.Value("HDNintparam"))
+            Next
+        Next
+    End Sub
 End Class

@@ -1,7 +1,7 @@
 -- Product entry (UL_ProductEnt_*): the product master and its parameters, by PrdID.
 CREATE TABLE SAM_tProductMst (PrdID double precision, AlterId text, InterPrdId text, PrdShrtDesc text, PrdName text, PrdDesc text,
     DPrdTopLvl text, PrdTopLvl text, PrdType text, PrdCatgry text, AcctTxnEntrySeq text, BalnType text, IsIntDev text,
-    IsReqMinIntDue text, MinIntDueDay double precision, IsReqMonthBaln text, MonthBalnDays double precision,
+    IsReqMinIntDue text, MinIntDueDay double precision, IsReqMonthBaln text, MonthBalnDays double precision, IntParam text,
     RecStatus text, ModifiedBy text, ModifiedDate text, PRIMARY KEY (PrdID, RecStatus));
 CREATE TABLE SAM_tPrdParams (PrdID double precision, PerdAllowOverride text, LnPeriodYrs double precision, LnPeriodMns double precision,
     LnPeriodDays double precision, HasRepatriate text, MinIntSpread double precision, MaxIntSpread double precision,

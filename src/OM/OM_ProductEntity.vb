@@ -31,9 +31,41 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
                     FnGovern(FnVal("SAM_tProductMst", "IsReqMinIntDue"), "TTNMinIntDueDay")
                 Case "CHKISREQMONTHBALN"
                     FnGovern(FnVal("SAM_tProductMst", "IsReqMonthBaln"), "TTNMonthBalnDays", "CBOBalnType")
+                Case "BTNINTPARAMETERS"
+                    FnIntParams()
             End Select
             Return FnReply(True)
         End Function
+
+        ''' <summary>TBLCONTROL.intparam: the product's interest fields, as attributes of PARAM/ROW (the page turns them into elements).</summary>
+        Private Sub FnIntParams()
+            Dim doc As New System.Xml.XmlDocument
+            Dim row = CType(doc.AppendChild(doc.CreateElement("PARAM")).AppendChild(doc.CreateElement("ROW")), System.Xml.XmlElement)
+            For Each c In {"IsIntDev", "IsReqMinIntDue", "MinIntDueDay"}
+                row.SetAttribute(c, FnVal("SAM_tProductMst", c))
+            Next
+            For Each c In {"MinIntSpread", "MaxIntSpread", "ODIntAllowPerd"}
+                row.SetAttribute(c, FnVal("SAM_tPrdParams", c))
+            Next
+            FnRow("TBLCONTROL")("intparam") = doc.OuterXml
+        End Sub
+
+        ''' <summary>C and F also keep the interest parameters the page holds in TBLCONTROL.intparam.</summary>
+        Public Overrides Function FnSetToDB(Xml As String, Optional blnAllowOverride As Object = False, Optional Extra As Object = Nothing) As String()
+            Dim r = MyBase.FnSetToDB(Xml, blnAllowOverride, Extra)
+            Dim tag = FnEnt("evOprtnTag")
+            If r(0) = "-1" AndAlso (tag.EndsWith("C") OrElse tag.EndsWith("F")) Then
+                WELNONO.Db.Exec("UPDATE SAM_tProductMst SET IntParam = @p1 WHERE PrdID = @p0 AND RecStatus = @p2",
+                                FnNum("SAM_tProductMst", "PrdID"), FnVal("TBLCONTROL", "intparam"), If(tag.EndsWith("C"), "U", "F"))
+            End If
+            Return r
+        End Function
+
+        ''' <summary>A product read back: its interest parameters.</summary>
+        Protected Overrides Sub FnAfterFetch()
+            FnRow("TBLCONTROL")("intparam") = WELNONO.Db.Scalar("SELECT IntParam FROM SAM_tProductMst WHERE PrdID = @p0 AND RecStatus = @p1",
+                                                                FnNum("SAM_tProductMst", "PrdID"), FnEnt("evRecStatus"))
+        End Sub
 
         Private Sub FnGovern(Checked As String, ParamArray Controls() As String)
             Dim en = If(Checked = "Y", "Y", "N")

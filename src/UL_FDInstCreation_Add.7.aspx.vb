@@ -179,7 +179,7 @@ Partial Public Class UL_FDInstCreation_Add
                     End If
                     ' This check runs before the V-mode redirect, so it applies in both modes.
                     ' MatDate is read from the effective date box, and EffDate receives that date
-                    ' plus NPermit months. DateAdd keeps the day of month and clamps it to the
+                    ' plus NPermit months and the days. DateAdd keeps the day of month and clamps it to the
                     ' last day when the target month is shorter, so the 31st plus one month into a
                     ' 30-day month gives the 30th.
                     NPermit = CType(TTNPerdMnth, TextBox).Text
@@ -187,7 +187,7 @@ Partial Public Class UL_FDInstCreation_Add
                     ' The dates are dd/MM/yyyy text: read and compared in that format, so that a
                     ' blank or unreadable period, date or maturity date refuses with the alert below.
                     Dim dtEff As Date
-                    EffDate = If(IsNumeric(NPermit) AndAlso Date.TryParseExact(MatDate, Global_asax.DateFormat, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtEff), Format(DateAdd("M", NPermit, dtEff), Global_asax.DateFormat), "")
+                    EffDate = If(IsNumeric(NPermit) AndAlso Date.TryParseExact(MatDate, Global_asax.DateFormat, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtEff), Format(DateAdd("M", NPermit, dtEff).AddDays(TTNPerdDays.NumericValue), Global_asax.DateFormat), "")
                     ' If the label no longer matches, confirmation is refused. The user is
                     ' alerted, the maturity amount label is emptied, and the function exits before
                     ' the tag, session or storage is changed.

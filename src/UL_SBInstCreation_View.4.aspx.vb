@@ -128,7 +128,6 @@ Partial Public Class UL_SBInstCreation_View
                 Exit Sub
             Else
                 FnRetriveFromDs()
-                HDNROI.Value = FnChangeAttribute(HDNROI.Value)
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
                     Dim SetTimeOut As String = FnRtnColValue("evOMSplValue")

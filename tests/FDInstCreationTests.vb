@@ -3,10 +3,11 @@ Imports System.Text.RegularExpressions
 
 ''' <summary>Fixed-deposit account opening (UL_FDInstCreation_Add / _View, OM_DepAcctCreation), through the pages.</summary>
 Public Class FDInstCreationTests
-    Private Const Prd As Integer = 901
+    Private Const Prd As Integer = 901, OtherPrd As Integer = 917
     Shared Sub New()
         SeedDepositProduct(Prd, "FD test product", "FD")
-        WELNONO.Db.Exec("INSERT INTO SAM_tPrdChrgHdr (PrdID, CyID, ChrgID, RecStatus) VALUES (@p0, 'INR', 'STAMP', 'A') ON CONFLICT DO NOTHING", CStr(Prd))
+        SeedDepositProduct(OtherPrd, "FD locker product", "FD")
+        WELNONO.Db.Exec("INSERT INTO SAM_tPrdChrgHdr (PrdID, CyID, ChrgID, RecStatus) VALUES (@p0, 'INR', 'STAMP', 'A'), (@p1, 'INR', 'LOCKER', 'A') ON CONFLICT DO NOTHING", CStr(Prd), CStr(OtherPrd))
     End Sub
 
     Private Shared Function Keys(Acct As String, ParamArray kv() As String) As Dictionary(Of String, String)
@@ -18,9 +19,9 @@ Public Class FDInstCreationTests
     End Function
 
     ''' <summary>N on the screen from the menu: the new account's id.</summary>
-    Private Shared Function NewAccount(Site As Site) As String
+    Private Shared Function NewAccount(Site As Site, Optional P As Integer = Prd) As String
         Site.OpenScreen("Fixed deposit account opening")
-        Site.Toolbar("N", Pairs("TXTBrID", "001", "LBLPrdID", CStr(Prd), "CBOINTTYPE", "Q", "CBOACTION", "R"))
+        Site.Toolbar("N", Pairs("TXTBrID", "001", "LBLPrdID", CStr(P), "CBOINTTYPE", "Q", "CBOACTION", "R"))
         Return Site.Value("TXTAcctID")
     End Function
 
@@ -30,17 +31,17 @@ Public Class FDInstCreationTests
     End Sub
 
     ''' <summary>An account for C001 confirmed (unauthorised) through the screen.</summary>
-    Private Shared Function Confirmed(Site As Site, Optional Amount As String = "50000") As String
-        Dim acct = NewAccount(Site)
+    Private Shared Function Confirmed(Site As Site, Optional Amount As String = "50000", Optional P As Integer = Prd) As String
+        Dim acct = NewAccount(Site, P)
         Site.PostEvent("TXTCusID", "TXTCusID", "C001")
         Maturity(Site, Amount, "12")
         Site.Toolbar("C")
         Return acct
     End Function
 
-    Private Shared Function Approved(Site As Site) As String
-        Dim acct = Confirmed(Site)
-        Site.Toolbar("A", Keys(acct))
+    Private Shared Function Approved(Site As Site, Optional P As Integer = Prd) As String
+        Dim acct = Confirmed(Site, , P)
+        Site.Toolbar("A", Keys(acct, "LBLPrdID", CStr(P)))
         Return acct
     End Function
 
@@ -241,6 +242,34 @@ Public Class FDInstCreationTests
         site.PostEvent("IMGAppSign")
         Assert.Contains("/Includes/UL_Image_add.aspx", site.Html)
         Assert.Contains("account " & acct & ", customer C001", site.Get("/Includes/UL_Image_add.aspx"))
+    End Sub
+
+    ''' <summary>A period with days matures on the effective date plus the months and the days, and is confirmed.</summary>
+    <Fact>
+    Public Sub PeriodWithDaysIsConfirmed()
+        Dim site As New Site
+        For Each period In {({24, 10}), ({0, 45})}
+            Dim acct = NewAccount(site)
+            site.PostEvent("TXTCusID", "TXTCusID", "C001")
+            site.PostEvent("BTNMaturityAmt", "TTNDepAmt", "60000", "TTNPerdMnth", If(period(0) = 0, "", CStr(period(0))), "TTNPerdDays", CStr(period(1)))
+            Dim matDt = Date.ParseExact(site.Value("TTDDepEffDt"), "dd/MM/yyyy", CultureInfo.InvariantCulture).AddMonths(period(0)).AddDays(period(1)).ToString("dd/MM/yyyy")
+            Assert.Equal(matDt, site.Value("LBLMatDt"))
+            site.Toolbar("C")
+            Assert.Equal("Record saved and waiting for authorisation", site.Message())
+            Assert.Equal(matDt, Stored("SELECT MatDt FROM DEP_tDepAcctMst", acct))
+        Next
+    End Sub
+
+    ''' <summary>Each account's screen lists the charges of its own product only.</summary>
+    <Fact>
+    Public Sub ChargesAreTheAccountProducts()
+        Dim site As New Site
+        For Each p In {Prd, OtherPrd}
+            Dim acct = Approved(site, p)
+            site.Toolbar("V", Keys(acct, "LBLPrdID", CStr(p)))
+            Dim listed = Regex.Matches(site.Html, "name=""CKLChargeID\$\d+""[^>]* value=""(\w+)""").Cast(Of Match).Select(Function(m) m.Groups(1).Value)
+            Assert.Equal({If(p = Prd, "STAMP", "LOCKER")}, listed)
+        Next
     End Sub
 
     ''' <summary>The rate is the slab line covering amount and period; the maturity compounds at the interest frequency.</summary>

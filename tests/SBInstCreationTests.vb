@@ -125,6 +125,16 @@ Public Class SBInstCreationTests
     End Sub
 
     <Fact>
+    Public Sub ViewRateButtonShowsTheAccountRate()
+        Dim site As New Site
+        Dim acct = Approved(site)
+        site.Toolbar("V", Keys(acct))
+        site.PostEvent("BTNRateofInt")
+        Assert.Contains("/UL_SBInstCreation_View.aspx", site.Address)
+        Assert.Equal("3.5", site.Fields()("HDNROI"))
+    End Sub
+
+    <Fact>
     Public Sub DraftIsSavedAndFetchedBack()
         Dim site As New Site
         Dim acct = NewAccount(site)

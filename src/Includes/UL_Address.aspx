@@ -3,6 +3,7 @@
 <html>
 <head>
   <title>Address</title>
+  <script src="/Scripts/WELNONO.js"></script>
   <script>
     // The address dialog: window.dialogArguments = {strtag: "Y" for read only, str: the address XML
     // <ADDRESS><ROW><Addr1/><Addr2/><City/><PinCode/></ROW></ADDRESS>}; OK returns {str: the new XML} in window.returnValue.

@@ -133,7 +133,8 @@ Namespace Global.OM_DEPOSITS.DEPOSITS_OM
                 Case "CURRID"
                     Return MyBase.FnRtnListItem("CY", Xml)
                 Case "PCHRGE"
-                    Return FnListXml(Db.Table("SELECT DISTINCT ChrgID AS ItemText, ChrgID AS ItemValue FROM SAM_tPrdChrgHdr WHERE RecStatus = 'A' ORDER BY 1"))
+                    FnLoad(Xml) ' the account's product, when the request carries one
+                    Return FnListXml(Db.Table("SELECT DISTINCT ChrgID AS ItemText, ChrgID AS ItemValue FROM SAM_tPrdChrgHdr WHERE RecStatus = 'A' AND (@p0 = '' OR PrdID = @p0) ORDER BY 1", FnVal(Mst, "PrdID")))
             End Select
             Return MyBase.FnRtnListItem(Purpose, Xml)
         End Function

@@ -267,7 +267,7 @@ Public Class FDInstCreationTests
         For Each p In {Prd, OtherPrd}
             Dim acct = Approved(site, p)
             site.Toolbar("V", Keys(acct, "LBLPrdID", CStr(p)))
-            Dim listed = Regex.Matches(site.Html, "name=""CKLChargeID\$\d+""[^>]* value=""(\w+)""").Cast(Of Match).Select(Function(m) m.Groups(1).Value)
+            Dim listed = Regex.Matches(site.Html, "name=""CKLChargeID\$\d+""[^>]*/><label for=""CKLChargeID_\d+"">(\w+)<").Cast(Of Match).Select(Function(m) m.Groups(1).Value)
             Assert.Equal({If(p = Prd, "STAMP", "LOCKER")}, listed)
         Next
     End Sub

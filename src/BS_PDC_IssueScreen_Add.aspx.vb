@@ -368,16 +368,16 @@ Partial Public Class UL_PDC_IssueScreen_Add
             dsUpDtl = ObjOmMgr.FnGetUpMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") +
                                                Now.TimeOfDay().ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value,
                                                     1), Session("evUsrId"), Session("evJobRole"))
-            If dsUpDtl.Tables.Count > 0 Then
+            If dsUpDtl.Tables.Count > 0 AndAlso dsUpDtl.Tables(0).Rows.Count > 0 Then
                 drUpDtl = dsUpDtl.Tables(0).Rows(0)
                 Dim PrvPageQryStr As String
                 PrvPageQryStr = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drUpDtl("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drUpDtl("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drUpDtl("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drUpDtl("AccessRights").Trim, "String")
-                LnkStng = FnChkDBNull(drUpDtl("link").Trim, "String")
-                MngrSec = FnChkDBNull(drUpDtl("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drUpDtl("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpDtl("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpDtl("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drUpDtl("AccessRights"), "String").Trim
+                LnkStng = FnChkDBNull(drUpDtl("link"), "String").Trim
+                MngrSec = FnChkDBNull(drUpDtl("MnuType"), "String").Trim
 
                 If MngrSec = "M" Then
                     ObjStng = LnkStng

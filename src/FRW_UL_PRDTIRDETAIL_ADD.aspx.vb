@@ -264,9 +264,9 @@ Partial Public Class UL_FRWprdIRDetail_Add
 
 #Region "Show Msg Box "
     ''' <summary>
-    ''' Counts children named MsgType under the root ERRMSG. Callers uppercase both the XML and the
-    ''' type, so "Process" matches a PROCESS element. Without an ERRMSG root, XNode is Nothing and
-    ''' the call throws.
+    ''' Counts children named MsgType under the root ERRMSG. Callers uppercase the type, as the
+    ''' element names are, so "Process" matches a PROCESS element. Without an ERRMSG root, XNode
+    ''' is Nothing and the call throws.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Try
@@ -322,7 +322,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
                         strDefFocus = "ok"
                         strDefEvent = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then 'All Errors Shows with Yes/No
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then 'All Errors Shows with Yes/No
                             ' Appends the P038 text to the existing MSGVALUE and asks yes/no.
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             strBtnType = "yesno"
@@ -353,11 +353,11 @@ Partial Public Class UL_FRWprdIRDetail_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs() 'Values Need to be Retrieved if there is no value prompted to user
             Else
-                Dim strScript As String = "<SCRIPT language='javascript'>" & "FnDispMsg('" & StrRtnErrMsg & "','','','" & strBtnType & "', 'Alert',true,'" & strDefFocus & "','" & strDefEvent & "','" & strMsg & "');"
+                Dim strScript As String = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(strBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(strDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(strDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(strMsg) & "');"
                 ' A Process message after a toolbar action calls FnAfterTBaction. Otherwise a
                 ' Validations message puts ToolTxt back to the previous toolbar action and
                 ' rebuilds the toolbar.
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim strCurScrType As String
                     ' Screen type comes from ViewState when present, else "Y" with a child page
                     ' and "N" without.
@@ -374,7 +374,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
                     HdnScrType.Value = Trim(strCurScrType) 'ScreenType Validation hidd value is to set the screen type on Child Page enter
                     strScript += "FnAfterTBaction('" & Trim(strCurScrType) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ToolTxt.Value = ViewState("PreTBAction")
                         Dim strCurScrType As String
                         If ViewState("ScrType") <> Nothing Then

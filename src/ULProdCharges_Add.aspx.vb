@@ -168,17 +168,17 @@ Partial Public Class UL_ProdCharges_Add
 
             DsUp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Session("evUsrId"), Session("evJobRole"))
 
-            If DsUp.Tables.Count > 0 Then
+            If DsUp.Tables.Count > 0 AndAlso DsUp.Tables(0).Rows.Count > 0 Then
                 DrFromdsUp = DsUp.Tables(0).Rows(0)
                 sFromScrId = HdnPageQryStrVal.Value
 
-                HdnPageQryStrVal.Value = FnChkDBNull(DrFromdsUp.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DrFromdsUp.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("AccessRights"), "String").Trim
 
-                StrLink = FnChkDBNull(DrFromdsUp.Item("link").Trim, "String")
-                StrMenutype = FnChkDBNull(DrFromdsUp.Item("MnuType").Trim, "String")
+                StrLink = FnChkDBNull(DrFromdsUp.Item("link"), "String").Trim
+                StrMenutype = FnChkDBNull(DrFromdsUp.Item("MnuType"), "String").Trim
 
                 If StrMenutype = "M" Then
                     StrVirtulaPath = StrLink
@@ -214,13 +214,13 @@ Partial Public Class UL_ProdCharges_Add
                 DrFromdsUp = DsUp.Tables(0).Rows(0)
                 sFromScrId = HdnPageQryStrVal.Value
 
-                HdnPageQryStrVal.Value = FnChkDBNull(DrFromdsUp.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DrFromdsUp.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrFromdsUp.Item("AccessRights"), "String").Trim
 
-                StrLink = FnChkDBNull(DrFromdsUp.Item("link").Trim, "String")
-                StrMenutype = FnChkDBNull(DrFromdsUp.Item("MnuType").Trim, "String")
+                StrLink = FnChkDBNull(DrFromdsUp.Item("link"), "String").Trim
+                StrMenutype = FnChkDBNull(DrFromdsUp.Item("MnuType"), "String").Trim
 
                 If StrMenutype = "M" Then
                     StrVirtulaPath = StrLink

@@ -31,13 +31,13 @@ Partial Class UL_FDInstCreation_Add
                 strTmpVar = HdnPageQryStrVal.Value
                 ' The packed layout is MId|ScrId|MenuPath|AccessRights, read by position 1 to 4.
                 ' For a row with MId 12 and ScrId 40, position 1 gives 12 and position 2 gives 40.
-                HdnPageQryStrVal.Value = FnChkDBNull(drData("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drData("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drData("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drData("AccessRights").Trim(), "String")
-                strLink = FnChkDBNull(drData("link").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drData("MId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drData("ScrId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drData("MenuPath"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drData("AccessRights"), "String").Trim()
+                strLink = FnChkDBNull(drData("link"), "String").Trim()
 
-                strMnuType = FnChkDBNull(drData("MnuType").Trim(), "String")
+                strMnuType = FnChkDBNull(drData("MnuType"), "String").Trim()
                 ' Links of menu type "M" are used as stored. Every other type gets the ACR, MID,
                 ' SCR and MPT query string built from the target's own fields, in the same order
                 ' this page uses when it redirects.
@@ -78,13 +78,13 @@ Partial Class UL_FDInstCreation_Add
             If dsData.Tables.Count > 0 Then
                 drData = dsData.Tables(0).Rows(0)
                 strTmpVar = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drData("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drData("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drData("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drData("AccessRights").Trim(), "String")
-                strLink = FnChkDBNull(drData("link").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drData("MId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drData("ScrId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drData("MenuPath"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drData("AccessRights"), "String").Trim()
+                strLink = FnChkDBNull(drData("link"), "String").Trim()
 
-                strMnuType = FnChkDBNull(drData("MnuType").Trim(), "String")
+                strMnuType = FnChkDBNull(drData("MnuType"), "String").Trim()
                 If strMnuType = "M" Then
                     strFinLink = strLink
                 Else

@@ -150,7 +150,7 @@ Partial Public Class UL_FDInstCreation_Add
     ''' -----------------------------------------------------------------------------
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Try
-            Dim StrName As String
+            Dim StrName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xnList As XmlNodeList
             Dim xn As XmlNode
             Dim intCount As Integer

@@ -462,9 +462,11 @@ Partial Public Class UL_FDInstCreation_Add
                 End If
                 dt = Nothing
             End If
-            ' The earlier value must exist among the reloaded items. With no earlier selection the
-            ' value is "", which selects the "<Select>" entry.
-            ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String")).Selected = True
+            ' The earlier value is selected again when it exists among the reloaded items. With no
+            ' earlier selection the value is "", which selects the "<Select>" entry.
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String"))) Then
+                ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String")).Selected = True
+            End If
         Catch
             Throw
         End Try
@@ -546,7 +548,7 @@ Partial Public Class UL_FDInstCreation_Add
                 End Select
             Next
 
-            If strKeywords.Length > 1 Then
+            If strKeywords.Length > 2 Then
                 strAction = strKeywords(2)
                 Select Case strAction
                     ' Action "C" is kept in ToolTxt, but the toolbar runs in mode "M".
@@ -561,7 +563,7 @@ Partial Public Class UL_FDInstCreation_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With a single part, ToolTxt becomes "Z" but no toolbar action runs.
+                ' With fewer than three parts, ToolTxt becomes "Z" but no toolbar action runs.
                 ToolTxt.Value = "Z"
             End If
         Catch

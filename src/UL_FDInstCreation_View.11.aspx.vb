@@ -49,9 +49,10 @@ Partial Class UL_FDInstCreation_View
             VLBAltID.Text = FnChkDBNull(drDEP_tDepAcctMst("AltID"), "String")
             ' ClearSelection runs first so that only the item matched next is left selected.
             CBOAccType.ClearSelection()
-            ' The stored value must match a list item. FindByValue returns Nothing when nothing
-            ' matches, and setting Selected on Nothing throws.
-            CBOAccType.Items.FindByValue(FnChkDBNull(drDEP_tDepAcctMst("AccType"), "String")).Selected = True
+            ' FindByValue returns Nothing when no list item matches the stored value, and then
+            ' nothing is selected.
+            Dim itmAccType As ListItem = CBOAccType.Items.FindByValue(FnChkDBNull(drDEP_tDepAcctMst("AccType"), "String"))
+            If itmAccType IsNot Nothing Then itmAccType.Selected = True
             DVLBAcctBrID.Text = FnChkDBNull(drDEP_tDepAcctMst("DAcctBrID"), "String")
             VLBAcctBrID.Text = FnChkDBNull(drDEP_tDepAcctMst("AcctBrID"), "String")
             DVLBCusID.Text = FnChkDBNull(drDEP_tDepAcctMst("DCusID"), "String")
@@ -303,6 +304,15 @@ Partial Class UL_FDInstCreation_View
             VLBRelnID.Text = ""
             DVLBAcctCyID.Text = ""
             VLBAcctCyID.Text = ""
+            VLBDepDt.Text = ""
+            VLBDepEffDt.Text = ""
+            VLBDepAmt.Text = ""
+            DVLBAcctBrID.Text = ""
+            VLBAcctBrID.Text = ""
+            DVLBGuardBrID.Text = ""
+            VLBGuardBrID.Text = ""
+            DVLBNomin_BrID.Text = ""
+            VLBNomin_BrID.Text = ""
             VLBPerdMnth.Text = ""
             VLBPerdDays.Text = ""
             FnSetBlnValue(CHKAutoRenwl, False)

@@ -274,9 +274,9 @@ Partial Class UL_FDInstCreation_View
             intNoScreens = StrScrArgs.Length - 1
             For i = 0 To intNoScreens
                 If i <> StrScrArgs.Length - 1 Then
-                    StrWinDetl = StrWinDetl + "'" + StrScrArgs(i) + "',"
+                    StrWinDetl = StrWinDetl + "'" + System.Web.HttpUtility.JavaScriptStringEncode(StrScrArgs(i)) + "',"
                 Else
-                    StrWinDetl = StrWinDetl + "'" + StrScrArgs(i) + "')"
+                    StrWinDetl = StrWinDetl + "'" + System.Web.HttpUtility.JavaScriptStringEncode(StrScrArgs(i)) + "')"
                 End If
             Next
             HDNCommon.Value = ""
@@ -299,7 +299,7 @@ Partial Class UL_FDInstCreation_View
         Try
 
             'Associate javascript functions to client events
-            BTNintparam.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
 
             evArgument = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
             If evArgument <> "-1" Then
@@ -333,7 +333,7 @@ Partial Class UL_FDInstCreation_View
         Try
 
             'Associate javascript functions to client events
-            BTNRateofInt.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
 
             evArgument = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
             If evArgument <> "-1" Then

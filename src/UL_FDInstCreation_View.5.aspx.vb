@@ -34,21 +34,21 @@ Partial Public Class UL_FDInstCreation_View
             ' The first argument joins field 2 of HdnPageQryStrVal, the user id and the current
             ' time of day, so it differs on every call even for the same user and screen.
             ObjDSMenuUp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If ObjDSMenuUp.Tables.Count > 0 Then
-                ' Only the table count is checked. If the first table has no rows, Rows(0) raises
-                ' an exception, which the Catch passes on unchanged.
+            If ObjDSMenuUp.Tables.Count > 0 AndAlso ObjDSMenuUp.Tables(0).Rows.Count > 0 Then
+                ' Both the table count and the row count are checked. If the first table has no
+                ' rows, nothing is done.
                 With ObjDSMenuUp.Tables(0).Rows(0)
                     ' HdnPageQryStrVal is overwritten for a moment so FnRetPageHdnVal can parse
                     ' the target menu's fields. It must be restored before anything else reads it.
                     StrSave = HdnPageQryStrVal.Value
                     ' The fields are written in the order MId|ScrId|MenuPath|AccessRights. The
                     ' EnumHdnVal lookups on the next lines depend on that order.
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strLvImg = FnChkDBNull(.Item("link").Trim, "String")
-                    StrLvlType = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strLvImg = FnChkDBNull(.Item("link"), "String").Trim
+                    StrLvlType = FnChkDBNull(.Item("MnuType"), "String").Trim
                     ' A menu of type "M" opens its link as it is. Any other type gets ACR, MID,
                     ' SCR and MPT added to the query string, taken from the target row rather than
                     ' the current page.
@@ -76,15 +76,15 @@ Partial Public Class UL_FDInstCreation_View
             ' This is the same as ProcBtnUp, but it uses the top-menu details, so the client goes
             ' straight to the top level.
             ObjDSMenuTop = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If ObjDSMenuTop.Tables.Count > 0 Then
+            If ObjDSMenuTop.Tables.Count > 0 AndAlso ObjDSMenuTop.Tables(0).Rows.Count > 0 Then
                 With ObjDSMenuTop.Tables(0).Rows(0)
                     StrSave = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strLvImg = FnChkDBNull(.Item("link").Trim, "String")
-                    StrLvlType = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strLvImg = FnChkDBNull(.Item("link"), "String").Trim
+                    StrLvlType = FnChkDBNull(.Item("MnuType"), "String").Trim
                     If StrLvlType = "M" Then MenuLink = strLvImg Else MenuLink = strLvImg & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MPT)
                     HdnPageQryStrVal.Value = StrSave
                 End With

@@ -99,7 +99,7 @@ Partial Public Class UL_FDInstCreation_View
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As System.Data.DataView)
         Try
             Dim IntCount As Integer
-            Dim StrEntityType As String
+            Dim StrEntityType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xmlNList As System.Xml.XmlNodeList
             Dim xmlNode As System.Xml.XmlNode
             Dim strQuery As String

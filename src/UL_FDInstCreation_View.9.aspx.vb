@@ -488,7 +488,7 @@ Partial Public Class UL_FDInstCreation_View
                         TXTAcctID.Text = ArrKeys(5).ToString
                 End Select
             Next
-            If ArrKeys.Length > 1 Then
+            If ArrKeys.Length > 2 Then
                 ' Position 2 is the toolbar mode. "C" is stored as is but runs toolbar actions as
                 ' "M", and an empty mode becomes "Z".
                 Select Case ArrKeys(2)

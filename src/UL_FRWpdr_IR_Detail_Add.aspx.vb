@@ -318,15 +318,15 @@ Partial Public Class UL_FRWprdIRDetail_Add
             Dim DsUpMenu As New DataSet
             Dim DsUpRow As DataRow
             DsUpMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsUpMenu.Tables.Count > 0 Then
+            If DsUpMenu.Tables.Count > 0 AndAlso DsUpMenu.Tables(0).Rows.Count > 0 Then
                 DsUpRow = DsUpMenu.Tables(0).Rows(0)
                 Dim StrQSTemp As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DsUpRow.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("AccessRights").Trim, "String")
-                Dim StrPageExeLink As String = FnChkDBNull(DsUpRow.Item("link").Trim, "String")
-                Dim StrMnuType As String = FnChkDBNull(DsUpRow.Item("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DsUpRow.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("AccessRights"), "String").Trim
+                Dim StrPageExeLink As String = FnChkDBNull(DsUpRow.Item("link"), "String").Trim
+                Dim StrMnuType As String = FnChkDBNull(DsUpRow.Item("MnuType"), "String").Trim
                 Dim StrScript As String
                 Dim StrFinalUpPage As String
                 If StrMnuType = "M" Then

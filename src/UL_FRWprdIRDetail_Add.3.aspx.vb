@@ -29,15 +29,15 @@ Partial Class UL_FRWprdIRDetail_Add
 
             ' The first argument includes the time of day, so it differs on every call.
             DsTop = ObjOmMgr.FnGetTopMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsTop.Tables.Count > 0 Then
+            If DsTop.Tables.Count > 0 AndAlso DsTop.Tables(0).Rows.Count > 0 Then
                 LdrTop = DsTop.Tables(0).Rows(0)
                 LstrPrevQStr = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(LdrTop.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(LdrTop.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(LdrTop.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(LdrTop.Item("AccessRights").Trim, "String")
-                LstrOpenMnuLnk = FnChkDBNull(LdrTop.Item("link").Trim, "String")
-                LstrMnuType = FnChkDBNull(LdrTop.Item("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = CStr(FnChkDBNull(LdrTop.Item("MId"), "String")).Trim + "|"
+                HdnPageQryStrVal.Value += CStr(FnChkDBNull(LdrTop.Item("ScrId"), "String")).Trim + "|"
+                HdnPageQryStrVal.Value += CStr(FnChkDBNull(LdrTop.Item("MenuPath"), "String")).Trim + "|"
+                HdnPageQryStrVal.Value += CStr(FnChkDBNull(LdrTop.Item("AccessRights"), "String")).Trim
+                LstrOpenMnuLnk = CStr(FnChkDBNull(LdrTop.Item("link"), "String")).Trim
+                LstrMnuType = CStr(FnChkDBNull(LdrTop.Item("MnuType"), "String")).Trim
 
                 ' A link of type "M" is used exactly as stored. Any other type gets ACR, MID, SCR
                 ' and MPT appended from the values just built.

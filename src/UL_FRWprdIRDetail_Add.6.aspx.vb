@@ -284,7 +284,7 @@ Partial Class UL_FRWprdIRDetail_Add
                 End If
                 dt = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strCValue, "String")).Selected = True
+            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strCValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strCValue, "String")).Selected = True
         Catch
             Throw
         End Try
@@ -315,7 +315,7 @@ Partial Class UL_FRWprdIRDetail_Add
                         TTDEffDate.Text = strKeyArr(9).ToString
                 End Select
             Next
-            If strKeyArr.Length > 1 Then
+            If strKeyArr.Length > 2 Then
                 ' Part 2 is the mode. "C" shows as "C" in ToolTxt, but the toolbar actions run as
                 ' "M". An empty mode becomes "Z".
                 Select Case strKeyArr(2)
@@ -329,7 +329,7 @@ Partial Class UL_FRWprdIRDetail_Add
                         ToolTxt.Value = strKeyArr(2) : FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With fewer than two parts, ToolTxt is set to "Z" but no toolbar action runs.
+                ' With fewer than three parts, ToolTxt is set to "Z" but no toolbar action runs.
                 ToolTxt.Value = "Z"
             End If
         Catch

@@ -207,15 +207,15 @@ Partial Public Class UL_PDC_IssueScreen_Add
         Try
             dsMenu = New DataSet
             dsMenu = ObjOmMgr.FnGetTopMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString()), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
-            If dsMenu.Tables.Count > 0 Then
+            If dsMenu.Tables.Count > 0 AndAlso dsMenu.Tables(0).Rows.Count > 0 Then
                 With dsMenu.Tables(0).Rows(0)
                     strPrevQryStr = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = CStr(FnChkDBNull(.Item("MId").Trim, "String") + "|")
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strLink = CStr(FnChkDBNull(.Item("link").Trim, "String"))
-                    strMnuType = CStr(FnChkDBNull(.Item("MnuType").Trim, "String"))
+                    HdnPageQryStrVal.Value = CStr(FnChkDBNull(.Item("MId"), "String")).Trim + "|"
+                    HdnPageQryStrVal.Value += CStr(FnChkDBNull(.Item("ScrId"), "String")).Trim + "|"
+                    HdnPageQryStrVal.Value += CStr(FnChkDBNull(.Item("MenuPath"), "String")).Trim + "|"
+                    HdnPageQryStrVal.Value += CStr(FnChkDBNull(.Item("AccessRights"), "String")).Trim
+                    strLink = CStr(FnChkDBNull(.Item("link"), "String")).Trim
+                    strMnuType = CStr(FnChkDBNull(.Item("MnuType"), "String")).Trim
                     If strMnuType = "M" Then
                         strUrl = strLink
                     Else

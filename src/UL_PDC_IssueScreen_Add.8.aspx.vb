@@ -529,6 +529,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             drSAM_tPDC("Amount") = 0
             drSAM_tPDC("ChequeStatus") = ""
             drSAM_tPDC("ChequeDt") = ""
+            drSAM_tPDC("ChequeToDt") = ""
             drSAM_tPDC("PDC_BnkName") = ""
             drSAM_tPDC("PDC_Amount") = ""
             drSAM_tPDC("PDC_Chequeno") = ""

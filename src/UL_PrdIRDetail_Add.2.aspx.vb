@@ -210,12 +210,12 @@ Partial Public Class UL_PrdIRDetail_Add
                 datRow = objOMEnuDs.Tables(0).Rows(0)
                 Dim strHdnTmp As String
                 strHdnTmp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(datRow("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("AccessRights").Trim(), "String")
-                Dim strLink As String = FnChkDBNull(datRow("link").Trim(), "String")
-                Dim strMnuType As String = FnChkDBNull(datRow("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(datRow("MId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("ScrId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("MenuPath"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("AccessRights"), "String").Trim()
+                Dim strLink As String = FnChkDBNull(datRow("link"), "String").Trim()
+                Dim strMnuType As String = FnChkDBNull(datRow("MnuType"), "String").Trim()
                 Dim strNavURL As String
 
                 If (strMnuType = "M") Then
@@ -244,12 +244,12 @@ Partial Public Class UL_PrdIRDetail_Add
                 datRow = objOMEnuDs.Tables(0).Rows(0)
                 Dim strHdnTmp As String
                 strHdnTmp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(datRow("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("AccessRights").Trim(), "String")
-                Dim strLink As String = FnChkDBNull(datRow("link").Trim(), "String")
-                Dim strMnuType As String = FnChkDBNull(datRow("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(datRow("MId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("ScrId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("MenuPath"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("AccessRights"), "String").Trim()
+                Dim strLink As String = FnChkDBNull(datRow("link"), "String").Trim()
+                Dim strMnuType As String = FnChkDBNull(datRow("MnuType"), "String").Trim()
                 Dim strNavURL As String
 
                 If (strMnuType = "M") Then

@@ -485,6 +485,7 @@ Partial Public Class UL_PrdIRDetail_Add
         Dim ctrlNodeList As XmlNodeList
         Dim Divstr As String
         Try
+            strCtlName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For intCnt = 0 To DView.Count - 1
                 Divstr = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt)("Name"), strCtlName.Length + 2) & "']/PageCtlName"
                 ctrlNode = xmlDoc.SelectSingleNode(Divstr)

@@ -209,19 +209,19 @@ Partial Public Class UL_PrdIRDetail_View
 
             dsMenuDetl = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
 
-            If dsMenuDetl.Tables.Count > 0 Then
+            If dsMenuDetl.Tables.Count > 0 AndAlso dsMenuDetl.Tables(0).Rows.Count > 0 Then
 
                 With dsMenuDetl.Tables(0).Rows(0)
 
                     'Save the TtransUpLink
                     strMenuRefId = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim(), "String")
+                    HdnPageQryStrVal.Value = Trim(CStr(FnChkDBNull(.Item("MId"), "String"))) + "|"
+                    HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("ScrId"), "String"))) + "|"
+                    HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("MenuPath"), "String"))) + "|"
+                    HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("AccessRights"), "String")))
 
-                    strLink = FnChkDBNull(.Item("link").Trim(), "String")
-                    strMnuType = FnChkDBNull(.Item("MnuType").Trim(), "String")
+                    strLink = Trim(CStr(FnChkDBNull(.Item("link"), "String")))
+                    strMnuType = Trim(CStr(FnChkDBNull(.Item("MnuType"), "String")))
 
                     If strMnuType = "M" Then
                         ParentFullLink = strLink
@@ -254,19 +254,19 @@ Partial Public Class UL_PrdIRDetail_View
 
             dsMenuDetl = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
 
-            If dsMenuDetl.Tables.Count > 0 Then
+            If dsMenuDetl.Tables.Count > 0 AndAlso dsMenuDetl.Tables(0).Rows.Count > 0 Then
 
                 With dsMenuDetl.Tables(0).Rows(0)
 
                     'Save the TtransUpLink
                     strMenuRefId = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim(), "String")
+                    HdnPageQryStrVal.Value = Trim(CStr(FnChkDBNull(.Item("MId"), "String"))) + "|"
+                    HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("ScrId"), "String"))) + "|"
+                    HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("MenuPath"), "String"))) + "|"
+                    HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("AccessRights"), "String")))
 
-                    strLink = FnChkDBNull(.Item("link").Trim(), "String")
-                    strMnuType = FnChkDBNull(.Item("MnuType").Trim(), "String")
+                    strLink = Trim(CStr(FnChkDBNull(.Item("link"), "String")))
+                    strMnuType = Trim(CStr(FnChkDBNull(.Item("MnuType"), "String")))
 
                     If strMnuType = "M" Then
                         ParentFullLink = strLink

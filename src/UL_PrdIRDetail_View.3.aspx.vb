@@ -297,7 +297,7 @@ Partial Public Class UL_PrdIRDetail_View
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
-        Dim processChar As String
+        Dim processChar As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
         Try
 
             Dim xNodeList As XmlNodeList

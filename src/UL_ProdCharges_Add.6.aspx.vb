@@ -51,10 +51,11 @@ Partial Class UL_ProdCharges_Add
                 End If
                 dt = Nothing
             End If
-            ' The previous value must still be in the refilled list, because FindByValue returns
-            ' Nothing when it is absent. An empty previous value matches the "<Select>" entry
+            ' When the previous value is absent from the refilled list, FindByValue returns
+            ' Nothing and no item is marked. An empty previous value matches the "<Select>" entry
             ' added below.
-            ctrlName.Items.FindByValue(FnChkDBNull(lSelectedVal, "String")).Selected = True
+            Dim lPrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(lSelectedVal, "String"))
+            If Not IsNothing(lPrevItem) Then lPrevItem.Selected = True
 
         Catch
             Throw
@@ -77,13 +78,14 @@ Partial Class UL_ProdCharges_Add
                         ' The currency combo must already be filled, or FindByValue has nothing to
                         ' select.
                         CBOCyID.ClearSelection()
-                        CBOCyID.Items.FindByValue(KeyWordArr(4).ToString()).Selected = True
+                        Dim lCyItem As ListItem = CBOCyID.Items.FindByValue(KeyWordArr(4).ToString())
+                        If Not IsNothing(lCyItem) Then lCyItem.Selected = True
                     Case 5
                         TXTChrgID.Text = KeyWordArr(5).ToString()
                 End Select
             Next
 
-            If KeyWordArr.Length > 1 Then
+            If KeyWordArr.Length > 2 Then
                 ' Index 2 carries the action code. "C" stays "C" in ToolTxt but drives the toolbar
                 ' as "M", and an empty code becomes "Z".
                 Select Case KeyWordArr(2)
@@ -98,8 +100,8 @@ Partial Class UL_ProdCharges_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With no separator in the string, the mode falls back to "Z" without a toolbar
-                ' call.
+                ' With fewer than two separators in the string, the mode falls back to "Z" without
+                ' a toolbar call.
                 ToolTxt.Value = "Z"
             End If
 

@@ -148,14 +148,14 @@ Partial Public Class UL_ProdCharges_View
                 Dim StrOldKey, StrNewKey, StrScr As String
                 drTemp = DsTemp.Tables(0).Rows(0)
                 StrOldKey = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights"), "String").Trim
 
-                StrNewKey = FnChkDBNull(drTemp.Item("link").Trim, "String")
+                StrNewKey = FnChkDBNull(drTemp.Item("link"), "String").Trim
                 Dim StrMnuTyp As String
-                StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType").Trim, "String")
+                StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType"), "String").Trim
                 If StrMnuTyp = "M" Then
                     StrScr = StrNewKey
                 Else
@@ -182,14 +182,14 @@ Partial Public Class UL_ProdCharges_View
                 Dim StrOldKey, StrNewKey, StrScr As String
                 drTemp = DsTemp.Tables(0).Rows(0)
                 StrOldKey = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights"), "String").Trim
 
-                StrNewKey = FnChkDBNull(drTemp.Item("link").Trim, "String")
+                StrNewKey = FnChkDBNull(drTemp.Item("link"), "String").Trim
                 Dim StrMnuTyp As String
-                StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType").Trim, "String")
+                StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType"), "String").Trim
                 If StrMnuTyp = "M" Then
                     StrScr = StrNewKey
                 Else

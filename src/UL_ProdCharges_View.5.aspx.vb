@@ -277,6 +277,7 @@ Partial Public Class UL_ProdCharges_View
             Dim strNode As String
             Dim xmlSelNode As XmlNode
             Dim xmlSelNodeList As XmlNodeList
+            strScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             LOLen = DView.Count - 1
             For intLoop As Integer = 0 To LOLen
                 ' The control name is the "Name" value with the first strScrType.Length + 1

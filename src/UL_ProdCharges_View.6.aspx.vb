@@ -112,10 +112,10 @@ Partial Public Class UL_ProdCharges_View
                         StrDefFoc = "ok"
                         StrDefEvent = "ok"
                     Case "C", "A"
-                        ' Both the XML and the tag name are upper-cased, so the tag match ignores
-                        ' case. A business-rule exception on C or A becomes a yes/no confirmation
+                        ' The tag name is upper-cased, as the message's element names are. A
+                        ' business-rule exception on C or A becomes a yes/no confirmation
                         ' with the question appended to MSGVALUE.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             strBType = "yesno"
                             StrDefFoc = "yes"

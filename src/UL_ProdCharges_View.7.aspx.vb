@@ -75,7 +75,7 @@ Partial Public Class UL_ProdCharges_View
                         TXTChrgID.Text = SplitLst(5).ToString()
                 End Select
             Next
-            If SplitLst.Length > 1 Then
+            If SplitLst.Length > 2 Then
                 Select Case SplitLst(2)
                     ' "C" keeps "C" in ToolTxt but drives the toolbar as "M".
                     Case "C"

@@ -268,12 +268,12 @@ Partial Class UL_ProductEnt_Add
             If dsMnuList.Tables.Count > 0 Then
                 drMnuList = dsMnuList.Tables(0).Rows(0)
                 strSavPageQryStrVal = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drMnuList("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("AccessRights").Trim, "String")
-                strLinkDet = FnChkDBNull(drMnuList("link").Trim, "String")
-                strMnuType = FnChkDBNull(drMnuList("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = Trim(FnChkDBNull(drMnuList("MId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("ScrId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("MenuPath"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("AccessRights"), "String"))
+                strLinkDet = Trim(FnChkDBNull(drMnuList("link"), "String"))
+                strMnuType = Trim(FnChkDBNull(drMnuList("MnuType"), "String"))
                 If strMnuType = "M" Then
                     strLinkPath = strLinkDet
                 Else
@@ -304,12 +304,12 @@ Partial Class UL_ProductEnt_Add
             If dsMnuList.Tables.Count > 0 Then
                 drMnuList = dsMnuList.Tables(0).Rows(0)
                 strSavPageQryStrVal = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drMnuList("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("AccessRights").Trim, "String")
-                strLinkDet = FnChkDBNull(drMnuList("link").Trim, "String")
-                strMnuType = FnChkDBNull(drMnuList("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = Trim(FnChkDBNull(drMnuList("MId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("ScrId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("MenuPath"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("AccessRights"), "String"))
+                strLinkDet = Trim(FnChkDBNull(drMnuList("link"), "String"))
+                strMnuType = Trim(FnChkDBNull(drMnuList("MnuType"), "String"))
                 If strMnuType = "M" Then
                     strLinkPath = strLinkDet
                 Else

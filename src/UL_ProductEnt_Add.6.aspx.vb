@@ -597,6 +597,8 @@ Partial Public Class UL_ProductEnt_Add
 
         Try
 
+            strPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+
             For i = 0 To DView.Count - 1
 
                 strNodeTobeRefered = "DETAIL/Table[PageCtlName=" & "'" & Mid(DView(i)("Name"), strPageName.Length + 2) & "']/PageCtlName"

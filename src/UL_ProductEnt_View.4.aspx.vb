@@ -59,7 +59,7 @@ Partial Class UL_ProductEnt_View
         Dim strreturnvalue As Object
         Dim strtempscript As String
         Try
-            BTNIntParameters.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNIntParameters.Attributes.Add("onclick", "fnOnProcessStart();")
             strreturnvalue = FnUIEventRtnFuncs("BTNIntParameters", "ServerClick")
             If strreturnvalue <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNIntParameters"
@@ -188,18 +188,18 @@ Partial Class UL_ProductEnt_View
             dsProc = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, _
             FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If dsProc.Tables.Count > 0 Then
+            If dsProc.Tables.Count > 0 AndAlso dsProc.Tables(0).Rows.Count > 0 Then
                 drTmp = dsProc.Tables(0).Rows(0)
 
                 'Fetch the values from Sessions that has to be posted back to the OM
                 strTmp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drTmp("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("AccessRights").Trim, "String")
-                strnavPath = FnChkDBNull(drTmp("link").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drTmp("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("AccessRights"), "String").Trim
+                strnavPath = FnChkDBNull(drTmp("link"), "String").Trim
 
-                strMnuType = FnChkDBNull(drTmp("MnuType").Trim, "String")
+                strMnuType = FnChkDBNull(drTmp("MnuType"), "String").Trim
                 If strMnuType = "M" Then
                     strPath = strnavPath
                 Else
@@ -239,18 +239,18 @@ Partial Class UL_ProductEnt_View
             dsProc = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, _
            FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If dsProc.Tables.Count > 0 Then
+            If dsProc.Tables.Count > 0 AndAlso dsProc.Tables(0).Rows.Count > 0 Then
                 drTmp = dsProc.Tables(0).Rows(0)
 
                 'Fetch the values from Sessions that has to be posted back to the OM
                 strTmp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drTmp("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("AccessRights").Trim, "String")
-                strnavPath = FnChkDBNull(drTmp("link").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drTmp("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTmp("AccessRights"), "String").Trim
+                strnavPath = FnChkDBNull(drTmp("link"), "String").Trim
 
-                strMnuType = FnChkDBNull(drTmp("MnuType").Trim, "String")
+                strMnuType = FnChkDBNull(drTmp("MnuType"), "String").Trim
                 If strMnuType = "M" Then
                     strPath = strnavPath
                 Else

@@ -249,7 +249,10 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
             End If
             ' With nothing picked before, the saved value is "", which matches the "<Select>"
             ' entry added above, so the placeholder ends up selected.
-            ctrlName.Items.FindByValue(FnChkDBNull(iflagColValue, "String")).Selected = True
+            Dim liPrev As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(iflagColValue, "String"))
+            If Not IsNothing(liPrev) Then
+                liPrev.Selected = True
+            End If
         Catch
             Throw
         End Try
@@ -298,7 +301,7 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
                         TTNPrdID.Text = strArr(3).ToString
                 End Select
             Next
-            If strArr.Length > 1 Then
+            If strArr.Length > 2 Then
                 strAction = strArr(2)
                 Select Case strAction
                     ' Action "C" keeps "C" in ToolTxt but drives the toolbar as "M". An empty

@@ -147,15 +147,15 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
         Try
             dsTemp = New DataSet
             dsTemp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsTemp.Tables.Count > 0 Then
+            If dsTemp.Tables.Count > 0 AndAlso dsTemp.Tables(0).Rows.Count > 0 Then
                 drTemp = dsTemp.Tables(0).Rows(0)
                 strGetKeyVal = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drTemp("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("AccessRights").Trim, "String")
-                StrLink = FnChkDBNull(drTemp("link").Trim, "String")
-                StrMnuType = FnChkDBNull(drTemp("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drTemp("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("AccessRights"), "String").Trim
+                StrLink = FnChkDBNull(drTemp("link"), "String").Trim
+                StrMnuType = FnChkDBNull(drTemp("MnuType"), "String").Trim
                 If StrMnuType = "M" Then
                     StrLinkName = StrLink
                 Else
@@ -181,12 +181,12 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
             If dsTemp.Tables.Count > 0 Then
                 drTemp = dsTemp.Tables(0).Rows(0)
                 strGetKeyVal = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drTemp("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("AccessRights").Trim, "String")
-                StrLink = FnChkDBNull(drTemp("link").Trim, "String")
-                StrMnuType = FnChkDBNull(drTemp("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drTemp("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp("AccessRights"), "String").Trim
+                StrLink = FnChkDBNull(drTemp("link"), "String").Trim
+                StrMnuType = FnChkDBNull(drTemp("MnuType"), "String").Trim
                 If StrMnuType = "M" Then
                     StrLinkName = StrLink
                 Else

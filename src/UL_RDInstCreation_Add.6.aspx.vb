@@ -338,7 +338,7 @@ Partial Public Class UL_RDInstCreation_Add
     'To implement assign captions code
     '-----------------------------------------------------------
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim lenPnl As String
+        Dim lenPnl As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim intCnt As Integer
         Dim xmlCaptionNodes As XmlNodeList
         Dim xmlCtlNode As XmlNode

@@ -605,9 +605,12 @@ Partial Public Class UL_RDInstCreation_Add
                 End If
                 objDtTable = Nothing
             End If
-            ' The refreshed list must contain the earlier value. With no earlier selection, the
+            ' The earlier value is reselected when the refreshed list contains it. With no earlier selection, the
             ' empty value selects the "<Select>" entry added above.
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(strVarSelVal, "String"))).Selected = True
+            Dim objSelItem As ListItem = ctrlName.Items.FindByValue(CStr(FnChkDBNull(strVarSelVal, "String")))
+            If Not IsNothing(objSelItem) Then
+                objSelItem.Selected = True
+            End If
 
         Catch
             Throw
@@ -702,7 +705,7 @@ Partial Public Class UL_RDInstCreation_Add
                 End Select
             Next
 
-            If strKeyValsArr.Length > 1 Then
+            If strKeyValsArr.Length > 2 Then
                 strOprnTag = strKeyValsArr(2)
                 Select Case strOprnTag
                     ' ToolTxt keeps "C", but the toolbar itself is put in modify mode M.

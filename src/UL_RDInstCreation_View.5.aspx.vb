@@ -133,9 +133,9 @@ Partial Public Class UL_RDInstCreation_View
             strScrpt = "FnOpenWindow("
             For i = 0 To strArSp.Length - 1
                 If i <> strArSp.Length - 1 Then
-                    strScrpt = strScrpt & "'" & strArSp(i) & "',"
+                    strScrpt = strScrpt & "'" & HttpUtility.JavaScriptStringEncode(strArSp(i)) & "',"
                 Else
-                    strScrpt = strScrpt & "'" & strArSp(i) & "')"
+                    strScrpt = strScrpt & "'" & HttpUtility.JavaScriptStringEncode(strArSp(i)) & "')"
                 End If
             Next
 
@@ -316,19 +316,19 @@ Partial Public Class UL_RDInstCreation_View
 
             dsMnuDtl = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If dsMnuDtl.Tables.Count > 0 Then
+            If dsMnuDtl.Tables.Count > 0 AndAlso dsMnuDtl.Tables(0).Rows.Count > 0 Then
                 Dim DrMnu As DataRow
                 DrMnu = dsMnuDtl.Tables(0).Rows(0)
 
                 strFnName = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DrMnu.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DrMnu.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("AccessRights"), "String").Trim
 
-                StrLink = FnChkDBNull(DrMnu.Item("link").Trim, "String")
+                StrLink = FnChkDBNull(DrMnu.Item("link"), "String").Trim
 
-                StrFnOpenType = FnChkDBNull(DrMnu.Item("MnuType").Trim, "String")
+                StrFnOpenType = FnChkDBNull(DrMnu.Item("MnuType"), "String").Trim
                 If StrFnOpenType = "M" Then
                     StrFinalLnk = StrLink
                 Else
@@ -352,7 +352,7 @@ Partial Public Class UL_RDInstCreation_View
 
             dsMnuDtl = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If dsMnuDtl.Tables.Count > 0 Then
+            If dsMnuDtl.Tables.Count > 0 AndAlso dsMnuDtl.Tables(0).Rows.Count > 0 Then
                 Dim DrMnu As DataRow
                 DrMnu = dsMnuDtl.Tables(0).Rows(0)
 

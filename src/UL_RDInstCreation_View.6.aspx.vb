@@ -720,7 +720,7 @@ Partial Public Class UL_RDInstCreation_View
             Dim xmlNodeList As XmlNodeList
             Dim xmlNode As XmlNode
             Dim StrXSLNodePath As String
-            Dim pfxLen As String
+            Dim pfxLen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For i As Integer = 0 To DView.Count - 1
                 StrXSLNodePath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), pfxLen.Length + 2) & "']/PageCtlName"

@@ -95,7 +95,7 @@ Partial Public Class UL_RDInstCreation_View
                 Call FnRetriveFromDs()
                 Exit Function
             End If
-            StrScriptBlock = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & strType & "', 'Alert',true,'" & StrDefFocus & "','" & strDefEvent & "');"
+            StrScriptBlock = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & strType & "', 'Alert',true,'" & StrDefFocus & "','" & strDefEvent & "');"
             ShowMsgAfterTbAction = AfterTbAction And FnIsMsgTypeExist(UCase(Me.StrRtnErrMsg), UCase("Process"))
             If ShowMsgAfterTbAction = True Then
                 If Me.ViewState("ScrType") <> Nothing Then

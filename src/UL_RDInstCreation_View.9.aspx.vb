@@ -118,7 +118,10 @@ Partial Public Class UL_RDInstCreation_View
             End If
             ' strselvalue stays "" when nothing was selected, which is the value of the "<Select>"
             ' entry added above.
-            ctrlName.Items.FindByValue(FnChkDBNull(strselvalue, "String")).Selected = True
+            Dim selItem As WebControls.ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strselvalue, "String"))
+            If Not IsNothing(selItem) Then
+                selItem.Selected = True
+            End If
 
 
         Catch ex As Exception

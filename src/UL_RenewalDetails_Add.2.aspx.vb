@@ -480,7 +480,7 @@ Partial Public Class UL_RenewalDetails_Add
     ''' PageCtlCaption under it. Names with no matching node are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView) 'To assign captions to XML fields
-        Dim ptStrScrId As String
+        Dim ptStrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
 
             Dim i As Integer

@@ -395,15 +395,15 @@ Partial Public Class UL_RenewalDetails_View
         Try
             dsUpCrt = New DataSet
             dsUpCrt = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session.Item("evUsrId"), Session.Item("evJobRole"))
-            If dsUpCrt.Tables.Count > 0 Then
+            If dsUpCrt.Tables.Count > 0 AndAlso dsUpCrt.Tables(0).Rows.Count > 0 Then
                 RowMenu = dsUpCrt.Tables(0).Rows(0)
                 strTemPgQs = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(RowMenu.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("AccessRights").Trim, "String")
-                strLink = FnChkDBNull(RowMenu.Item("link").Trim, "String")
-                strMnuType = FnChkDBNull(RowMenu.Item("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(RowMenu.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("AccessRights"), "String").Trim
+                strLink = FnChkDBNull(RowMenu.Item("link"), "String").Trim
+                strMnuType = FnChkDBNull(RowMenu.Item("MnuType"), "String").Trim
                 If strMnuType = "M" Then
                     strLinkUp = strLink
                 Else

@@ -242,7 +242,7 @@ Partial Public Class UL_RenewalDetails_View
                         StrDefFocusBtn = "ok"
                         StrDefEventBtn = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnSettings = "yesno"
                             StrDefFocusBtn = "yes"
@@ -270,11 +270,11 @@ Partial Public Class UL_RenewalDetails_View
                 FnRetriveFromDs()
             Else
                 StrScpt = "<SCRIPT language='javascript'>" _
-                        + "FnDispMsg('" + StrRtnErrMsg + "','','','" + StrBtnSettings + "', " _
+                        + "FnDispMsg('" + System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnSettings + "', " _
                         + "'Alert',true,'" + StrDefFocusBtn + "','" + StrDefEventBtn + "','" & addinMsgLvel & "');"
 
                 ' Check with the Action Done(Process, Validation), Fire the Appropriate After Events after the Error Msg Ok Action
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         DisplayOption = ViewState("ScrType")
                     Else
@@ -286,7 +286,7 @@ Partial Public Class UL_RenewalDetails_View
                     End If
                     HdnScrType.Value = Trim(DisplayOption)
                     StrScpt = StrScpt + "FnAfterTBaction('" + Trim(DisplayOption) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ' On Validation Failure, Resume to the older Toolbar Buttons Sates
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then

@@ -453,7 +453,8 @@ Partial Public Class UL_SBInstCreation_View
                 dt = Nothing
             End If
             ' The earlier value is looked up again by value, not by position.
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrPrvVal, "String"))).Selected = True
+            Dim LstPrvItem As ListItem = ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrPrvVal, "String")))
+            If Not IsNothing(LstPrvItem) Then LstPrvItem.Selected = True
         Catch
             Throw
         End Try
@@ -523,7 +524,7 @@ Partial Public Class UL_SBInstCreation_View
                         CType(TXTAcctID, TextBox).Text = StrParts(5).ToString
                 End Select
             Next
-            If StrParts.Length > 1 Then
+            If StrParts.Length > 2 Then
                 StrCalled = StrParts(2)
                 ' Slot 2 is the toolbar mode. "C" is shown as "C", but the toolbar actions run in
                 ' "M" mode. An empty mode falls back to "Z", and any other mode is used as it
@@ -540,7 +541,7 @@ Partial Public Class UL_SBInstCreation_View
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With only one part there is no mode, so the toolbar mode is set to "Z" and no
+                ' With fewer than three parts there is no mode, so the toolbar mode is set to "Z" and no
                 ' toolbar action runs.
                 ToolTxt.Value = "Z"
             End If

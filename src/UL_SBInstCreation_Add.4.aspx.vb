@@ -151,13 +151,13 @@ Partial Public Class UL_SBInstCreation_Add : Inherits System.Web.UI.Page
                 Dim strWindow As String
                 Dim strLink As String
                 QryStr = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights").Trim, "String")
-                strLink = FnChkDBNull(dr("link").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights"), "String").Trim
+                strLink = FnChkDBNull(dr("link"), "String").Trim
                 Dim MenuType As String
-                MenuType = FnChkDBNull(dr("MnuType").Trim, "String")
+                MenuType = FnChkDBNull(dr("MnuType"), "String").Trim
                 If MenuType = "M" Then
                     strWindow = strLink
                 Else
@@ -186,13 +186,13 @@ Partial Public Class UL_SBInstCreation_Add : Inherits System.Web.UI.Page
                 Dim strWindow As String
                 Dim strLink As String
                 QryStr = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights").Trim, "String")
-                strLink = FnChkDBNull(dr("link").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights"), "String").Trim
+                strLink = FnChkDBNull(dr("link"), "String").Trim
                 Dim MenuType As String
-                MenuType = FnChkDBNull(dr("MnuType").Trim, "String")
+                MenuType = FnChkDBNull(dr("MnuType"), "String").Trim
                 If MenuType = "M" Then
                     strWindow = strLink
                 Else

@@ -507,9 +507,12 @@ Partial Public Class UL_SBInstCreation_Add
                 End If
                 DtList = Nothing
             End If
-            ' The previous value must exist in the new list. When nothing was selected, "" picks
-            ' "<Select>".
-            ctrlName.Items.FindByValue(FnChkDBNull(SelValue, "String")).Selected = True
+            ' The previous value is chosen again if it is in the new list. When nothing was
+            ' selected, "" picks "<Select>".
+            Dim SelItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(SelValue, "String"))
+            If Not IsNothing(SelItem) Then
+                SelItem.Selected = True
+            End If
         Catch
             Throw
         End Try
@@ -583,7 +586,7 @@ Partial Public Class UL_SBInstCreation_Add
                         CType(TXTAcctID, TextBox).Text = arrSplit(ConsAcctID).ToString()
                 End Select
             Next
-            If arrSplit.Length > 1 Then
+            If arrSplit.Length > 2 Then
                 SplMsg = arrSplit(2)
                 Select Case SplMsg
                     ' "C" runs the "M" toolbar action, but ToolTxt keeps "C".
@@ -598,7 +601,7 @@ Partial Public Class UL_SBInstCreation_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With only one part, ToolTxt is set to "Z" without running a toolbar action.
+                ' With fewer than three parts, ToolTxt is set to "Z" without running a toolbar action.
                 ToolTxt.Value = "Z"
             End If
 

@@ -257,16 +257,16 @@ Partial Public Class UL_SBInstCreation_View
             Dim strLink, strParentSc, strUplink, strMnuTyp, strQryPage As String
             dsUp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, _
             FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsUp.Tables.Count > 0 Then
+            If dsUp.Tables.Count > 0 AndAlso dsUp.Tables(0).Rows.Count > 0 Then
                 With dsUp.Tables(0).Rows(0)
                     strQryPage = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim(), "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim()
 
-                    strLink = FnChkDBNull(.Item("link").Trim(), "String")
-                    strMnuTyp = FnChkDBNull(.Item("MnuType").Trim(), "String")
+                    strLink = FnChkDBNull(.Item("link"), "String").Trim()
+                    strMnuTyp = FnChkDBNull(.Item("MnuType"), "String").Trim()
 
                     If (strMnuTyp = "M") Then
                         strUplink = strLink
@@ -290,16 +290,16 @@ Partial Public Class UL_SBInstCreation_View
             Dim dsUp As New DataSet
             Dim strLink, strParentSc, strUplink, strMnuTyp, strQryPage As String
             dsUp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsUp.Tables.Count > 0 Then
+            If dsUp.Tables.Count > 0 AndAlso dsUp.Tables(0).Rows.Count > 0 Then
                 With dsUp.Tables(0).Rows(0)
                     strQryPage = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim(), "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim()
 
-                    strLink = FnChkDBNull(.Item("link").Trim(), "String")
-                    strMnuTyp = FnChkDBNull(.Item("MnuType").Trim(), "String")
+                    strLink = FnChkDBNull(.Item("link"), "String").Trim()
+                    strMnuTyp = FnChkDBNull(.Item("MnuType"), "String").Trim()
 
                     If (strMnuTyp = "M") Then
                         strUplink = strLink

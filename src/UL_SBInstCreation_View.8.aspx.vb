@@ -243,7 +243,7 @@ Partial Class UL_SBInstCreation_View
                 Exit Function
             End If
             Dim StrScript As String
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" + StrBtnType + _
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" + StrBtnType + _
             "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + ScrMessage + "');"
 
 

@@ -63,7 +63,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             Dim arrErrmsgSplit() As String
             Dim BlnAllowContinue As Boolean = False
             StrMultMsgType = HdnErrMsgvalue.Value
-            If StrMultMsgType = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrMultMsgType = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -97,7 +97,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             If ViewState("IsFromEvent") <> "True" Then
 
                 If ToolTxt.Value = "C" Then
-                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If StrMultMsgType = "N" Then
                             BlnAllowContinue = True
                         ElseIf blnHasChildPage Then

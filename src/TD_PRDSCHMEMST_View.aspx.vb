@@ -404,7 +404,7 @@ Partial Public Class UL_SBInstCreation_View
             strRtnMsg = HdnErrMsgvalue.Value
             ' A "Y" answer to a BRExceptions message allows the override. The previous operation
             ' tag is then restored and the toolbar action run again.
-            If strRtnMsg = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) = True Then
+            If strRtnMsg = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -445,7 +445,7 @@ Partial Public Class UL_SBInstCreation_View
                 If Me.ViewState("IsFromEvent") <> "True" Then
 
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' For a Process message on "C", the answer "N" cancels. Otherwise,
                             ' when there is a child page, the operation tag is kept and the
                             ' previous action becomes "M".

@@ -378,7 +378,7 @@ Partial Public Class UL_FDInstCreation_Add
             strHdnErrMsgvalue = HdnErrMsgvalue.Value
             ' "Y" on a message of type BRExceptions allows the override and re-runs the toolbar
             ' action with the tag from before the message.
-            If ((strHdnErrMsgvalue = "Y") And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions"))) Then 'BRExceptions
+            If ((strHdnErrMsgvalue = "Y") And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions"))) Then 'BRExceptions
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -412,7 +412,7 @@ Partial Public Class UL_FDInstCreation_Add
                 ' After a Process-type message on "C": "N" cancels. Otherwise, if a child page
                 ' exists, the current tag is kept and the previous action becomes "M".
                 If (ToolTxt.Value = "C") Then
-                    If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                    If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                         If strHdnErrMsgvalue = "N" Then
                             blnMsgExecute = True
                         ElseIf blnHasChildPage Then

@@ -276,7 +276,7 @@ Partial Public Class UL_FDInstCreation_Add
                         ' With business-rule exceptions on create, add or edit, resource P038 is
                         ' added to the message and a yes/no box is shown. Its default event is
                         ' "no", so dismissing it does not go on.
-                        blnValue = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnValue = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnValue = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             MsgBoxtype = "yesno"
@@ -309,7 +309,7 @@ Partial Public Class UL_FDInstCreation_Add
                 ' literal. A quote in the message would otherwise break the script.
                 StrFinalMsg = "<SCRIPT language='javascript'>" & "FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(MsgBoxtype) & "', " & _
                                 "'" & "Alert" & "',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(MsgDefaultFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(MsgDefaultEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrMsgToShuttle) & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     Dim StrScrTyp As String
                     ' The screen type comes from ViewState when present. Otherwise it is "Y" for a
                     ' screen with a child page and "N" without one.
@@ -326,7 +326,7 @@ Partial Public Class UL_FDInstCreation_Add
 
                     StrFinalMsg = StrFinalMsg & "FnAfterTBaction('" & Trim(StrScrTyp) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                         ' On validation messages, the toolbar action from before the failed
                         ' attempt is restored and the toolbar is rebuilt. This keeps the buttons
                         ' in step with the unchanged record.

@@ -251,7 +251,7 @@ Partial Public Class UL_FDInstCreation_View
                         StrDefFocus = "ok"
                     Case "C", "A", "E", "P"
                         Dim blnIS_BRExp As Boolean
-                        blnIS_BRExp = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnIS_BRExp = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIS_BRExp Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnTyp = "yesno"
@@ -281,7 +281,7 @@ Partial Public Class UL_FDInstCreation_View
                 Call FnRetriveFromDs()
             Else
                 StrScript = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & StrChBxText & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
 
                     If Me.ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")
@@ -294,7 +294,7 @@ Partial Public Class UL_FDInstCreation_View
                     End If
                     HdnScrType.Value = Trim(ScrType)
                     StrScript = StrScript & "FnAfterTBaction('" & Trim(ScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then
                         ScrType = ViewState("ScrType")

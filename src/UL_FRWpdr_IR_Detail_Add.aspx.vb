@@ -100,7 +100,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
         Dim BlnFrmDirtySession As Boolean = False
         Try
             Dim FrmDirtyMsgInSession As String = HdnErrMsgvalue.Value
-            If FrmDirtyMsgInSession = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If FrmDirtyMsgInSession = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -133,7 +133,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
 
             If Me.ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If (FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process"))) Then
+                    If (FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process"))) Then
                         If FrmDirtyMsgInSession = "N" Then
                             BlnFrmDirtySession = True
                         ElseIf blnHasChildPage Then

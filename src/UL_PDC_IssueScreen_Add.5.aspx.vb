@@ -314,7 +314,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                     Case "C", "A", "E"
                         ' Business-rule exceptions on these actions turn the dialog into a yes/no
                         ' prompt, with the P038 resource text added to the message.
-                        blnChkMsgType = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnChkMsgType = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
 
                         If blnChkMsgType = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
@@ -343,7 +343,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 StrMsgExecute = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(strBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(strDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrCallVdnCtl) & "');"
                 ' Process messages call the after-toolbar script only when AfterTbAction is True.
                 ' Otherwise validation messages are checked next.
-                blnChkMsgType = AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))
+                blnChkMsgType = AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))
                 If blnChkMsgType = True Then
 
                     If Not (ViewState("ScrType") = Nothing) Then
@@ -358,7 +358,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                     HdnScrType.Value = Trim(StrScrType)
                     StrMsgExecute = StrMsgExecute + "FnAfterTBaction('" & Trim(StrScrType) & "');"
                 Else
-                    blnChkMsgType = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations"))
+                    blnChkMsgType = FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations"))
                     If blnChkMsgType = True Then
                         ' A validation message restores the previous toolbar action held in
                         ' ViewState, and the toolbar is rebuilt for the screen type.

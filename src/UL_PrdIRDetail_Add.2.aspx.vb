@@ -17,7 +17,7 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             Dim blnPopUpResult As Boolean = False
             Dim StrPopupAction As String = HdnErrMsgvalue.Value
-            If StrPopupAction = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrPopupAction = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -46,7 +46,7 @@ Partial Public Class UL_PrdIRDetail_Add
                 End If
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrPopupAction = "N" Then
                                 blnPopUpResult = True
                             ElseIf blnHasChildPage Then

@@ -271,7 +271,7 @@ Partial Public Class UL_PrdIRDetail_Add
             Else
                 strCall = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Msg) & "');"
 
-                If (AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process"))) = True Then
+                If (AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))) = True Then
                     Dim ScrTp As String
                     If Not Me.ViewState("ScrType") = Nothing Then
                         ScrTp = Me.ViewState("ScrType")
@@ -280,7 +280,7 @@ Partial Public Class UL_PrdIRDetail_Add
                     End If
                     HdnScrType.Value = Trim(ScrTp)
                     strCall += "FnAfterTBaction('" & Trim(ScrTp) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     Dim ScrTp As String
                     If Not Me.ViewState("ScrType") = Nothing Then

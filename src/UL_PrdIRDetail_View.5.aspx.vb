@@ -218,7 +218,7 @@ Partial Public Class UL_PrdIRDetail_View
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrBtnType = "ok" : StrDefFocus = "ok" : StrDefEvt = "ok"
                     Case "C", "A", "E"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvt = "no"
                         Else
@@ -239,7 +239,7 @@ Partial Public Class UL_PrdIRDetail_View
             Else
                 MsgBoxStr = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvt & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Errvalue) & "');"
 
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then
                         sScrType = ViewState("ScrType")
                     ElseIf blnHasChildPage Then
@@ -249,7 +249,7 @@ Partial Public Class UL_PrdIRDetail_View
                     End If
                     HdnScrType.Value = Trim(sScrType)
                     MsgBoxStr = MsgBoxStr & "FnAfterTBaction('" & Trim(sScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = ViewState("PreTBAction")
                     If ViewState("ScrType") <> Nothing Then
                         sScrType = ViewState("ScrType")

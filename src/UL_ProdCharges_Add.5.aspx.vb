@@ -112,7 +112,7 @@ Partial Public Class UL_ProdCharges_Add
                         DefFocus = "ok"
                         DefEvent = "ok"
                     Case "C", "A"
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             BtnTyp = "yesno"
                             DefFocus = "yes"
@@ -128,7 +128,7 @@ Partial Public Class UL_ProdCharges_Add
                 Call FnRetriveFromDs()
             Else
                 StrScrpt = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & BtnTyp & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "');"
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrScrType = Me.ViewState("ScrType")
                     Else
@@ -137,7 +137,7 @@ Partial Public Class UL_ProdCharges_Add
                     HdnScrType.Value = Trim(StrScrType)
                     StrScrpt = StrScrpt & "FnAfterTBaction('" & Trim(StrScrType) & "');"
                 Else
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ToolTxt.Value = Me.ViewState("PreTBAction")
                         If Me.ViewState("ScrType") <> Nothing Then
                             StrScrType = Me.ViewState("ScrType")

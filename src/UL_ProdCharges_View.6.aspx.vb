@@ -136,7 +136,7 @@ Partial Public Class UL_ProdCharges_View
                 StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & Global.System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & Global.System.Web.HttpUtility.JavaScriptStringEncode(strBType) & "', 'Alert',true,'" & Global.System.Web.HttpUtility.JavaScriptStringEncode(StrDefFoc) & "','" & Global.System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "');"
                 ' A Process message after a toolbar action hands the screen type to the client. It
                 ' uses the ViewState value, else Y for a page with a child page, else N.
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrScrType = CStr(Me.ViewState("ScrType"))
                     ElseIf blnHasChildPage = True Then
@@ -149,7 +149,7 @@ Partial Public Class UL_ProdCharges_View
                 Else
                     ' On a validation message, the toolbar text goes back to the action from
                     ' before the toolbar click, and the toolbar is rebuilt.
-                    If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) = True Then
+                    If FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) = True Then
                         ToolTxt.Value = CStr(Me.ViewState("PreTBAction"))
                         If Me.ViewState("ScrType") <> Nothing Then
                             StrScrType = CStr(Me.ViewState("ScrType"))

@@ -436,7 +436,7 @@ Partial Public Class UL_ProductEnt_Add
                     'This part executes only in a terminal continuation process in a stacking process by the user
                     'To execute child pages if the process is being terminated by the user
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then  'If the terminated process is user initiated
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then  'If the terminated process is user initiated
                             'Check if there is any pending Child Page and if SO Initiate THEM - Client Side
                             If blnHasChildPage = True Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")

@@ -209,7 +209,7 @@ Partial Class UL_ProductEnt_Add
                         DefEvent = "ok"
                         DefFocus = "ok"
                     Case "C", "A"
-                        Dim IsValMsgPresent As Boolean = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        Dim IsValMsgPresent As Boolean = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If IsValMsgPresent Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             BtnType = "yesno"
@@ -226,11 +226,11 @@ Partial Class UL_ProductEnt_Add
                 FnRetriveFromDs()
             Else
                 ErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + BtnType + "', 'Alert',true,'" + DefEvent + "','" + DefFocus + "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then strScrType = ViewState("ScrType") Else If blnHasChildPage Then strScrType = "Y" Else strScrType = "N"
                     HdnScrType.Value = Trim(strScrType)
                     ErrMsg = ErrMsg & "FnAfterTBaction('" & Trim(strScrType) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then strScrType = ViewState("ScrType") Else If blnHasChildPage Then strScrType = "Y" Else strScrType = "N"
                     HdnScrType.Value = Trim(strScrType)

@@ -66,7 +66,7 @@ Partial Class UL_RDInstCreation_Add
             ' "Y" answered to a BRExceptions message means the user chose to override. The
             ' previous toolbar action is run again, and the hidden value is cleared so a later
             ' postback does not repeat it.
-            If strPhyTB = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) = True Then
+            If strPhyTB = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 ' Me.blnAllowOverride sets the page field, not the local declared above. The local
                 ' is only set in the Process branch below, so this path never triggers
                 ' ProcCancelAction.
@@ -111,7 +111,7 @@ Partial Class UL_RDInstCreation_Add
                 ' button event keeps the screen state as it is and only clears the flag.
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' An "N" answer to a Process message on Commit cancels the action.
                             ' Otherwise, a page with child pages keeps its operation tag and falls
                             ' back to action "M".

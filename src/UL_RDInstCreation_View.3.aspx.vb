@@ -430,7 +430,7 @@ Partial Public Class UL_RDInstCreation_View
                     If ToolTxt.Value = "C" Then
                         ' After a "Process" message on create, a page with a child page keeps its
                         ' current tag and switches the previous action to "M".
-                        If Me.FnIsMsgTypeExist(UCase(Me.ViewState.Item("StrRtnErrMsg")), UCase("Process")) Then
+                        If Me.FnIsMsgTypeExist(Me.ViewState.Item("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage = True Then
                                 Me.ViewState.Item("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState.Item("PreTBAction") = "M"

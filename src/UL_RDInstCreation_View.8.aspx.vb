@@ -77,7 +77,7 @@ Partial Public Class UL_RDInstCreation_View
                         strDefEvent = "ok"
 
                     Case "C", "A"
-                        ShowConfirmbox = FnIsMsgTypeExist(UCase(Me.StrRtnErrMsg), UCase("BRExceptions"))
+                        ShowConfirmbox = FnIsMsgTypeExist(Me.StrRtnErrMsg, UCase("BRExceptions"))
                         If ShowConfirmbox = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             strType = "yesno"
@@ -96,7 +96,7 @@ Partial Public Class UL_RDInstCreation_View
                 Exit Function
             End If
             StrScriptBlock = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & strType & "', 'Alert',true,'" & StrDefFocus & "','" & strDefEvent & "');"
-            ShowMsgAfterTbAction = AfterTbAction And FnIsMsgTypeExist(UCase(Me.StrRtnErrMsg), UCase("Process"))
+            ShowMsgAfterTbAction = AfterTbAction And FnIsMsgTypeExist(Me.StrRtnErrMsg, UCase("Process"))
             If ShowMsgAfterTbAction = True Then
                 If Me.ViewState("ScrType") <> Nothing Then
                     ScrType = ViewState("ScrType")
@@ -111,7 +111,7 @@ Partial Public Class UL_RDInstCreation_View
                 StrScriptBlock = StrScriptBlock & "FnAfterTBaction('" & Trim(ScrType) & "');"
             Else
                 'If this is a validation error then redirect it to the particular tab/tool bar by itself.
-                ShowConfirmbox = FnIsMsgTypeExist(UCase(Me.StrRtnErrMsg), UCase("Validations"))
+                ShowConfirmbox = FnIsMsgTypeExist(Me.StrRtnErrMsg, UCase("Validations"))
                 If ShowConfirmbox = True Then
                     Me.ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Me.ViewState("ScrType") <> Nothing Then

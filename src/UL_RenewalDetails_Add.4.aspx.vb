@@ -242,7 +242,7 @@ Partial Public Class UL_RenewalDetails_Add
                         StrDefFocus = "ok"
                         StrJSMsg = "ok"
                     Case "C", "A", "E"
-                        blnUsrMsg = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnUsrMsg = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnUsrMsg = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             strDefEvent = "yesno"
@@ -272,7 +272,7 @@ Partial Public Class UL_RenewalDetails_Add
                 strAppAdd = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" +
                 HttpUtility.JavaScriptStringEncode(strDefEvent) + "', 'Alert',true,'" + HttpUtility.JavaScriptStringEncode(StrDefFocus) + "','" + HttpUtility.JavaScriptStringEncode(StrJSMsg) + "','" + HttpUtility.JavaScriptStringEncode(strMsg) + "');"
                 Dim StrTmpScrType As String
-                If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Not Me.ViewState("ScrType") = Nothing Then
                         StrTmpScrType = Me.ViewState("ScrType")
                     Else
@@ -284,7 +284,7 @@ Partial Public Class UL_RenewalDetails_Add
                     End If
                     Me.HdnScrType.Value = Trim(StrTmpScrType)
                     strAppAdd = strAppAdd + "FnAfterTBaction('" + HttpUtility.JavaScriptStringEncode(Trim(StrTmpScrType)) + "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     Me.ToolTxt.Value = Me.ViewState("PreTBAction")
                     If Not Me.ViewState("ScrType") = Nothing Then
                         StrTmpScrType = Me.ViewState("ScrType")

@@ -252,7 +252,7 @@ Partial Public Class UL_RenewalDetails_Add
             Dim blnMsgExecute As Boolean = False
             Dim strHdnErrMsgvalue As String = HdnErrMsgvalue.Value
             Dim Result() As String
-            If strHdnErrMsgvalue = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strHdnErrMsgvalue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -277,7 +277,7 @@ Partial Public Class UL_RenewalDetails_Add
                 End Select
             End If
             If ViewState("IsFromEvent") <> "True" Then
-                If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                     If strHdnErrMsgvalue = "N" Then
                         blnMsgExecute = True
                     ElseIf blnHasChildPage Then

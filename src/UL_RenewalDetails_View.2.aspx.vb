@@ -79,7 +79,7 @@ Partial Public Class UL_RenewalDetails_View
             Dim strReqdTask() As String
             Dim blnIsCancel As Boolean = False
             Dim strAllowOverRide As String = HdnErrMsgvalue.Value
-            If strAllowOverRide = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strAllowOverRide = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 Me.blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(Me.ViewState("PreTBAction")), False)
                 FnToolbarActions(Me.ToolTxt.Value.Trim, True)
@@ -111,7 +111,7 @@ Partial Public Class UL_RenewalDetails_View
 
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strAllowOverRide = "N" Then
                                 blnIsCancel = True
                             ElseIf Me.blnHasChildPage = True Then

@@ -33,7 +33,7 @@ Partial Public Class UL_SBInstCreation_Add
 			' VB's And does not short-circuit, so FnIsMsgTypeExist runs even when the answer is
 			' not "Y". Only a "Y" answer to a BRExceptions message allows the override and replays
 			' the pending toolbar action.
-			If StrMsgTyp = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) = True Then
+			If StrMsgTyp = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -77,7 +77,7 @@ Partial Public Class UL_SBInstCreation_Add
                 ' is reset then, and the toolbar state is left untouched.
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             ' An "N" answer to a Process message on the "C" action means cancel.
                             ' Any other answer on a page with a child page keeps the current
                             ' operation tag and moves the previous action to "M".

@@ -262,7 +262,7 @@ Partial Public Class UL_SBInstCreation_Add
                         ' Business-rule exceptions turn the message into a yes/no question with
                         ' "no" as the default event. The P038 resource text is appended to the
                         ' message.
-                        If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
+                        If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
@@ -289,7 +289,7 @@ Partial Public Class UL_SBInstCreation_Add
                 ' Every value is JavaScript-encoded because it is placed inside single-quoted
                 ' script arguments.
                 StrJscriptRtn = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(strConfirmmsg) & "');"
-                If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+                If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     ' The screen type falls back to "Y" or "N" depending on whether the screen has
                     ' child pages.
                     If ViewState("ScrType") <> Nothing Then
@@ -303,7 +303,7 @@ Partial Public Class UL_SBInstCreation_Add
                     End If
                     HdnScrType.Value = Trim(StrScrType)
                     StrJscriptRtn = StrJscriptRtn + "FnAfterTBaction('" & HttpUtility.JavaScriptStringEncode(Trim(StrScrType)) & "');"
-                ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+                ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                     ' On validation errors the toolbar is restored to the action before the failed
                     ' one and rebuilt.
                     ToolTxt.Value = ViewState("PreTBAction")

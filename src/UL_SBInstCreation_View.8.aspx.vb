@@ -213,7 +213,7 @@ Partial Class UL_SBInstCreation_View
                     Case "C", "A", "E"
                         ' To check whether "BRExceptions" type of message comes from BL.
                         Dim blnHasExceptionsMsg As Boolean
-                        blnHasExceptionsMsg = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
+                        blnHasExceptionsMsg = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnHasExceptionsMsg Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
@@ -247,7 +247,7 @@ Partial Class UL_SBInstCreation_View
             "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + ScrMessage + "');"
 
 
-            If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
+            If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                 Dim StrScrTyp As String
                 If ViewState("ScrType") <> Nothing Then
                     StrScrTyp = ViewState("ScrType")
@@ -258,7 +258,7 @@ Partial Class UL_SBInstCreation_View
                 End If
                 HdnScrType.Value = Trim(StrScrTyp)
                 StrScript = StrScript & "FnAfterTBaction('" & Trim(StrScrTyp) & "');"
-            ElseIf FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Validations")) Then
+            ElseIf FnIsMsgTypeExist(StrRtnErrMsg, UCase("Validations")) Then
                 ToolTxt.Value = ViewState("PreTBAction")
                 Dim StrScrTyp As String
                 If ViewState("ScrType") <> Nothing Then

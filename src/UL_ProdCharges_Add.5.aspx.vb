@@ -127,7 +127,7 @@ Partial Public Class UL_ProdCharges_Add
             If (Action = "E") And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 Call FnRetriveFromDs()
             Else
-                StrScrpt = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & BtnTyp & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "');"
+                StrScrpt = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnTyp & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) = True Then
                     If Me.ViewState("ScrType") <> Nothing Then
                         StrScrType = Me.ViewState("ScrType")

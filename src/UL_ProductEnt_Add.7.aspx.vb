@@ -225,7 +225,7 @@ Partial Class UL_ProductEnt_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                ErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + BtnType + "', 'Alert',true,'" + DefEvent + "','" + DefFocus + "');"
+                ErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnType + "', 'Alert',true,'" + DefEvent + "','" + DefFocus + "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then strScrType = ViewState("ScrType") Else If blnHasChildPage Then strScrType = "Y" Else strScrType = "N"
                     HdnScrType.Value = Trim(strScrType)

@@ -210,7 +210,7 @@ Partial Public Class UL_ProdCharges_Add
 
             DsUp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Session("evUsrId"), Session("evJobRole"))
 
-            If DsUp.Tables.Count > 0 Then
+            If DsUp.Tables.Count > 0 AndAlso DsUp.Tables(0).Rows.Count > 0 Then
                 DrFromdsUp = DsUp.Tables(0).Rows(0)
                 sFromScrId = HdnPageQryStrVal.Value
 

@@ -21,7 +21,7 @@ Partial Class UL_FDInstCreation_Add
             '----------------------------------------------------------------------------
             _SpName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString
             dsData = ObjOmMgr.FnGetUpMenuDetl(_SpName, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsData.Tables.Count > 0 Then
+            If dsData.Tables.Count > 0 AndAlso dsData.Tables(0).Rows.Count > 0 Then
                 ' Only the table count is checked, so the first table is expected to hold at least
                 ' one row.
                 drData = dsData.Tables(0).Rows(0)
@@ -75,7 +75,7 @@ Partial Class UL_FDInstCreation_Add
             ' Same steps as ProcBtnUp, but the top menu is fetched instead of the one directly
             ' above, under its own script key.
             dsData = ObjOmMgr.FnGetTopMenuDetl(_SpName, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsData.Tables.Count > 0 Then
+            If dsData.Tables.Count > 0 AndAlso dsData.Tables(0).Rows.Count > 0 Then
                 drData = dsData.Tables(0).Rows(0)
                 strTmpVar = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drData("MId"), "String").Trim() + "|"

@@ -206,7 +206,7 @@ Partial Public Class UL_PrdIRDetail_Add
 
             objOMEnuDs = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Session("evUsrId"), Session("evJobRole"))
             Dim datRow As DataRow
-            If objOMEnuDs.Tables.Count > 0 Then
+            If objOMEnuDs.Tables.Count > 0 AndAlso objOMEnuDs.Tables(0).Rows.Count > 0 Then
                 datRow = objOMEnuDs.Tables(0).Rows(0)
                 Dim strHdnTmp As String
                 strHdnTmp = HdnPageQryStrVal.Value
@@ -240,7 +240,7 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             objOMEnuDs = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Session("evUsrId"), Session("evJobRole"))
             Dim datRow As DataRow
-            If objOMEnuDs.Tables.Count > 0 Then
+            If objOMEnuDs.Tables.Count > 0 AndAlso objOMEnuDs.Tables(0).Rows.Count > 0 Then
                 datRow = objOMEnuDs.Tables(0).Rows(0)
                 Dim strHdnTmp As String
                 strHdnTmp = HdnPageQryStrVal.Value

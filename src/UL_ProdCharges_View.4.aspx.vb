@@ -143,7 +143,7 @@ Partial Public Class UL_ProdCharges_View
             Dim DsTemp As DataSet
             DsTemp = New DataSet
             DsTemp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsTemp.Tables.Count > 0 Then
+            If DsTemp.Tables.Count > 0 AndAlso DsTemp.Tables(0).Rows.Count > 0 Then
                 Dim drTemp As DataRow
                 Dim StrOldKey, StrNewKey, StrScr As String
                 drTemp = DsTemp.Tables(0).Rows(0)
@@ -177,7 +177,7 @@ Partial Public Class UL_ProdCharges_View
             Dim DsTemp As DataSet
             DsTemp = New DataSet
             DsTemp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsTemp.Tables.Count > 0 Then
+            If DsTemp.Tables.Count > 0 AndAlso DsTemp.Tables(0).Rows.Count > 0 Then
                 Dim drTemp As DataRow
                 Dim StrOldKey, StrNewKey, StrScr As String
                 drTemp = DsTemp.Tables(0).Rows(0)

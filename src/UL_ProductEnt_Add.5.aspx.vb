@@ -265,7 +265,7 @@ Partial Class UL_ProductEnt_Add
             Dim strMnuType As String
             Dim strCmdStr As String
             Dim strSavPageQryStrVal As String
-            If dsMnuList.Tables.Count > 0 Then
+            If dsMnuList.Tables.Count > 0 AndAlso dsMnuList.Tables(0).Rows.Count > 0 Then
                 drMnuList = dsMnuList.Tables(0).Rows(0)
                 strSavPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = Trim(FnChkDBNull(drMnuList("MId"), "String")) + "|"
@@ -301,7 +301,7 @@ Partial Class UL_ProductEnt_Add
             Dim strMnuType As String
             Dim strCmdStr As String
             Dim strSavPageQryStrVal As String
-            If dsMnuList.Tables.Count > 0 Then
+            If dsMnuList.Tables.Count > 0 AndAlso dsMnuList.Tables(0).Rows.Count > 0 Then
                 drMnuList = dsMnuList.Tables(0).Rows(0)
                 strSavPageQryStrVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = Trim(FnChkDBNull(drMnuList("MId"), "String")) + "|"

@@ -178,7 +178,7 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
         Try
             dsTemp = New DataSet
             dsTemp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsTemp.Tables.Count > 0 Then
+            If dsTemp.Tables.Count > 0 AndAlso dsTemp.Tables(0).Rows.Count > 0 Then
                 drTemp = dsTemp.Tables(0).Rows(0)
                 strGetKeyVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTemp("MId"), "String").Trim + "|"

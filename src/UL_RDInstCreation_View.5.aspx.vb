@@ -357,14 +357,14 @@ Partial Public Class UL_RDInstCreation_View
                 DrMnu = dsMnuDtl.Tables(0).Rows(0)
 
                 strFnName = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DrMnu.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DrMnu.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("AccessRights"), "String").Trim
 
-                StrLink = FnChkDBNull(DrMnu.Item("link").Trim, "String")
+                StrLink = FnChkDBNull(DrMnu.Item("link"), "String").Trim
 
-                StrFnOpenType = FnChkDBNull(DrMnu.Item("MnuType").Trim, "String")
+                StrFnOpenType = FnChkDBNull(DrMnu.Item("MnuType"), "String").Trim
                 If StrFnOpenType = "M" Then
                     StrFinalLnk = StrLink
                 Else

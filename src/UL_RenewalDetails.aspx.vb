@@ -38,19 +38,19 @@ Partial Class UL_RenewalDetails_View
             Dim drwscrid As DataRow
             Dim strLink, strMnuTyp, LnkWthQryStr, strscrid1, strOpnFunc As String
             dsTopStatic = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), Session("evJobRole"))
-            If dsTopStatic.Tables.Count > 0 Then
+            If dsTopStatic.Tables.Count > 0 AndAlso dsTopStatic.Tables(0).Rows.Count > 0 Then
                 drwscrid = dsTopStatic.Tables(0).Rows(0)
                 ' The hidden field holds menu id|screen id|menu path|access rights, read elsewhere
                 ' by positions 1 to 4. It is saved here because the lines below overwrite it with
                 ' the target menu's values only so those positions can be read, and then put it
                 ' back.
                 strscrid1 = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drwscrid("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwscrid("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwscrid("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwscrid("AccessRights").Trim, "String")
-                strLink = FnChkDBNull(drwscrid("link").Trim, "String")
-                strMnuTyp = FnChkDBNull(drwscrid("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drwscrid("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwscrid("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwscrid("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwscrid("AccessRights"), "String").Trim
+                strLink = FnChkDBNull(drwscrid("link"), "String").Trim
+                strMnuTyp = FnChkDBNull(drwscrid("MnuType"), "String").Trim
                 ' Menu type "M" links are used as they are. Every other type gets access rights,
                 ' menu id, screen id and menu path appended as ACR, MID, SCR and MPT.
                 If strMnuTyp = "M" Then

@@ -484,7 +484,7 @@ Partial Public Class UL_RenewalDetails_Add
 
     ''' <summary>Opens the menu row's link (with ACR, MID, SCR and MPT unless it is a menu) through FnLinkUp.</summary>
     Private Sub ProcLinkToMenu(ByVal dsMenu As DataSet, ByVal ScriptKey As String)
-        If dsMenu.Tables.Count = 0 Then Exit Sub
+        If dsMenu.Tables.Count = 0 OrElse dsMenu.Tables(0).Rows.Count = 0 Then Exit Sub
         Dim drMenu As DataRow = dsMenu.Tables(0).Rows(0)
         Dim strLink As String = FnChkDBNull(drMenu("link"), "String")
         If FnChkDBNull(drMenu("MnuType"), "String") <> "M" Then

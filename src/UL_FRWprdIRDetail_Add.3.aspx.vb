@@ -666,7 +666,7 @@ Partial Class UL_FRWprdIRDetail_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strEntName As String
+        Dim strEntName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim LxmlNodList As XmlNodeList, LxmlNod As XmlNode, LstrXpath As String
 

@@ -682,7 +682,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim intRow As Integer
             Dim nodeCaptions As XmlNodeList

@@ -792,7 +792,7 @@ Partial Class UL_RenewalDetails_View
     ''' This procedure calls the XMLDOCUMENT CREATION page
     '''</remarks>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strEtrCtlPrefix As String
+        Dim strEtrCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim lamPgCtlCaptions As XmlNodeList, lamPgCtlCaptn As XmlNode, lamPgCltCaptnNodeCount As Integer
             Dim strXPath As String

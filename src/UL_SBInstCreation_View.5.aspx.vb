@@ -783,7 +783,7 @@ EventExit:
 
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
-        Dim StrCtlPrefix As String
+        Dim StrCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
         Try
             For each_Rowcnt As Integer = 0 To DView.Count - 1

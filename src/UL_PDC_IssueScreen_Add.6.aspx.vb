@@ -385,7 +385,8 @@ Partial Class UL_PDC_IssueScreen_Add
                 End If
                 datatab = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrholdVal, "String")).Selected = True
+            Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(StrholdVal, "String"))
+            If Not IsNothing(PrevItem) Then PrevItem.Selected = True
         Catch
             Throw
         End Try

@@ -366,10 +366,11 @@ Partial Public Class UL_PrdIRDetail_View
                     End If
                 End With
             End If
-            ' The earlier selected value must still be in the refilled list, or FindByValue
-            ' returns Nothing and this line throws. On the first fill the value is "", which
+            ' The earlier selected value is selected again when it is still in the refilled list;
+            ' otherwise nothing is. On the first fill the value is "", which
             ' matches the "<Select>" item.
-            ctrlName.Items.FindByValue(FnChkDBNull(strhidSub, "String")).Selected = True
+            Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strhidSub, "String"))
+            If Not IsNothing(PrevItem) Then PrevItem.Selected = True
         Catch
             Throw
         End Try

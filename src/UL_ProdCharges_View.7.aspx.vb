@@ -45,7 +45,8 @@ Partial Public Class UL_ProdCharges_View
                 End If
                 Cmbdt = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String"))
+            If Not IsNothing(PrevItem) Then PrevItem.Selected = True
 
         Catch
             Throw

@@ -566,7 +566,8 @@ Partial Public Class UL_RenewalDetails_View
                 ctrlName.Items.Add(New ListItem(dr(0), dr(If(ds.Tables(0).Columns.Count > 1, 1, 0))))
             Next
         End If
-        ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String")).Selected = True
+        Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String"))
+        If Not IsNothing(PrevItem) Then PrevItem.Selected = True
     End Function
 #End Region
 

@@ -469,7 +469,7 @@ Partial Class UL_PDC_IssueScreen_Add
                 End Select
             Next
 
-            If StrArr.Length > 1 Then
+            If StrArr.Length > 2 Then
                 Dim StrAction As String
                 StrAction = StrArr(2)
                 Select Case StrAction
@@ -486,7 +486,7 @@ Partial Class UL_PDC_IssueScreen_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With no separator in the key string, the action is "Z" and no toolbar action
+                ' With fewer than three parts in the key string, the action is "Z" and no toolbar action
                 ' runs.
                 ToolTxt.Value = "Z"
             End If

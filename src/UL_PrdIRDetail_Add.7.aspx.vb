@@ -578,7 +578,7 @@ Partial Public Class UL_PrdIRDetail_Add
                 End Select
             Next
 
-            If StrArrRetVal.Length > 1 Then
+            If StrArrRetVal.Length > 2 Then
                 ' "C" keeps ToolTxt as "C" but runs the toolbar as "M". An empty code becomes "Z".
                 Select Case StrArrRetVal(2)
                     Case "C"

@@ -392,7 +392,7 @@ Partial Public Class UL_ProductEnt_Add
                         CType(TTNPrdID, TextBox).Text = strWords(3).ToString
                 End Select
             Next
-            If strWords.Length > 1 Then
+            If strWords.Length > 2 Then
                 Dim strTemp As String
                 strTemp = strWords(2)
                 Select Case strTemp  'Checking which action is been passed

@@ -202,7 +202,7 @@ Partial Public Class UL_RDInstCreation_View
                         TXTAcctID.Text = ArySession(5).ToString
                 End Select
             Next
-            If ArySession.Length > 1 Then
+            If ArySession.Length > 2 Then
                 StrFrmLoadFlg = ArySession(2)
                 Select Case StrFrmLoadFlg
                     ' "C" is kept in ToolTxt, but the toolbar is set up as for "M".
@@ -219,7 +219,7 @@ Partial Public Class UL_RDInstCreation_View
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With no separator in KeyWords, the page falls back to "Z" and the toolbar is not
+                ' With fewer than three parts in KeyWords, the page falls back to "Z" and the toolbar is not
                 ' set up.
                 ToolTxt.Value = "Z"
                 Return Nothing

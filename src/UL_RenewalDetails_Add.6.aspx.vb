@@ -450,7 +450,7 @@ Partial Public Class UL_RenewalDetails_Add
                 Case 5 : TXTOldAcctID.Text = strKeywords(5)
             End Select
         Next
-        If strKeywords.Length > 1 Then
+        If strKeywords.Length > 2 Then
             Select Case strKeywords(2)
                 Case "C"
                     ToolTxt.Value = strKeywords(2)

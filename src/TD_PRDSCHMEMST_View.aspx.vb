@@ -316,7 +316,7 @@ Partial Public Class UL_SBInstCreation_View
         Try
             Dim objFromFunctions As Object
             Dim StrMyScript As String
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             objFromFunctions = FnUIEventRtnFuncs("btnHidden", "ServerClick")
 
             If objFromFunctions <> "-1" Then

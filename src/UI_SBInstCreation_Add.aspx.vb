@@ -323,7 +323,7 @@ Partial Public Class UL_SBInstCreation_Add
     End Sub
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim ObjValue As Object = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' The same "-1" success rule applies. IsFromEvent records "True#" followed by the name
             ' of the control that raised the event.

@@ -291,7 +291,7 @@ Partial Public Class UL_FDInstCreation_Add
 
             Dim ObjResult As Object
             Dim StrUIValue As String
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             ObjResult = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' A result other than "-1" marks the event as "True#btnHidden". When the message is
             ' closed, that value is split on "#": IsFromEvent becomes "True" and focus goes to

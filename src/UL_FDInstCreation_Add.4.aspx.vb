@@ -199,7 +199,7 @@ Partial Public Class UL_FDInstCreation_Add
 
     Private Sub BTNMaturityAmt_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNMaturityAmt.ServerClick
         Try
-            BTNMaturityAmt.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNMaturityAmt.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim strSplVal2 As String
             Dim SplFuncName2 As Object
             SplFuncName2 = FnUIEventRtnFuncs("BTNMaturityAmt", "ServerClick")
@@ -225,7 +225,7 @@ Partial Public Class UL_FDInstCreation_Add
     End Sub
     Private Sub BTNintparam_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNintparam.ServerClick
         Try
-            BTNintparam.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim strSplVal2, scrFuncName2 As String
             Dim SplFuncName2 As Object
             SplFuncName2 = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
@@ -254,7 +254,7 @@ Partial Public Class UL_FDInstCreation_Add
     End Sub
     Private Sub BTNRateofInt_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNRateofInt.ServerClick
         Try
-            BTNRateofInt.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim strSplVal2 As String
             Dim SplFuncName2 As Object
             SplFuncName2 = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")

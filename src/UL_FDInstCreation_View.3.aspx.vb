@@ -298,7 +298,7 @@ Partial Public Class UL_FDInstCreation_View
         Dim ShowPBstring As String
         Try
             'Event Handler for Each Server Control
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             'Calling Generic Function for User Defined events
             ReturnVal = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' A non "-1" result marks the event source in ViewState, shows the message page and

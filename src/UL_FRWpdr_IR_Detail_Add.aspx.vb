@@ -22,7 +22,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
 
     Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim BtnRtnValue As Object = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             If BtnRtnValue <> "-1" Then
                 Me.ViewState("IsFromEvent") = "True" & "#" & "btnHidden"

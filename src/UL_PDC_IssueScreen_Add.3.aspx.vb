@@ -286,7 +286,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
         Dim StrOMSplScript As String
         Try
 
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             StrRetMsg = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             'STOPS EXECUTING AND REDIRECTS TO MSG PAGE IF THE SERVICE CALL RETURNS ERROR
             If StrRetMsg <> "-1" Then

@@ -250,7 +250,7 @@ Partial Public Class UL_ProdCharges_Add
     End Sub
     Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim objTTCSrcpt As Object 'To assign any Server side script from Code txn.
             objTTCSrcpt = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Any value other than "-1" shows a message. "True#btnHidden" records that an event

@@ -274,7 +274,7 @@ Partial Public Class UL_ProdCharges_View
         Dim l_objResult As Object
         Dim l_strScript As String
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             l_objResult = Me.FnUIEventRtnFuncs("btnHidden", "ServerClick")
             If l_objResult <> "-1" Then
                 ' The "True#btnHidden" marker lets btnHdnErrMsg_ServerClick return focus to this

@@ -286,7 +286,7 @@ Partial Public Class UL_ProductEnt_Add
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
             ''Hidden button is required to fire by itself (on click of itself) from Custom functions
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
 
             Dim CusReturn As Object  'To collect the return value from validation function
             Dim strSPLValue As String  'To collect special function Value

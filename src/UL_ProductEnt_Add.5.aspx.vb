@@ -92,7 +92,7 @@ Partial Class UL_ProductEnt_Add
     Private Sub BTNIntParameters_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNIntParameters.ServerClick
         Try
             Dim strSplfunctionValue As String
-            BTNIntParameters.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNIntParameters.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim result As Object = FnUIEventRtnFuncs("BTNIntParameters", "ServerClick")
             If result <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNIntParameters"

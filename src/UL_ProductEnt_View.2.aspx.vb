@@ -67,7 +67,7 @@ Partial Class UL_ProductEnt_View
         Dim Rtn_Val As Object
         Dim strOMSplValue As String
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
 
             Rtn_Val = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Any result other than "-1" means the event produced a message, so the rest of

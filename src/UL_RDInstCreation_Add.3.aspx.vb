@@ -332,7 +332,7 @@ Partial Public Class UL_RDInstCreation_Add
         Dim ValidScript As String
 
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
 
             objErrCol = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' On failure the event source is kept as "True#btnHidden" before the message page is

@@ -405,7 +405,7 @@ Partial Class UL_RDInstCreation_Add
         Dim Stroscript As String
         Try
 
-            BTNMaturityAmt.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNMaturityAmt.Attributes.Add("onclick", "fnOnProcessStart();")
             ' Same pattern as TXTCusID. A message returns focus to BTNMaturityAmt.
             strOMRetFuncs = FnUIEventRtnFuncs("BTNMaturityAmt", "ServerClick")
             If strOMRetFuncs <> "-1" Then 'OM returned Exception Msg do exception Process
@@ -432,7 +432,7 @@ Partial Class UL_RDInstCreation_Add
         Dim Stroscript As String
         Try
 
-            BTNintparam.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
             strOMRetFuncs = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
             If strOMRetFuncs <> "-1" Then 'OM returned Exception Msg do exception Process
                 ViewState("IsFromEvent") = "True#BTNintparam"
@@ -462,7 +462,7 @@ Partial Class UL_RDInstCreation_Add
         Dim Stroscript As String
         Try
 
-            BTNRateofInt.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
             ' Same pattern as TXTCusID. A message returns focus to BTNRateofInt.
             strOMRetFuncs = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
             If strOMRetFuncs <> "-1" Then 'OM returned Exception Msg do exception Process

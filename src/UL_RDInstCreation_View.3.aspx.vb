@@ -277,7 +277,7 @@ Partial Public Class UL_RDInstCreation_View
 
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim objResult As Object
             objResult = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Any result other than "-1" stops the normal refresh. The "True#btnHidden" marker

@@ -152,7 +152,7 @@ Partial Public Class UL_RDInstCreation_View
 
     Private Sub BTNintparam_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNintparam.ServerClick
         Try
-            BTNintparam.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim objVal As Object = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
 
             If objVal <> "-1" Then
@@ -180,7 +180,7 @@ Partial Public Class UL_RDInstCreation_View
 
     Private Sub BTNRateofInt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNRateofInt.ServerClick
         Try
-            BTNRateofInt.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim objVal As Object = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
 
             If objVal <> "-1" Then

@@ -323,7 +323,7 @@ Partial Public Class UL_RenewalDetails_Add
     ''' <summary>A button answered by the OM (rate, maturity, interest parameters): the reply fills the page, a refusal shows its message.</summary>
     Private Sub ProcButtonEvent(ByVal Btn As System.Web.UI.HtmlControls.HtmlInputButton)
         Try
-            Btn.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            Btn.Attributes.Add("onclick", "fnOnProcessStart();")
             If FnUIEventRtnFuncs(Btn.ID, "ServerClick") <> "-1" Then
                 ViewState("IsFromEvent") = "True#" & Btn.ID
                 FnShowMsgPage(ToolTxt.Value.Trim, False)

@@ -190,7 +190,7 @@ Partial Public Class UL_RenewalDetails_View
         Dim Onclicked As Object  'Holds the Returned value from OMMgr.UIEvent
         Dim strScript As String
         Try
-            BTNROint.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNROint.Attributes.Add("onclick", "fnOnProcessStart();")
 
             '*************Call Ommgr.UIEvetRtnFunc*********************
             '*************Remove this call if your are using button behind code*******
@@ -233,7 +233,7 @@ Partial Public Class UL_RenewalDetails_View
         Dim Onclicked As Object  'Holds the Returned value from OMMgr.UIEvent
         Dim strScript As String
         Try
-            BTNintparam.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
 
             '*************Call Ommgr.UIEvetRtnFunc*********************
             '*************Remove this call if your are using button behind code*******

@@ -382,7 +382,7 @@ Partial Public Class UL_SBInstCreation_Add
     End Sub
     Private Sub BTNintparam_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNintparam.ServerClick
         Try
-            BTNintparam.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim varResult As Object
             varResult = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
             If varResult <> "-1" Then
@@ -409,7 +409,7 @@ Partial Public Class UL_SBInstCreation_Add
     End Sub
     Private Sub BTNRateofInt_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNRateofInt.ServerClick
         Try
-            BTNRateofInt.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim varResult As Object
             ' Same flow as the customer field, with the button ID carried in the flag.
             varResult = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")

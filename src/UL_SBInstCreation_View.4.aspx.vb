@@ -89,7 +89,7 @@ Partial Public Class UL_SBInstCreation_View
     Private Sub BTNintparam_ServerClick(sender As Object, e As System.EventArgs) Handles BTNintparam.ServerClick
         Try
 
-            BTNintparam.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim objEvent As Object
             objEvent = FnUIEventRtnFuncs("BTNintparam", "ServerClick") '//Before Clicking on any user button
             If objEvent <> "-1" Then
@@ -118,7 +118,7 @@ Partial Public Class UL_SBInstCreation_View
     Private Sub BTNRateofInt_ServerClick(sender As Object, e As System.EventArgs) Handles BTNRateofInt.ServerClick
         Try
 
-            BTNRateofInt.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim objEvent As Object
             objEvent = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick") '//Before Clicking on any user button
             If objEvent <> "-1" Then

@@ -233,7 +233,7 @@ Partial Public Class UL_PrdIRDetail_Add
 
             XNode = XmlDoc.SelectSingleNode("ERRMSG")
             If XNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XmlDoc, StrBtnType, StrDefFocus, StrDefEvent)
+                FnMsgBoxSettings(XmlDoc, StrBtnType, StrDefEvent, StrDefFocus)
             Else
                 Select Case Action
                     Case "F", "V", "D"

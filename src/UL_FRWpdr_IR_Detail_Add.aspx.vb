@@ -22,7 +22,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
 
     Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim BtnRtnValue As Object = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             If BtnRtnValue <> "-1" Then
                 Me.ViewState("IsFromEvent") = "True" & "#" & "btnHidden"
@@ -100,7 +100,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
         Dim BlnFrmDirtySession As Boolean = False
         Try
             Dim FrmDirtyMsgInSession As String = HdnErrMsgvalue.Value
-            If FrmDirtyMsgInSession = "Y" And FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If FrmDirtyMsgInSession = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -133,7 +133,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
 
             If Me.ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
-                    If (FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process"))) Then
+                    If (FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process"))) Then
                         If FrmDirtyMsgInSession = "N" Then
                             BlnFrmDirtySession = True
                         ElseIf blnHasChildPage Then
@@ -318,15 +318,15 @@ Partial Public Class UL_FRWprdIRDetail_Add
             Dim DsUpMenu As New DataSet
             Dim DsUpRow As DataRow
             DsUpMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsUpMenu.Tables.Count > 0 Then
+            If DsUpMenu.Tables.Count > 0 AndAlso DsUpMenu.Tables(0).Rows.Count > 0 Then
                 DsUpRow = DsUpMenu.Tables(0).Rows(0)
                 Dim StrQSTemp As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DsUpRow.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("AccessRights").Trim, "String")
-                Dim StrPageExeLink As String = FnChkDBNull(DsUpRow.Item("link").Trim, "String")
-                Dim StrMnuType As String = FnChkDBNull(DsUpRow.Item("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DsUpRow.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("AccessRights"), "String").Trim
+                Dim StrPageExeLink As String = FnChkDBNull(DsUpRow.Item("link"), "String").Trim
+                Dim StrMnuType As String = FnChkDBNull(DsUpRow.Item("MnuType"), "String").Trim
                 Dim StrScript As String
                 Dim StrFinalUpPage As String
                 If StrMnuType = "M" Then

@@ -385,7 +385,8 @@ Partial Class UL_PDC_IssueScreen_Add
                 End If
                 datatab = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrholdVal, "String")).Selected = True
+            Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(StrholdVal, "String"))
+            If Not IsNothing(PrevItem) Then PrevItem.Selected = True
         Catch
             Throw
         End Try
@@ -468,7 +469,7 @@ Partial Class UL_PDC_IssueScreen_Add
                 End Select
             Next
 
-            If StrArr.Length > 1 Then
+            If StrArr.Length > 2 Then
                 Dim StrAction As String
                 StrAction = StrArr(2)
                 Select Case StrAction
@@ -485,7 +486,7 @@ Partial Class UL_PDC_IssueScreen_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With no separator in the key string, the action is "Z" and no toolbar action
+                ' With fewer than three parts in the key string, the action is "Z" and no toolbar action
                 ' runs.
                 ToolTxt.Value = "Z"
             End If

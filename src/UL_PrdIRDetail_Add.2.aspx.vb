@@ -17,7 +17,7 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             Dim blnPopUpResult As Boolean = False
             Dim StrPopupAction As String = HdnErrMsgvalue.Value
-            If StrPopupAction = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If StrPopupAction = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -46,7 +46,7 @@ Partial Public Class UL_PrdIRDetail_Add
                 End If
                 If ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrPopupAction = "N" Then
                                 blnPopUpResult = True
                             ElseIf blnHasChildPage Then
@@ -206,16 +206,16 @@ Partial Public Class UL_PrdIRDetail_Add
 
             objOMEnuDs = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Session("evUsrId"), Session("evJobRole"))
             Dim datRow As DataRow
-            If objOMEnuDs.Tables.Count > 0 Then
+            If objOMEnuDs.Tables.Count > 0 AndAlso objOMEnuDs.Tables(0).Rows.Count > 0 Then
                 datRow = objOMEnuDs.Tables(0).Rows(0)
                 Dim strHdnTmp As String
                 strHdnTmp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(datRow("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("AccessRights").Trim(), "String")
-                Dim strLink As String = FnChkDBNull(datRow("link").Trim(), "String")
-                Dim strMnuType As String = FnChkDBNull(datRow("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(datRow("MId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("ScrId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("MenuPath"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("AccessRights"), "String").Trim()
+                Dim strLink As String = FnChkDBNull(datRow("link"), "String").Trim()
+                Dim strMnuType As String = FnChkDBNull(datRow("MnuType"), "String").Trim()
                 Dim strNavURL As String
 
                 If (strMnuType = "M") Then
@@ -240,16 +240,16 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             objOMEnuDs = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Session("evUsrId"), Session("evJobRole"))
             Dim datRow As DataRow
-            If objOMEnuDs.Tables.Count > 0 Then
+            If objOMEnuDs.Tables.Count > 0 AndAlso objOMEnuDs.Tables(0).Rows.Count > 0 Then
                 datRow = objOMEnuDs.Tables(0).Rows(0)
                 Dim strHdnTmp As String
                 strHdnTmp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(datRow("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(datRow("AccessRights").Trim(), "String")
-                Dim strLink As String = FnChkDBNull(datRow("link").Trim(), "String")
-                Dim strMnuType As String = FnChkDBNull(datRow("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(datRow("MId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("ScrId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("MenuPath"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(datRow("AccessRights"), "String").Trim()
+                Dim strLink As String = FnChkDBNull(datRow("link"), "String").Trim()
+                Dim strMnuType As String = FnChkDBNull(datRow("MnuType"), "String").Trim()
                 Dim strNavURL As String
 
                 If (strMnuType = "M") Then

@@ -143,19 +143,19 @@ Partial Public Class UL_ProdCharges_View
             Dim DsTemp As DataSet
             DsTemp = New DataSet
             DsTemp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsTemp.Tables.Count > 0 Then
+            If DsTemp.Tables.Count > 0 AndAlso DsTemp.Tables(0).Rows.Count > 0 Then
                 Dim drTemp As DataRow
                 Dim StrOldKey, StrNewKey, StrScr As String
                 drTemp = DsTemp.Tables(0).Rows(0)
                 StrOldKey = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights"), "String").Trim
 
-                StrNewKey = FnChkDBNull(drTemp.Item("link").Trim, "String")
+                StrNewKey = FnChkDBNull(drTemp.Item("link"), "String").Trim
                 Dim StrMnuTyp As String
-                StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType").Trim, "String")
+                StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType"), "String").Trim
                 If StrMnuTyp = "M" Then
                     StrScr = StrNewKey
                 Else
@@ -177,19 +177,19 @@ Partial Public Class UL_ProdCharges_View
             Dim DsTemp As DataSet
             DsTemp = New DataSet
             DsTemp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsTemp.Tables.Count > 0 Then
+            If DsTemp.Tables.Count > 0 AndAlso DsTemp.Tables(0).Rows.Count > 0 Then
                 Dim drTemp As DataRow
                 Dim StrOldKey, StrNewKey, StrScr As String
                 drTemp = DsTemp.Tables(0).Rows(0)
                 StrOldKey = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights"), "String").Trim
 
-                StrNewKey = FnChkDBNull(drTemp.Item("link").Trim, "String")
+                StrNewKey = FnChkDBNull(drTemp.Item("link"), "String").Trim
                 Dim StrMnuTyp As String
-                StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType").Trim, "String")
+                StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType"), "String").Trim
                 If StrMnuTyp = "M" Then
                     StrScr = StrNewKey
                 Else

@@ -45,7 +45,8 @@ Partial Public Class UL_ProdCharges_View
                 End If
                 Cmbdt = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String"))
+            If Not IsNothing(PrevItem) Then PrevItem.Selected = True
 
         Catch
             Throw
@@ -75,7 +76,7 @@ Partial Public Class UL_ProdCharges_View
                         TXTChrgID.Text = SplitLst(5).ToString()
                 End Select
             Next
-            If SplitLst.Length > 1 Then
+            If SplitLst.Length > 2 Then
                 Select Case SplitLst(2)
                     ' "C" keeps "C" in ToolTxt but drives the toolbar as "M".
                     Case "C"

@@ -286,7 +286,7 @@ Partial Public Class UL_ProductEnt_Add
     Private Sub btnHidden_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
         Try
             ''Hidden button is required to fire by itself (on click of itself) from Custom functions
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
 
             Dim CusReturn As Object  'To collect the return value from validation function
             Dim strSPLValue As String  'To collect special function Value
@@ -436,7 +436,7 @@ Partial Public Class UL_ProductEnt_Add
                     'This part executes only in a terminal continuation process in a stacking process by the user
                     'To execute child pages if the process is being terminated by the user
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then  'If the terminated process is user initiated
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then  'If the terminated process is user initiated
                             'Check if there is any pending Child Page and if SO Initiate THEM - Client Side
                             If blnHasChildPage = True Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")

@@ -92,7 +92,7 @@ Partial Class UL_ProductEnt_Add
     Private Sub BTNIntParameters_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNIntParameters.ServerClick
         Try
             Dim strSplfunctionValue As String
-            BTNIntParameters.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNIntParameters.Attributes.Add("onclick", "fnOnProcessStart();")
             Dim result As Object = FnUIEventRtnFuncs("BTNIntParameters", "ServerClick")
             If result <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNIntParameters"
@@ -265,15 +265,15 @@ Partial Class UL_ProductEnt_Add
             Dim strMnuType As String
             Dim strCmdStr As String
             Dim strSavPageQryStrVal As String
-            If dsMnuList.Tables.Count > 0 Then
+            If dsMnuList.Tables.Count > 0 AndAlso dsMnuList.Tables(0).Rows.Count > 0 Then
                 drMnuList = dsMnuList.Tables(0).Rows(0)
                 strSavPageQryStrVal = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drMnuList("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("AccessRights").Trim, "String")
-                strLinkDet = FnChkDBNull(drMnuList("link").Trim, "String")
-                strMnuType = FnChkDBNull(drMnuList("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = Trim(FnChkDBNull(drMnuList("MId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("ScrId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("MenuPath"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("AccessRights"), "String"))
+                strLinkDet = Trim(FnChkDBNull(drMnuList("link"), "String"))
+                strMnuType = Trim(FnChkDBNull(drMnuList("MnuType"), "String"))
                 If strMnuType = "M" Then
                     strLinkPath = strLinkDet
                 Else
@@ -301,15 +301,15 @@ Partial Class UL_ProductEnt_Add
             Dim strMnuType As String
             Dim strCmdStr As String
             Dim strSavPageQryStrVal As String
-            If dsMnuList.Tables.Count > 0 Then
+            If dsMnuList.Tables.Count > 0 AndAlso dsMnuList.Tables(0).Rows.Count > 0 Then
                 drMnuList = dsMnuList.Tables(0).Rows(0)
                 strSavPageQryStrVal = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drMnuList("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drMnuList("AccessRights").Trim, "String")
-                strLinkDet = FnChkDBNull(drMnuList("link").Trim, "String")
-                strMnuType = FnChkDBNull(drMnuList("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = Trim(FnChkDBNull(drMnuList("MId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("ScrId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("MenuPath"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(drMnuList("AccessRights"), "String"))
+                strLinkDet = Trim(FnChkDBNull(drMnuList("link"), "String"))
+                strMnuType = Trim(FnChkDBNull(drMnuList("MnuType"), "String"))
                 If strMnuType = "M" Then
                     strLinkPath = strLinkDet
                 Else

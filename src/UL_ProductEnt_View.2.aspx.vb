@@ -67,7 +67,7 @@ Partial Class UL_ProductEnt_View
         Dim Rtn_Val As Object
         Dim strOMSplValue As String
         Try
-            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            btnHidden.Attributes.Add("onclick", "fnOnProcessStart();")
 
             Rtn_Val = FnUIEventRtnFuncs("btnHidden", "ServerClick")
             ' Any result other than "-1" means the event produced a message, so the rest of
@@ -192,7 +192,7 @@ Partial Class UL_ProductEnt_View
                     ' operation tag is kept and the previous action is forced to "M". This
                     ' must run before PreTBAction is used below.
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(Me.ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If blnHasChildPage Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                                 Me.ViewState("PreTBAction") = "M"

@@ -252,7 +252,7 @@ Partial Public Class UL_RenewalDetails_Add
             Dim blnMsgExecute As Boolean = False
             Dim strHdnErrMsgvalue As String = HdnErrMsgvalue.Value
             Dim Result() As String
-            If strHdnErrMsgvalue = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strHdnErrMsgvalue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -277,7 +277,7 @@ Partial Public Class UL_RenewalDetails_Add
                 End Select
             End If
             If ViewState("IsFromEvent") <> "True" Then
-                If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                If ToolTxt.Value = "C" AndAlso FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                     If strHdnErrMsgvalue = "N" Then
                         blnMsgExecute = True
                     ElseIf blnHasChildPage Then
@@ -323,7 +323,7 @@ Partial Public Class UL_RenewalDetails_Add
     ''' <summary>A button answered by the OM (rate, maturity, interest parameters): the reply fills the page, a refusal shows its message.</summary>
     Private Sub ProcButtonEvent(ByVal Btn As System.Web.UI.HtmlControls.HtmlInputButton)
         Try
-            Btn.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            Btn.Attributes.Add("onclick", "fnOnProcessStart();")
             If FnUIEventRtnFuncs(Btn.ID, "ServerClick") <> "-1" Then
                 ViewState("IsFromEvent") = "True#" & Btn.ID
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
@@ -450,7 +450,7 @@ Partial Public Class UL_RenewalDetails_Add
                 Case 5 : TXTOldAcctID.Text = strKeywords(5)
             End Select
         Next
-        If strKeywords.Length > 1 Then
+        If strKeywords.Length > 2 Then
             Select Case strKeywords(2)
                 Case "C"
                     ToolTxt.Value = strKeywords(2)
@@ -484,7 +484,7 @@ Partial Public Class UL_RenewalDetails_Add
 
     ''' <summary>Opens the menu row's link (with ACR, MID, SCR and MPT unless it is a menu) through FnLinkUp.</summary>
     Private Sub ProcLinkToMenu(ByVal dsMenu As DataSet, ByVal ScriptKey As String)
-        If dsMenu.Tables.Count = 0 Then Exit Sub
+        If dsMenu.Tables.Count = 0 OrElse dsMenu.Tables(0).Rows.Count = 0 Then Exit Sub
         Dim drMenu As DataRow = dsMenu.Tables(0).Rows(0)
         Dim strLink As String = FnChkDBNull(drMenu("link"), "String")
         If FnChkDBNull(drMenu("MnuType"), "String") <> "M" Then
@@ -928,7 +928,8 @@ Partial Public Class UL_RenewalDetails_Add
                 ctrlName.Items.Add(New ListItem(dr(0), dr(If(ds.Tables(0).Columns.Count > 1, 1, 0))))
             Next
         End If
-        ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String")).Selected = True
+        Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String"))
+        If Not IsNothing(PrevItem) Then PrevItem.Selected = True
     End Function
 #End Region
 

@@ -79,7 +79,7 @@ Partial Public Class UL_RenewalDetails_View
             Dim strReqdTask() As String
             Dim blnIsCancel As Boolean = False
             Dim strAllowOverRide As String = HdnErrMsgvalue.Value
-            If strAllowOverRide = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) Then
+            If strAllowOverRide = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 Me.blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(Me.ViewState("PreTBAction")), False)
                 FnToolbarActions(Me.ToolTxt.Value.Trim, True)
@@ -111,7 +111,7 @@ Partial Public Class UL_RenewalDetails_View
 
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
-                        If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) Then
+                        If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If strAllowOverRide = "N" Then
                                 blnIsCancel = True
                             ElseIf Me.blnHasChildPage = True Then
@@ -190,7 +190,7 @@ Partial Public Class UL_RenewalDetails_View
         Dim Onclicked As Object  'Holds the Returned value from OMMgr.UIEvent
         Dim strScript As String
         Try
-            BTNROint.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNROint.Attributes.Add("onclick", "fnOnProcessStart();")
 
             '*************Call Ommgr.UIEvetRtnFunc*********************
             '*************Remove this call if your are using button behind code*******
@@ -233,7 +233,7 @@ Partial Public Class UL_RenewalDetails_View
         Dim Onclicked As Object  'Holds the Returned value from OMMgr.UIEvent
         Dim strScript As String
         Try
-            BTNintparam.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
 
             '*************Call Ommgr.UIEvetRtnFunc*********************
             '*************Remove this call if your are using button behind code*******
@@ -395,15 +395,15 @@ Partial Public Class UL_RenewalDetails_View
         Try
             dsUpCrt = New DataSet
             dsUpCrt = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session.Item("evUsrId"), Session.Item("evJobRole"))
-            If dsUpCrt.Tables.Count > 0 Then
+            If dsUpCrt.Tables.Count > 0 AndAlso dsUpCrt.Tables(0).Rows.Count > 0 Then
                 RowMenu = dsUpCrt.Tables(0).Rows(0)
                 strTemPgQs = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(RowMenu.Item("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("AccessRights").Trim, "String")
-                strLink = FnChkDBNull(RowMenu.Item("link").Trim, "String")
-                strMnuType = FnChkDBNull(RowMenu.Item("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(RowMenu.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(RowMenu.Item("AccessRights"), "String").Trim
+                strLink = FnChkDBNull(RowMenu.Item("link"), "String").Trim
+                strMnuType = FnChkDBNull(RowMenu.Item("MnuType"), "String").Trim
                 If strMnuType = "M" Then
                     strLinkUp = strLink
                 Else

@@ -222,7 +222,7 @@ Partial Public Class UL_RenewalDetails_View
                 Case 5 : TXTOldAcctID.Text = strKeywords(5)
             End Select
         Next
-        If strKeywords.Length > 1 Then
+        If strKeywords.Length > 2 Then
             Select Case strKeywords(2)
                 Case "C"
                     ToolTxt.Value = strKeywords(2)
@@ -566,7 +566,8 @@ Partial Public Class UL_RenewalDetails_View
                 ctrlName.Items.Add(New ListItem(dr(0), dr(If(ds.Tables(0).Columns.Count > 1, 1, 0))))
             Next
         End If
-        ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String")).Selected = True
+        Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String"))
+        If Not IsNothing(PrevItem) Then PrevItem.Selected = True
     End Function
 #End Region
 

@@ -201,31 +201,31 @@ Partial Class UL_ProductEnt_Add
             ObjXD.LoadXml(StrRtnErrMsg)
             ObjXN = ObjXD.SelectSingleNode("ERRMSG")
             If ObjXN.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(ObjXD, BtnType, DefEvent, DefFocus)
+                FnMsgBoxSettings(ObjXD, BtnType, DefFocus, DefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "E", "PB", "Z"
                         BtnType = "ok"
-                        DefEvent = "ok"
                         DefFocus = "ok"
+                        DefEvent = "ok"
                     Case "C", "A"
                         Dim IsValMsgPresent As Boolean = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If IsValMsgPresent Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", " Do You Want to Continue? ")
                             BtnType = "yesno"
-                            DefEvent = "yes"
-                            DefFocus = "no"
+                            DefFocus = "yes"
+                            DefEvent = "no"
                         Else
                             BtnType = "ok"
-                            DefEvent = "ok"
                             DefFocus = "ok"
+                            DefEvent = "ok"
                         End If
                 End Select
             End If
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                ErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnType + "', 'Alert',true,'" + DefEvent + "','" + DefFocus + "');"
+                ErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnType + "', 'Alert',true,'" + DefFocus + "','" + DefEvent + "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Me.ViewState("ScrType") <> Nothing Then strScrType = ViewState("ScrType") Else If blnHasChildPage Then strScrType = "Y" Else strScrType = "N"
                     HdnScrType.Value = Trim(strScrType)

@@ -211,16 +211,16 @@ Partial Public Class UL_ProductEnt_Add
             If Not FnRtnColValue("evOMSessionValue") = "" Then
                 Dim StrSessionValue() As String
                 StrSessionValue = FnSplit(FnRtnColValue("evOMSessionValue"), ",")
-                Dim XX As Integer
+                Dim i As Integer
                 Dim StrSessArr() As String
-                For XX = 0 To StrSessionValue.Length - 1
-                    If Not StrSessionValue(XX) = "" Then
+                For i = 0 To StrSessionValue.Length - 1
+                    If Not StrSessionValue(i) = "" Then
                         ReDim StrSessArr(2)
                         ' Each entry has the form key|value. For example, "K1|V1,K2|V2" sets
                         ' Session("K1")="V1" and Session("K2")="V2". For "a|b|c" only "b" is
                         ' stored. An entry without "|" throws, because StrSessArr(1) does not
                         ' exist.
-                        StrSessArr = FnSplit(StrSessionValue(XX), "|")
+                        StrSessArr = FnSplit(StrSessionValue(i), "|")
                         ' Entries with an empty key are skipped, so no session item is created
                         ' under "".
                         If Not StrSessArr(0) = "" Then

@@ -18,19 +18,19 @@ Partial Class UL_ProductEnt_View
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Dim strScript As String
-        Dim HdnPagequerystring As String
+        Dim strScrId As String
         Try
             ' Session keys below are prefixed with this value, so each request's entries stay
             ' apart from those of other open requests.
-            HdnPagequerystring = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) 'request id
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) 'request id
             ' On first load, leftover parent-toolbar and call markers for this request are
             ' dropped so they do not carry over from an earlier opening.
             If Not IsPostBack Then 'added for Clcd_Cont_View
-                If Not Session(HdnPagequerystring & "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(HdnPagequerystring & "PrntTlBarAXN")
+                If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId & "PrntTlBarAXN")
                 End If
-                If Not Session(HdnPagequerystring & "CALLED") Is Nothing Then
-                    Session.Remove(HdnPagequerystring & "CALLED")
+                If Not Session(strScrId & "CALLED") Is Nothing Then
+                    Session.Remove(strScrId & "CALLED")
                 End If
             End If
 

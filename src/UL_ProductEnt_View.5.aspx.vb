@@ -299,7 +299,7 @@ Partial Public Class UL_ProductEnt_View
     'Return:    None    
     '********************************************************************
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim Var_PrdCatgry As String = Nothing
+        Dim strPrefix As String = Nothing
         Try
             Dim cnt As Integer
             Dim i As Integer
@@ -313,10 +313,10 @@ Partial Public Class UL_ProductEnt_View
             cnt = DView.Count - 1
             For i = 0 To cnt
 
-                ' Var_PrdCatgry is always Nothing here, so Len gives 0 and Mid starts at position
+                ' strPrefix is always Nothing here, so Len gives 0 and Mid starts at position
                 ' 2, dropping the first character of the name. For example, "XPrdID" is matched
                 ' against PageCtlName "PrdID".
-                xPath = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), Len(Var_PrdCatgry) + 2) & "']/PageCtlName"
+                xPath = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), Len(strPrefix) + 2) & "']/PageCtlName"
                 xNode = xmlDoc.SelectSingleNode(xPath)
                 If Not IsNothing(xNode) Then
                     xNode1 = xNode.ParentNode.SelectNodes("PageCtlCaption")

@@ -210,11 +210,11 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
 
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
         Try
-            Dim trow, iflagColValue As String
+            Dim strSelText, strSelValue As String
             Dim dsDataSet As DataSet
             Dim iCount As Integer
-            trow = "<Select>"
-            iflagColValue = ""
+            strSelText = "<Select>"
+            strSelValue = ""
             ' Stamps evDateTime before the request XML is built, so each list fetch carries the
             ' current date, two spaces, then the time of day.
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
@@ -226,8 +226,8 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
             ' Keep the current text and value before the list is cleared, so the same entry can be
             ' picked again after the reload.
             If Not IsNothing(ctrlName.SelectedItem) Then
-                trow = ctrlName.SelectedItem.Text
-                iflagColValue = ctrlName.SelectedItem.Value
+                strSelText = ctrlName.SelectedItem.Text
+                strSelValue = ctrlName.SelectedItem.Value
             End If
             ctrlName.Items.Clear()
             ' add a default entry of <select>
@@ -249,7 +249,7 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
             End If
             ' With nothing picked before, the saved value is "", which matches the "<Select>"
             ' entry added above, so the placeholder ends up selected.
-            Dim liPrev As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(iflagColValue, "String"))
+            Dim liPrev As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strSelValue, "String"))
             If Not IsNothing(liPrev) Then
                 liPrev.Selected = True
             End If

@@ -283,10 +283,8 @@ Partial Class UL_ProductEnt_Add
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim ErrorArr(2) As String
             Dim StrUnqId As String = Session("UNQID")
-            ErrorArr = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
-            Return ErrorArr
+            Return objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -238,9 +238,7 @@ Partial Public Class UL_ProductEnt_Add
 
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
         Try
-            Dim StrSplitData() As String
-            StrSplitData = Split(Value, Splitter)
-            Return StrSplitData
+            Return Split(Value, Splitter)
         Catch
             Throw
         End Try
@@ -389,7 +387,7 @@ Partial Public Class UL_ProductEnt_Add
                 Select Case i
                     Case 3
 
-                        CType(TTNPrdID, TextBox).Text = strWords(3).ToString
+                        TTNPrdID.Text = strWords(3).ToString
                 End Select
             Next
             If strWords.Length > 2 Then

@@ -131,13 +131,13 @@ Partial Public Class UL_ProductEnt_Add
             ' Numbers from NumericValue() go into Double columns. On reading, FnRetriveFromDs
             ' writes them back as text into the same boxes.
             dr("PrdID") = TTNPrdID.NumericValue()
-            dr("AlterId") = CType(TXTAlterId, System.Web.UI.WebControls.TextBox).Text.ToString()
+            dr("AlterId") = TXTAlterId.Text.ToString()
             dr("InterPrdId") = HDNInterPrdId.Value.ToString()
-            dr("PrdShrtDesc") = CType(TXTPrdShrtDesc, System.Web.UI.WebControls.TextBox).Text.ToString()
-            dr("PrdName") = CType(TXTPrdName, System.Web.UI.WebControls.TextBox).Text.ToString()
+            dr("PrdShrtDesc") = TXTPrdShrtDesc.Text.ToString()
+            dr("PrdName") = TXTPrdName.Text.ToString()
             dr("PrdDesc") = objEncoder.Encode(MULPrdDesc.Text.ToString())
             dr("DPrdTopLvl") = DTXTPrdTopLvl.Text.ToString()
-            dr("PrdTopLvl") = CType(TXTPrdTopLvl, System.Web.UI.WebControls.TextBox).Text.ToString()
+            dr("PrdTopLvl") = TXTPrdTopLvl.Text.ToString()
             ' Each list needs a selected item at this point. The item's Value is what gets stored,
             ' and FnRetriveFromDs later looks that exact value up with FindByValue.
             dr("PrdType") = CBOPrdType.SelectedItem.Value.ToString()
@@ -217,16 +217,16 @@ Partial Public Class UL_ProductEnt_Add
             End If
             dr = dsFlds.Tables("SAM_tProductMst").Rows(0)
 
-            CType(TTNPrdID, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("PrdID"), "Double")
-            CType(TXTAlterId, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("AlterId"), "String")
+            TTNPrdID.Text = FnChkDBNull(dr("PrdID"), "Double")
+            TXTAlterId.Text = FnChkDBNull(dr("AlterId"), "String")
             HDNInterPrdId.Value = FnChkDBNull(dr("InterPrdId"), "String")
-            CType(TXTPrdShrtDesc, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("PrdShrtDesc"), "String")
-            CType(TXTPrdName, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("PrdName"), "String")
+            TXTPrdShrtDesc.Text = FnChkDBNull(dr("PrdShrtDesc"), "String")
+            TXTPrdName.Text = FnChkDBNull(dr("PrdName"), "String")
             ' PrdDesc is held encoded in the data set and decoded only here. The Encode in
             ' FnAssignToDataset and this Decode must be changed together.
             MULPrdDesc.Text = objEncoder.Decode(FnChkDBNull(dr("PrdDesc"), "String"))
             DTXTPrdTopLvl.Text = FnChkDBNull(dr("DPrdTopLvl"), "String")
-            CType(TXTPrdTopLvl, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("PrdTopLvl"), "String")
+            TXTPrdTopLvl.Text = FnChkDBNull(dr("PrdTopLvl"), "String")
             CBOPrdType.ClearSelection()
 
             ' ClearSelection must run first, because a drop-down with two selected items fails
@@ -245,9 +245,9 @@ Partial Public Class UL_ProductEnt_Add
             CBOBalnType.Items.FindByValue(FnChkDBNull(dr("BalnType"), "String")).Selected = True
             FnSetBlnValue(CHKIsIntDev, FnChkDBNull(dr("IsIntDev"), "String"))
             FnSetBlnValue(CHKIsReqMinIntDue, FnChkDBNull(dr("IsReqMinIntDue"), "String"))
-            CType(TTNMinIntDueDay, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("MinIntDueDay"), "Double")
+            TTNMinIntDueDay.Text = FnChkDBNull(dr("MinIntDueDay"), "Double")
             FnSetBlnValue(CHKIsReqMonthBaln, FnChkDBNull(dr("IsReqMonthBaln"), "String"))
-            CType(TTNMonthBalnDays, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("MonthBalnDays"), "Double")
+            TTNMonthBalnDays.Text = FnChkDBNull(dr("MonthBalnDays"), "Double")
             If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
                 dr = dsFlds.Tables("TBLCONTROL").NewRow()
                 dsFlds.Tables("TBLCONTROL").Rows.Add(dr)
@@ -265,19 +265,19 @@ Partial Public Class UL_ProductEnt_Add
             dr = dsFlds.Tables("SAM_tPrdParams").Rows(0)
 
             FnSetBlnValue(CHKPerdAllowOverride, FnChkDBNull(dr("PerdAllowOverride"), "String"))
-            CType(TTNLnPeriodYrs, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("LnPeriodYrs"), "Double")
-            CType(TTNLnPeriodMns, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("LnPeriodMns"), "Double")
-            CType(TTNLnPeriodDays, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("LnPeriodDays"), "Double")
+            TTNLnPeriodYrs.Text = FnChkDBNull(dr("LnPeriodYrs"), "Double")
+            TTNLnPeriodMns.Text = FnChkDBNull(dr("LnPeriodMns"), "Double")
+            TTNLnPeriodDays.Text = FnChkDBNull(dr("LnPeriodDays"), "Double")
             FnSetBlnValue(CHKHasRepatriate, FnChkDBNull(dr("HasRepatriate"), "String"))
-            CType(TTNMinIntSpread, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("MinIntSpread"), "Double")
-            CType(TTNMaxIntSpread, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("MaxIntSpread"), "Double")
-            CType(TTNNoofWithDrwl, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("NoofWithDrwl"), "Double")
+            TTNMinIntSpread.Text = FnChkDBNull(dr("MinIntSpread"), "Double")
+            TTNMaxIntSpread.Text = FnChkDBNull(dr("MaxIntSpread"), "Double")
+            TTNNoofWithDrwl.Text = FnChkDBNull(dr("NoofWithDrwl"), "Double")
             FnSetBlnValue(CHKIsMinBaln, FnChkDBNull(dr("IsMinBaln"), "String"))
-            CType(TTNMinBalnAmt, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("MinBalnAmt"), "Double")
+            TTNMinBalnAmt.Text = FnChkDBNull(dr("MinBalnAmt"), "Double")
             FnSetBlnValue(CHKIsODAllowed, FnChkDBNull(dr("IsODAllowed"), "String"))
-            CType(TTNODGracePeriod, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("ODGracePeriod"), "Double")
-            CType(TTNPreClsDev, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("PreClsDev"), "Double")
-            CType(TTNODIntAllowPerd, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(dr("ODIntAllowPerd"), "Double")
+            TTNODGracePeriod.Text = FnChkDBNull(dr("ODGracePeriod"), "Double")
+            TTNPreClsDev.Text = FnChkDBNull(dr("PreClsDev"), "Double")
+            TTNODIntAllowPerd.Text = FnChkDBNull(dr("ODIntAllowPerd"), "Double")
             FnSetBlnValue(CHKReceiptReq, FnChkDBNull(dr("ReceiptReq"), "String"))
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
                 dr = dsFlds.Tables("TBLCONTROLDEF").NewRow()
@@ -317,13 +317,13 @@ Partial Public Class UL_ProductEnt_Add
     ''' </summary>
     Function FnClearCtls()
         Try
-            CType(TXTAlterId, System.Web.UI.WebControls.TextBox).Text = ""
+            TXTAlterId.Text = ""
             HDNInterPrdId.Value = ""
-            CType(TXTPrdShrtDesc, System.Web.UI.WebControls.TextBox).Text = ""
-            CType(TXTPrdName, System.Web.UI.WebControls.TextBox).Text = ""
+            TXTPrdShrtDesc.Text = ""
+            TXTPrdName.Text = ""
             MULPrdDesc.Text = objEncoder.Decode("")
             DTXTPrdTopLvl.Text = ""
-            CType(TXTPrdTopLvl, System.Web.UI.WebControls.TextBox).Text = ""
+            TXTPrdTopLvl.Text = ""
             HDNintparam.Value = ""
             HDNMainval.Value = ""
             HDNScreenMenuID.Value = ""
@@ -334,24 +334,24 @@ Partial Public Class UL_ProductEnt_Add
             ' Check boxes are reset through FnSetBlnValue with False, the same helper used when
             ' loading them.
             FnSetBlnValue(CHKPerdAllowOverride, False)
-            CType(TTNLnPeriodYrs, System.Web.UI.WebControls.TextBox).Text = ""
-            CType(TTNLnPeriodMns, System.Web.UI.WebControls.TextBox).Text = ""
-            CType(TTNLnPeriodDays, System.Web.UI.WebControls.TextBox).Text = ""
+            TTNLnPeriodYrs.Text = ""
+            TTNLnPeriodMns.Text = ""
+            TTNLnPeriodDays.Text = ""
             FnSetBlnValue(CHKHasRepatriate, False)
             FnSetBlnValue(CHKIsIntDev, False)
-            CType(TTNMinIntSpread, System.Web.UI.WebControls.TextBox).Text = ""
-            CType(TTNMaxIntSpread, System.Web.UI.WebControls.TextBox).Text = ""
-            CType(TTNNoofWithDrwl, System.Web.UI.WebControls.TextBox).Text = ""
+            TTNMinIntSpread.Text = ""
+            TTNMaxIntSpread.Text = ""
+            TTNNoofWithDrwl.Text = ""
             FnSetBlnValue(CHKIsMinBaln, False)
-            CType(TTNMinBalnAmt, System.Web.UI.WebControls.TextBox).Text = ""
+            TTNMinBalnAmt.Text = ""
             FnSetBlnValue(CHKIsReqMinIntDue, False)
-            CType(TTNMinIntDueDay, System.Web.UI.WebControls.TextBox).Text = ""
+            TTNMinIntDueDay.Text = ""
             FnSetBlnValue(CHKIsReqMonthBaln, False)
-            CType(TTNMonthBalnDays, System.Web.UI.WebControls.TextBox).Text = ""
+            TTNMonthBalnDays.Text = ""
             FnSetBlnValue(CHKIsODAllowed, False)
-            CType(TTNODGracePeriod, System.Web.UI.WebControls.TextBox).Text = ""
-            CType(TTNPreClsDev, System.Web.UI.WebControls.TextBox).Text = ""
-            CType(TTNODIntAllowPerd, System.Web.UI.WebControls.TextBox).Text = ""
+            TTNODGracePeriod.Text = ""
+            TTNPreClsDev.Text = ""
+            TTNODIntAllowPerd.Text = ""
             FnSetBlnValue(CHKReceiptReq, False)
             HDN_HDU_PK_ID.Value = ""
         Catch Ex As Exception
@@ -376,7 +376,7 @@ Partial Public Class UL_ProductEnt_Add
     ''' </summary>
     Function FnClearKeyCtls()
         Try
-            CType(TTNPrdID, System.Web.UI.WebControls.TextBox).Text = ""
+            TTNPrdID.Text = ""
         Catch Ex As Exception
             Throw
         End Try
@@ -390,11 +390,11 @@ Partial Public Class UL_ProductEnt_Add
     Function FnFocusToFirstCtl()
         Try
             If IsChildPage Then
-                If CType(TXTAlterId, System.Web.UI.WebControls.WebControl).Enabled Then
+                If TXTAlterId.Enabled Then
                     SetFocus("TXTAlterId")
                 End If
             Else
-                If CType(TXTAlterId, System.Web.UI.WebControls.WebControl).Enabled Then
+                If TXTAlterId.Enabled Then
                     SetFocus("TXTAlterId")
                 End If
             End If

@@ -277,12 +277,10 @@ Partial Public Class UL_ProductEnt_View
 
     '(for avoiding uniqueness flag)
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim strArr(2) As String
         Dim strUNQID As String
         Try
             strUNQID = Session("UNQID")
-            strArr = objUIFunctions.FnGetUnAuthorizedId(strUNQID, ScrId, KeyFields)
-            Return strArr
+            Return objUIFunctions.FnGetUnAuthorizedId(strUNQID, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -41,8 +41,7 @@ Partial Public Class UL_ProductEnt_View
 
             '@ This Assign the Values from the Respective UI Controls to the Dataset.
             With dsFlds.Tables("SAM_tProductMst").Rows(0)
-                ' The key is written from NumericValue but loaded back as text through a TextBox
-                ' cast in FnRetriveFromDs.
+                ' The key is written from NumericValue but loaded back as text in FnRetriveFromDs.
                 .Item("PrdID") = TTNPrdID.NumericValue
                 .Item("InterPrdId") = HDNInterPrdId.Value.ToString
                 .Item("AlterId") = VLBAlterId.Text.ToString
@@ -156,9 +155,8 @@ Partial Public Class UL_ProductEnt_View
 
             '@ This Retrives the values from the Dataset to the respective UI Controls.
             With dsFlds.Tables("SAM_tProductMst").Rows(0)
-                ' TTNPrdID must derive from TextBox for this cast. FnChkDBNull is asked for
-                ' "Double" here, unlike the string fields below.
-                CType(TTNPrdID, System.Web.UI.WebControls.TextBox).Text = FnChkDBNull(.Item("PrdID"), "Double")
+                ' FnChkDBNull is asked for "Double" here, unlike the string fields below.
+                TTNPrdID.Text = FnChkDBNull(.Item("PrdID"), "Double")
                 HDNInterPrdId.Value = FnChkDBNull(.Item("InterPrdId"), "String")
                 VLBAlterId.Text = FnChkDBNull(.Item("AlterId"), "String")
                 VLBPrdShrtDesc.Text = FnChkDBNull(.Item("PrdShrtDesc"), "String")
@@ -328,8 +326,7 @@ Partial Public Class UL_ProductEnt_View
     ''' </Description>
     Function FnClearKeyCtls()
         Try
-            ' The cast reaches Text on the key control, so TTNPrdID must derive from TextBox.
-            CType(TTNPrdID, System.Web.UI.WebControls.TextBox).Text = ""
+            TTNPrdID.Text = ""
         Catch
             Throw
         End Try
@@ -454,8 +451,7 @@ Partial Public Class UL_ProductEnt_View
     ''' </Description>
     Function FnEnableKeyCtls(ByVal Enabled As Boolean)
         Try
-            ' The cast reaches Enabled through WebControl, so TTNPrdID must derive from it.
-            CType(TTNPrdID, System.Web.UI.WebControls.WebControl).Enabled = Enabled
+            TTNPrdID.Enabled = Enabled
         Catch
             Throw
         End Try

@@ -25,7 +25,7 @@ Partial Class UL_ProductEnt_View
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) 'request id
             ' On first load, leftover parent-toolbar and call markers for this request are
             ' dropped so they do not carry over from an earlier opening.
-            If Not IsPostBack Then 'added for Clcd_Cont_View
+            If Not IsPostBack Then
                 If Not Session(strScrId & "PrntTlBarAXN") Is Nothing Then
                     Session.Remove(strScrId & "PrntTlBarAXN")
                 End If

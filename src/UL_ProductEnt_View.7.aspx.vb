@@ -177,7 +177,6 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
     ''' toolbar action.
     ''' </summary>
     Private Function FnRecModifyStatus(Optional ByVal IsFrmErrMsg As Boolean = False)
-        'start001
         Try
             Dim strArr1() As String
             If IsFrmErrMsg = False Then
@@ -205,7 +204,6 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
         Catch
             Throw
         End Try
-        'end001
     End Function
 
     Private Function FnFillcombo(ByVal ctrlName As DropDownList, ByVal strPurpose As String)
@@ -329,9 +327,7 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
     ''' </summary>
     Public Function FnAsgnSessionVar()
         Try
-            'Start001
             Session("PrdID") = TTNPrdID.NumericValue
-            'End001
             If ViewState("OprtnTagTemp") <> Nothing Then
                 If Left(ViewState("OprtnTagTemp"), 1) = "G" Then
                     Session("ParentPgAction") = "N"
@@ -384,9 +380,7 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
     Public Function FnRetValues() As String
         Try
             FnAssignToDataset()
-            'start001
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            'end001
             Dim StrArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(StrArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnRetValues = StrArr(0)
@@ -404,9 +398,7 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
     Public Function FnGetUnauthorised() As String
         Try
             FnAssignToDataset()
-            'start001
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            'end001
             Dim StrArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(StrArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetUnauthorised = StrArr(0)
@@ -422,9 +414,7 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
     Public Function FnGetHistoryValues() As String
         Try
             FnAssignToDataset()
-            'start001
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            'end001
             Dim StrArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(StrArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetHistoryValues = StrArr(0)
@@ -440,9 +430,7 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
     Public Function FnGetDraftValues() As String
         Try
             FnAssignToDataset()
-            'start001
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            'end001
             Dim StrArr() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(StrArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnGetDraftValues = StrArr(0)
@@ -458,9 +446,7 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
     Public Function FnDeleteValues() As String
         Try
             FnAssignToDataset()
-            'start001
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            'end001
             Dim StrArr() As String = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg))
             objXmlMsg.FuncGetXMLString(StrArr(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnDeleteValues = StrArr(0)
@@ -498,11 +484,11 @@ Partial Public Class [UL_ProductEnt_View] : Inherits System.Web.UI.Page
                 .Add("PrdCatgry", Type.GetType("System.String"))
                 .Add("AcctTxnEntrySeq", Type.GetType("System.String"))
                 .Add("BalnType", Type.GetType("System.String"))
-                .Add("IsIntDev", Type.GetType("System.String"))   'start001
+                .Add("IsIntDev", Type.GetType("System.String"))
                 .Add("IsReqMinIntDue", Type.GetType("System.String"))
                 .Add("MinIntDueDay", Type.GetType("System.String"))
                 .Add("IsReqMonthBaln", Type.GetType("System.String"))
-                .Add("MonthBalnDays", Type.GetType("System.String")) 'end001
+                .Add("MonthBalnDays", Type.GetType("System.String"))
             End With
 
             dsFlds.Tables.Add("TBLCONTROL")

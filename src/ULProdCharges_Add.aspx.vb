@@ -162,7 +162,7 @@ Partial Public Class UL_ProdCharges_Add
             Dim StrMenutype As String
             Dim StrLink As String
             Dim StrVirtulaPath As String
-            Dim strTempQryStrng2 As String
+            Dim strScript As String
             Dim DrFromdsUp As DataRow
             Dim sFromScrId As String
 
@@ -190,8 +190,8 @@ Partial Public Class UL_ProdCharges_Add
 
                 DrFromdsUp = Nothing
 
-                strTempQryStrng2 = "<SCRIPT language='javascript'>FnLinkUp('" & StrVirtulaPath & "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", strTempQryStrng2)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrVirtulaPath & "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", strScript)
             End If
         Catch ex As Exception
             Throw
@@ -204,7 +204,7 @@ Partial Public Class UL_ProdCharges_Add
             Dim StrMenutype As String
             Dim StrLink As String
             Dim StrVirtulaPath As String
-            Dim strTempQryStrng2 As String
+            Dim strScript As String
             Dim DrFromdsUp As DataRow
             Dim sFromScrId As String
 
@@ -232,8 +232,8 @@ Partial Public Class UL_ProdCharges_Add
 
                 DrFromdsUp = Nothing
 
-                strTempQryStrng2 = "<SCRIPT language='javascript'>FnLinkUp('" & StrVirtulaPath & "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", strTempQryStrng2)
+                strScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrVirtulaPath & "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", strScript)
             End If
         Catch ex As Exception
             Throw

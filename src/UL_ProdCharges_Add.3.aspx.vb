@@ -26,8 +26,7 @@ Partial Class UL_ProdCharges_Add
             Dim strMnuTrnCode As String
             'New form and Screen code parameter
             Dim strFormName As String
-            'ScrCode contains "^" after every field Value
-            Dim strScrCode As String
+            Dim strAccessRights As String
             Dim strMPT As String
 
             If blnFrmShowMsg = False And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
@@ -39,12 +38,12 @@ Partial Class UL_ProdCharges_Add
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
 
             ' Positions 1 to 4 of the hidden page value are the menu code, form name, MPT and
-            ' screen code. They are sent back unchanged as MID, SCR, MPT and ACR when the entry
+            ' access rights. They are sent back unchanged as MID, SCR, MPT and ACR when the entry
             ' page is reopened.
             strMnuTrnCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strFormName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             StrPrevUIAction = Action
 
@@ -70,9 +69,9 @@ Partial Class UL_ProdCharges_Add
                             ' Execution continues through End Select and stores the page state
                             ' again. Child pages keep CHILD=YES so the reopened page stays a
                             ' child.
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -98,9 +97,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -116,9 +115,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -135,9 +134,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -157,7 +156,7 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                             ' Leaving here skips the final storage at the end, which already
                             ' happened just above.
                             Exit Function
@@ -184,9 +183,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -203,9 +202,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -221,9 +220,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -239,9 +238,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         ' Outside view mode, Clear runs without changing the mode, so the screen
@@ -265,9 +264,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -283,9 +282,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -302,9 +301,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -321,9 +320,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         ' Worked example: from mode "M", Execute sets "E", runs the action, then

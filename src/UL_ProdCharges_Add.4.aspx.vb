@@ -190,7 +190,7 @@ Partial Class UL_ProdCharges_Add
         ' Stores the screen state in session, then sends the user to the query page with the same
         ' four values, adding CHILD=YES for a child page.
         Dim strMnuId, strScrId, strScrPath, strAcRgts As String
-        Dim retColl As Object
+        Dim retVal As Object
         Try
             ' Positions 1 to 4 of the pipe-separated hidden value are menu id, screen id, menu
             ' path and access rights.
@@ -198,9 +198,9 @@ Partial Class UL_ProdCharges_Add
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
-            retColl = FnRetValues()
+            retVal = FnRetValues()
             ' On failure the message page is shown and the context menu is marked not to load.
-            If retColl <> "-1" Then
+            If retVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 ViewState("DoLdCMenu") = "N"
                 Exit Sub
@@ -329,14 +329,14 @@ Partial Class UL_ProdCharges_Add
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
-            Dim varCaptn, varParentNode As String
+            Dim strXpath, varParentNode As String
             Dim intPosCnt As Integer
             For intPosCnt = 0 To DView.Count - 1
                 ' Mid is 1-based, so starting at the prefix length plus 2 drops the prefix and one
                 ' separator. With strPgCtlNm "ABC" and Name "ABC_PrdID", Mid starts at 5 and gives
                 ' "PrdID".
-                varCaptn = "DETAIL/Table[PageCtlName='" & Mid(DView(intPosCnt)("Name"), strPgCtlNm.Length + 2) & "']/PageCtlName"
-                Dim xmlSlctNd As XmlNode = xmlDoc.SelectSingleNode(varCaptn)
+                strXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(intPosCnt)("Name"), strPgCtlNm.Length + 2) & "']/PageCtlName"
+                Dim xmlSlctNd As XmlNode = xmlDoc.SelectSingleNode(strXpath)
                 If Not IsNothing(xmlSlctNd) Then
                     ' Only the first PageCtlCaption under the matched node is changed. A view row
                     ' with no matching node is skipped.
@@ -502,9 +502,9 @@ Partial Class UL_ProdCharges_Add
             Session("BtnTriggered") = "btnGetIt"
             ' Only -1 (True) leads to a jump.
             If colGetIt("HasValues") = -1 Then
-                ' This saves the whole hidden value, not just the menu id. It is put back at the
+                ' This saves the whole hidden value. It is put back at the
                 ' end so this page keeps its own string after the jump is set up.
-                Dim strMnuId As String = HdnPageQryStrVal.Value
+                Dim strOldHdnVal As String = HdnPageQryStrVal.Value
                 ' Built in the same menu id|screen id|menu path|access rights order that
                 ' FnRetPageHdnVal positions 1 to 4 read.
                 HdnPageQryStrVal.Value = colGetIt("MnuId") + "|"
@@ -538,7 +538,7 @@ Partial Class UL_ProdCharges_Add
                 Else
                     Response.Redirect(colGetIt("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = strMnuId
+                HdnPageQryStrVal.Value = strOldHdnVal
             End If
         Catch
             Throw

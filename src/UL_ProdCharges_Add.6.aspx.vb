@@ -345,9 +345,9 @@ Partial Class UL_ProdCharges_Add
     Public Function FnAssignToDataset()
         Try
             Dim lRowHdr As DataRow
+            Dim lRowTxt As DataRow
             Dim lRowDtl As DataRow
-            Dim lRowDtlDEF As DataRow
-            Dim lRowTblOMTask As DataRow
+            Dim lRowDef As DataRow
 
             Dim lRHdr As DataRow
             Dim lRTxt As DataRow
@@ -378,8 +378,8 @@ Partial Class UL_ProdCharges_Add
             lRHdr = Nothing
 
             If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
-                lRowDtl = dsFlds.Tables("TBLCONTROL").NewRow()
-                dsFlds.Tables("TBLCONTROL").Rows.Add(lRowDtl)
+                lRowTxt = dsFlds.Tables("TBLCONTROL").NewRow()
+                dsFlds.Tables("TBLCONTROL").Rows.Add(lRowTxt)
             End If
 
             lRTxt = dsFlds.Tables("TBLCONTROL").Rows(0)
@@ -400,8 +400,8 @@ Partial Class UL_ProdCharges_Add
             lRTxt = Nothing
 
             If dsFlds.Tables("SAM_tPrdChrgDetl").Rows.Count <= 0 Then
-                lRowDtlDEF = dsFlds.Tables("SAM_tPrdChrgDetl").NewRow()
-                dsFlds.Tables("SAM_tPrdChrgDetl").Rows.Add(lRowDtlDEF)
+                lRowDtl = dsFlds.Tables("SAM_tPrdChrgDetl").NewRow()
+                dsFlds.Tables("SAM_tPrdChrgDetl").Rows.Add(lRowDtl)
             End If
 
             lRDtl = dsFlds.Tables("SAM_tPrdChrgDetl").Rows(0)
@@ -413,8 +413,8 @@ Partial Class UL_ProdCharges_Add
             lRDtl = Nothing
 
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
-                lRowTblOMTask = dsFlds.Tables("TBLCONTROLDEF").NewRow()
-                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(lRowTblOMTask)
+                lRowDef = dsFlds.Tables("TBLCONTROLDEF").NewRow()
+                dsFlds.Tables("TBLCONTROLDEF").Rows.Add(lRowDef)
             End If
             lRDef = dsFlds.Tables("TBLCONTROLDEF").Rows(0)
             lRDef.Item("HDU_PK_ID") = HDN_HDU_PK_ID.Value.ToString()

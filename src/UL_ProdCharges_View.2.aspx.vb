@@ -364,7 +364,7 @@ Partial Public Class UL_ProdCharges_View
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Dim l_varErrMsg As String
-        Dim StrErrMsg() As String
+        Dim strEvData() As String
         Try
             l_varErrMsg = HdnErrMsgvalue.Value
             ' "Y" is the user's confirmation to override. The previous toolbar action is rerun
@@ -391,15 +391,15 @@ Partial Public Class UL_ProdCharges_View
                     ' into "True" and "btnHidden", so the flag is reset to "True" and focus
                     ' returns to btnHidden. A value with two or more "#" matches no case and keeps
                     ' its full text, so the check below does not see it as "True".
-                    StrErrMsg = CType(Me.ViewState("IsFromEvent"), String).Split("#")
-                    Select Case StrErrMsg.Length()
+                    strEvData = CType(Me.ViewState("IsFromEvent"), String).Split("#")
+                    Select Case strEvData.Length()
                         Case 0
                             Me.ViewState("IsFromEvent") = "False"
                         Case 1
-                            Me.ViewState("IsFromEvent") = StrErrMsg(0)
+                            Me.ViewState("IsFromEvent") = strEvData(0)
                         Case 2
-                            Me.ViewState("IsFromEvent") = StrErrMsg(0)
-                            SetFocus(StrErrMsg(1))
+                            Me.ViewState("IsFromEvent") = strEvData(0)
+                            SetFocus(strEvData(1))
                     End Select
                 End If
                 ' Only messages raised by a control event ("True") skip restoring the previous

@@ -27,11 +27,11 @@ Partial Class UL_ProdCharges_View
 
             ' Slots 1 to 4 of HdnPageQryStrVal are forwarded to the entry page as MID, SCR, MPT
             ' and ACR. Slot 1 is also the value written into each audit entry.
-            Dim strSCRID As String = "", strMODPRVLG As String = "", strACTIONID As String = "", strACTIONTAG As String = ""
-            strMODPRVLG = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strSCRID As String = "", strMenuId As String = "", strMenuPath As String = "", strAccessRights As String = ""
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strSCRID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strACTIONID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strACTIONTAG = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            strAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             ' An Action matching no Case writes no audit entry and changes no tag, but still
             ' reaches the storage calls after the Select.
@@ -57,11 +57,11 @@ Partial Class UL_ProdCharges_View
                             ' Passing False for endResponse lets the request keep running after
                             ' the redirect. Execution falls out of the Select and runs the storage
                             ' calls at the end of the function a second time.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
                             ' A child page adds CHILD=YES, which is the only difference from the
                             ' non-child redirect.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -86,9 +86,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -108,9 +108,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -130,9 +130,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -151,7 +151,7 @@ Partial Class UL_ProdCharges_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                             ' This path leaves before the trailing AsgnEntColintoStorage and
                             ' AsgnDsfldsintoSession. Those were already run just above with the
                             ' "Z" tag.
@@ -183,9 +183,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -204,9 +204,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -224,9 +224,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -245,9 +245,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -270,9 +270,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -292,9 +292,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -312,9 +312,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else
@@ -333,9 +333,9 @@ Partial Class UL_ProdCharges_View
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath, False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strACTIONTAG & "&MID=" & strMODPRVLG & "&SCR=" & strSCRID & "&MPT=" & strACTIONID & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMenuId & "&SCR=" & strSCRID & "&MPT=" & strMenuPath & "&CHILD=YES", False)
                         End If
 
                     Else

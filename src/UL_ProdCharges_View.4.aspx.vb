@@ -145,7 +145,7 @@ Partial Public Class UL_ProdCharges_View
             DsTemp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If DsTemp.Tables.Count > 0 AndAlso DsTemp.Tables(0).Rows.Count > 0 Then
                 Dim drTemp As DataRow
-                Dim StrOldKey, StrNewKey, StrScr As String
+                Dim StrOldKey, StrLink, StrScr As String
                 drTemp = DsTemp.Tables(0).Rows(0)
                 StrOldKey = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId"), "String").Trim + "|"
@@ -153,19 +153,19 @@ Partial Public Class UL_ProdCharges_View
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights"), "String").Trim
 
-                StrNewKey = FnChkDBNull(drTemp.Item("link"), "String").Trim
+                StrLink = FnChkDBNull(drTemp.Item("link"), "String").Trim
                 Dim StrMnuTyp As String
                 StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType"), "String").Trim
                 If StrMnuTyp = "M" Then
-                    StrScr = StrNewKey
+                    StrScr = StrLink
                 Else
-                    StrScr = StrNewKey + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    StrScr = StrLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = StrOldKey
                 drTemp = Nothing
-                Dim StrPrg As String
-                StrPrg = "<SCRIPT language='javascript'>FnLinkUp('" + StrScr + "')</SCRIPT>"
-                RegisterStartupScript("UpMenu", StrPrg)
+                Dim StrScript As String
+                StrScript = "<SCRIPT language='javascript'>FnLinkUp('" + StrScr + "')</SCRIPT>"
+                RegisterStartupScript("UpMenu", StrScript)
             End If
         Catch ex As Exception
             Throw
@@ -179,7 +179,7 @@ Partial Public Class UL_ProdCharges_View
             DsTemp = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If DsTemp.Tables.Count > 0 AndAlso DsTemp.Tables(0).Rows.Count > 0 Then
                 Dim drTemp As DataRow
-                Dim StrOldKey, StrNewKey, StrScr As String
+                Dim StrOldKey, StrLink, StrScr As String
                 drTemp = DsTemp.Tables(0).Rows(0)
                 StrOldKey = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drTemp.Item("MId"), "String").Trim + "|"
@@ -187,19 +187,19 @@ Partial Public Class UL_ProdCharges_View
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("MenuPath"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drTemp.Item("AccessRights"), "String").Trim
 
-                StrNewKey = FnChkDBNull(drTemp.Item("link"), "String").Trim
+                StrLink = FnChkDBNull(drTemp.Item("link"), "String").Trim
                 Dim StrMnuTyp As String
                 StrMnuTyp = FnChkDBNull(drTemp.Item("MnuType"), "String").Trim
                 If StrMnuTyp = "M" Then
-                    StrScr = StrNewKey
+                    StrScr = StrLink
                 Else
-                    StrScr = StrNewKey + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                    StrScr = StrLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = StrOldKey
                 drTemp = Nothing
-                Dim StrPrg As String
-                StrPrg = "<SCRIPT language='javascript'>FnLinkUp('" + StrScr + "')</SCRIPT>"
-                RegisterStartupScript("CloseMenu", StrPrg)
+                Dim StrScript As String
+                StrScript = "<SCRIPT language='javascript'>FnLinkUp('" + StrScr + "')</SCRIPT>"
+                RegisterStartupScript("CloseMenu", StrScript)
             End If
         Catch ex As Exception
             Throw

@@ -93,11 +93,11 @@ Partial Public Class UL_ProdCharges_View
 
     Private Sub ProcEditAction()
         Try
-            Dim blnExit As Object
-            blnExit = FnRetValues()
+            Dim StrRetMsg As Object
+            StrRetMsg = FnRetValues()
             ' FnRetValues must return "-1" for the action to go ahead. Any other value shows the
             ' message page for the current toolbar action and leaves the page as it is.
-            If blnExit <> "-1" Then
+            If StrRetMsg <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -119,9 +119,9 @@ Partial Public Class UL_ProdCharges_View
 
     Private Sub ProcAddAction()
         Try
-            Dim blnExit As Object
-            blnExit = FnRetValues()
-            If blnExit <> "-1" Then
+            Dim StrRetMsg As Object
+            StrRetMsg = FnRetValues()
+            If StrRetMsg <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 Exit Sub
             End If
@@ -141,16 +141,16 @@ Partial Public Class UL_ProdCharges_View
     End Sub
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim strId, ScrCode, MenuId, ACR As String
-            Dim blnExit As Object
+            Dim MenuPath, ScrCode, MenuId, ACR As String
+            Dim StrRetMsg As Object
             ' HdnPageQryStrVal is pipe-separated as MenuId|ScreenCode|MenuPath|AccessRights, the
             ' same order FnGetIt builds. Segment 3 goes out as MPT and segment 4 as ACR.
             MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            MenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             ACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
-            blnExit = FnRetValues()
-            If blnExit <> "-1" Then
+            StrRetMsg = FnRetValues()
+            If StrRetMsg <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 ' The context menu load is turned off when the action is refused and turned on
                 ' when the page is about to be left.
@@ -166,9 +166,9 @@ Partial Public Class UL_ProdCharges_View
                 ' Passing False means the request is not ended, so the rest of the page lifecycle
                 ' still runs after the redirect is queued. That is why DoLdCMenu is set before
                 ' this line.
-                Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & strId & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & MenuPath & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & strId, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & MenuPath, False)
             End If
 
         Catch ex As Exception
@@ -272,18 +272,18 @@ Partial Public Class UL_ProdCharges_View
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Try
 
-            Dim strScrType As String
+            Dim strMenuId As String
             Dim LOLen As Integer
             Dim strNode As String
             Dim xmlSelNode As XmlNode
             Dim xmlSelNodeList As XmlNodeList
-            strScrType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             LOLen = DView.Count - 1
             For intLoop As Integer = 0 To LOLen
-                ' The control name is the "Name" value with the first strScrType.Length + 1
-                ' characters removed, since Mid is 1-based. For example, strScrType "AB" and Name
+                ' The control name is the "Name" value with the first strMenuId.Length + 1
+                ' characters removed, since Mid is 1-based. For example, strMenuId "AB" and Name
                 ' "AB_PrdID" give "PrdID".
-                strNode = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intLoop)("Name"), strScrType.Length + 2) & "']" & "/PageCtlName"
+                strNode = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intLoop)("Name"), strMenuId.Length + 2) & "']" & "/PageCtlName"
                 xmlSelNode = xmlDoc.SelectSingleNode(strNode)
                 If Not IsNothing(xmlSelNode) Then
                     xmlSelNodeList = xmlSelNode.ParentNode.SelectNodes("PageCtlCaption")
@@ -334,11 +334,11 @@ Partial Public Class UL_ProdCharges_View
     ''' </summary>
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim stridCalled As String
+            Dim MenuPath As String
             Dim MenuId, ScrCode, ACR As String
             MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             ScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            stridCalled = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            MenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             ACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             If ToolTxt.Value.Trim = "G" Then
                 ' The audit row is skipped when blnFrmShowMsg is True.
@@ -353,9 +353,9 @@ Partial Public Class UL_ProdCharges_View
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & stridCalled & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & MenuPath & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & stridCalled, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & MenuPath, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G", False)
@@ -371,9 +371,9 @@ Partial Public Class UL_ProdCharges_View
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & stridCalled & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & MenuPath & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & stridCalled, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & MenuPath, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H", False)
@@ -389,9 +389,9 @@ Partial Public Class UL_ProdCharges_View
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & stridCalled & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & MenuPath & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & stridCalled, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & ACR & "&MID=" & MenuId & "&SCR=" & ScrCode & "&MPT=" & MenuPath, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U", False)

@@ -54,7 +54,7 @@ Partial Public Class UL_ProdCharges_View
     End Function
 
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
-        Dim nodelist As Integer
+        Dim intCount As Integer
         Dim errnode As XmlNode
 
         Try
@@ -68,8 +68,8 @@ Partial Public Class UL_ProdCharges_View
             ' The message XML must have an ERRMSG root element. The result is False when no child
             ' of the given type exists.
             errnode = xmlDoc.SelectSingleNode("ERRMSG")
-            nodelist = errnode.SelectNodes(MsgType).Count
-            If nodelist > 0 Then FnIsMsgTypeExist = True
+            intCount = errnode.SelectNodes(MsgType).Count
+            If intCount > 0 Then FnIsMsgTypeExist = True
         Catch ex As Exception
             Throw
         End Try
@@ -247,33 +247,33 @@ Partial Public Class UL_ProdCharges_View
     End Function
 
     Private Function FnInitScrSessions()
-        Dim ValueArr As String
+        Dim StrHdnVal As String
         Try
             ' The old hidden value is captured before the field is rebuilt piece by piece. Each
             ' part missing from the query string then falls back to the value kept from the last
             ' postback. Example: with only MID=10 in the query string, "9|S|P|R" becomes
             ' "10|S|P|R".
-            ValueArr = HdnPageQryStrVal.Value
+            StrHdnVal = HdnPageQryStrVal.Value
             If Request.QueryString("MID") <> "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(ValueArr, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrHdnVal, 1) & "|"
             End If
             If Request.QueryString("SCR") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(ValueArr, 2) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 2) & "|"
             End If
 
             If Request.QueryString("MPT") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(ValueArr, 3) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 3) & "|"
             End If
             If Request.QueryString("ACR") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(ValueArr, 4)
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 4)
             End If
             If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then
                 HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)

@@ -22,7 +22,6 @@ Partial Class UL_ProdCharges_Add
     ''' </summary>
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrPrevUIAction As String
             Dim strMnuTrnCode As String
             'New form and Screen code parameter
             Dim strFormName As String
@@ -45,11 +44,9 @@ Partial Class UL_ProdCharges_Add
             strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
-            StrPrevUIAction = Action
-
             ' A letter with no matching Case skips the audit and the mode change and only stores
             ' the page state at the end.
-            Select Case StrPrevUIAction
+            Select Case Action
                 Case "F"
                     If blnFrmShowMsg = False Then
                         ' The audit entry records the date only, formatted with DateFormat,

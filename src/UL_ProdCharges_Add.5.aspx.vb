@@ -211,11 +211,9 @@ Partial Public Class UL_ProdCharges_Add
     ' FUNCTION FOR RETRIVING UNAUTHORISED ID TEXT
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Dim UnqId As String
-        Dim AuthId(2) As String
         Try
             UnqId = Session("UNQID")
-            AuthId = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
-            Return AuthId
+            Return objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
         Catch
             Throw
         End Try
@@ -446,9 +444,7 @@ Partial Public Class UL_ProdCharges_Add
     End Function
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
         Try
-            Dim ArrVal() As String
-            ArrVal = Split(Value, Splitter)
-            Return ArrVal
+            Return Split(Value, Splitter)
         Catch
             Throw
         End Try

@@ -73,15 +73,15 @@ Partial Class UL_ProdCharges_Add
             For count As Integer = 3 To KeyArrCnt
                 Select Case count
                     Case 3
-                        TXTPrdID.Text = KeyWordArr(3).ToString()
+                        TXTPrdID.Text = KeyWordArr(3)
                     Case 4
                         ' The currency combo must already be filled, or FindByValue has nothing to
                         ' select.
                         CBOCyID.ClearSelection()
-                        Dim lCyItem As ListItem = CBOCyID.Items.FindByValue(KeyWordArr(4).ToString())
+                        Dim lCyItem As ListItem = CBOCyID.Items.FindByValue(KeyWordArr(4))
                         If Not IsNothing(lCyItem) Then lCyItem.Selected = True
                     Case 5
-                        TXTChrgID.Text = KeyWordArr(5).ToString()
+                        TXTChrgID.Text = KeyWordArr(5)
                 End Select
             Next
 
@@ -363,17 +363,17 @@ Partial Class UL_ProdCharges_Add
             End If
 
             lRHdr = dsFlds.Tables("SAM_tPrdChrgHdr").Rows(0)
-            lRHdr.Item("DPrdID") = DTXTPrdID.Text.ToString()
-            lRHdr.Item("PrdID") = TXTPrdID.Text.ToString()
+            lRHdr.Item("DPrdID") = DTXTPrdID.Text
+            lRHdr.Item("PrdID") = TXTPrdID.Text
             ' SelectedItem is not Nothing once FnFillcombo has run, because a DropDownList with
             ' items falls back to its first item.
-            lRHdr.Item("CyID") = CBOCyID.SelectedItem.Value.ToString()
-            lRHdr.Item("DChrgID") = DTXTChrgID.Text.ToString()
-            lRHdr.Item("ChrgID") = TXTChrgID.Text.ToString()
-            lRHdr.Item("DurSlabType") = CBODurSlabType.SelectedItem.Value.ToString()
-            lRHdr.Item("AmtSlabType") = CBOAmtSlabType.SelectedItem.Value.ToString()
-            lRHdr.Item("PercSlabType") = CBOPercSlabType.SelectedItem.Value.ToString()
-            lRHdr.Item("PrdChrgID") = LBLPrdChrgID.Text.ToString()
+            lRHdr.Item("CyID") = CBOCyID.SelectedItem.Value
+            lRHdr.Item("DChrgID") = DTXTChrgID.Text
+            lRHdr.Item("ChrgID") = TXTChrgID.Text
+            lRHdr.Item("DurSlabType") = CBODurSlabType.SelectedItem.Value
+            lRHdr.Item("AmtSlabType") = CBOAmtSlabType.SelectedItem.Value
+            lRHdr.Item("PercSlabType") = CBOPercSlabType.SelectedItem.Value
+            lRHdr.Item("PrdChrgID") = LBLPrdChrgID.Text
             lRHdr.Item("AllowOverride") = FnRtnBlnValue(CHKAllowOverride)
             lRHdr = Nothing
 
@@ -384,19 +384,19 @@ Partial Class UL_ProdCharges_Add
 
             lRTxt = dsFlds.Tables("TBLCONTROL").Rows(0)
 
-            lRTxt.Item("OpbrId") = HDNOpbrId.Value.ToString()
-            lRTxt.Item("ChrgTyp") = HDNChrgTyp.Value.ToString()
-            lRTxt.Item("PKID") = HDNPKID.Value.ToString()
+            lRTxt.Item("OpbrId") = HDNOpbrId.Value
+            lRTxt.Item("ChrgTyp") = HDNChrgTyp.Value
+            lRTxt.Item("PKID") = HDNPKID.Value
             lRTxt.Item("ChargeDetails_GrdXml") = GRDChargeDetails.GetGridXml
             lRTxt.Item("ChargeDetails_TotXml") = GRDChargeDetails.GetTotXml
             lRTxt.Item("ChargeDetails_DelRows") = GRDChargeDetails.GetDelRows
             lRTxt.Item("ChargeDetails_GridRecCnt") = GRDChargeDetails.GetRecCnt
-            lRTxt.Item("DDurSlab") = DTXTDurSlab.Text.ToString()
-            lRTxt.Item("DurSlab") = TXTDurSlab.Text.ToString()
-            lRTxt.Item("DAmtSlab") = DTXTAmtSlab.Text.ToString()
-            lRTxt.Item("AmtSlab") = TXTAmtSlab.Text.ToString()
-            lRTxt.Item("DPerSlab") = DTXTPerSlab.Text.ToString()
-            lRTxt.Item("PerSlab") = TXTPerSlab.Text.ToString()
+            lRTxt.Item("DDurSlab") = DTXTDurSlab.Text
+            lRTxt.Item("DurSlab") = TXTDurSlab.Text
+            lRTxt.Item("DAmtSlab") = DTXTAmtSlab.Text
+            lRTxt.Item("AmtSlab") = TXTAmtSlab.Text
+            lRTxt.Item("DPerSlab") = DTXTPerSlab.Text
+            lRTxt.Item("PerSlab") = TXTPerSlab.Text
             lRTxt = Nothing
 
             If dsFlds.Tables("SAM_tPrdChrgDetl").Rows.Count <= 0 Then
@@ -405,11 +405,11 @@ Partial Class UL_ProdCharges_Add
             End If
 
             lRDtl = dsFlds.Tables("SAM_tPrdChrgDetl").Rows(0)
-            lRDtl.Item("ChrgType") = CBOChrgType.SelectedItem.Value.ToString()
+            lRDtl.Item("ChrgType") = CBOChrgType.SelectedItem.Value
             lRDtl.Item("ChrgAmt") = TTNChrgAmt.NumericValue
-            lRDtl.Item("DurSlabID") = HDNDurSlabID.Value.ToString()
-            lRDtl.Item("AmtSlabID") = HDNAmtSlabID.Value.ToString()
-            lRDtl.Item("PercSlabID") = HDNPercSlabID.Value.ToString()
+            lRDtl.Item("DurSlabID") = HDNDurSlabID.Value
+            lRDtl.Item("AmtSlabID") = HDNAmtSlabID.Value
+            lRDtl.Item("PercSlabID") = HDNPercSlabID.Value
             lRDtl = Nothing
 
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
@@ -417,7 +417,7 @@ Partial Class UL_ProdCharges_Add
                 dsFlds.Tables("TBLCONTROLDEF").Rows.Add(lRowDef)
             End If
             lRDef = dsFlds.Tables("TBLCONTROLDEF").Rows(0)
-            lRDef.Item("HDU_PK_ID") = HDN_HDU_PK_ID.Value.ToString()
+            lRDef.Item("HDU_PK_ID") = HDN_HDU_PK_ID.Value
             lRDef = Nothing
 
             If dsFlds.Tables("TBLOMTASK").Rows.Count <= 0 Then

@@ -234,13 +234,11 @@ Partial Public Class UL_ProdCharges_View
 
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim UnAuthorizedId(2) As String
         Dim UniqueId As String
         Try
             ' The unique ID comes from the UNQID session value.
             UniqueId = CType(Session.Item("UNQID"), String)
-            UnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(UniqueId, ScrId, KeyFields)
-            Return UnAuthorizedId
+            Return objUIFunctions.FnGetUnAuthorizedId(UniqueId, ScrId, KeyFields)
         Catch ex As Exception
             Throw
         End Try
@@ -492,10 +490,8 @@ Partial Public Class UL_ProdCharges_View
     End Function
 
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
-        Dim ValueArr() As String
         Try
-            ValueArr = Split(Value, Splitter)
-            FnSplit = ValueArr
+            FnSplit = Split(Value, Splitter)
         Catch ex As Exception
             Throw
         End Try

@@ -67,13 +67,13 @@ Partial Public Class UL_ProdCharges_View
             For L = 3 To TmpCnt
                 Select Case L
                     Case 3
-                        TXTPrdID.Text = SplitLst(3).ToString()
+                        TXTPrdID.Text = SplitLst(3)
                     Case 4
                         ' The currency must already be an item of CBOCyID, or setting Selected
                         ' fails. Fill the combo before calling this.
-                        CBOCyID.Items.FindByValue(SplitLst(4).ToString()).Selected = True
+                        CBOCyID.Items.FindByValue(SplitLst(4)).Selected = True
                     Case 5
-                        TXTChrgID.Text = SplitLst(5).ToString()
+                        TXTChrgID.Text = SplitLst(5)
                 End Select
             Next
             If SplitLst.Length > 2 Then
@@ -327,15 +327,15 @@ Partial Public Class UL_ProdCharges_View
                 dsFlds.Tables("SAM_tPrdChrgHdr").Rows.Add(drowPch)
             End If
             With dsFlds.Tables("SAM_tPrdChrgHdr").Rows(0)
-                .Item("DPrdID") = DTXTPrdID.Text.ToString()
-                .Item("PrdID") = TXTPrdID.Text.ToString()
-                .Item("CyID") = CBOCyID.SelectedItem.Value.ToString()
-                .Item("DChrgID") = DTXTChrgID.Text.ToString()
-                .Item("ChrgID") = TXTChrgID.Text.ToString()
-                .Item("DurSlabType") = CBODurSlabType.SelectedItem.Value.ToString()
-                .Item("AmtSlabType") = CBOAmtSlabType.SelectedItem.Value.ToString()
-                .Item("PercSlabType") = CBOPercSlabType.SelectedItem.Value.ToString()
-                .Item("PrdChrgID") = VLBPrdChrgID.Text.ToString()
+                .Item("DPrdID") = DTXTPrdID.Text
+                .Item("PrdID") = TXTPrdID.Text
+                .Item("CyID") = CBOCyID.SelectedItem.Value
+                .Item("DChrgID") = DTXTChrgID.Text
+                .Item("ChrgID") = TXTChrgID.Text
+                .Item("DurSlabType") = CBODurSlabType.SelectedItem.Value
+                .Item("AmtSlabType") = CBOAmtSlabType.SelectedItem.Value
+                .Item("PercSlabType") = CBOPercSlabType.SelectedItem.Value
+                .Item("PrdChrgID") = VLBPrdChrgID.Text
                 .Item("AllowOverride") = FnRtnBlnValue(CHKAllowOverride)
             End With
 
@@ -344,21 +344,21 @@ Partial Public Class UL_ProdCharges_View
                 dsFlds.Tables("TBLCONTROL").Rows.Add(drowPcd)
             End If
             With dsFlds.Tables("TBLCONTROL").Rows(0)
-                .Item("Opbrid") = HDNOpbrid.Value.ToString()
-                .Item("ChrgTyp") = HDNChrgTyp.Value.ToString()
-                .Item("PKID") = HDNPKID.Value.ToString()
+                .Item("Opbrid") = HDNOpbrid.Value
+                .Item("ChrgTyp") = HDNChrgTyp.Value
+                .Item("PKID") = HDNPKID.Value
                 ' Grid contents, totals, deleted rows and record count are read together so they
                 ' describe the same grid state.
                 .Item("ChargeDetails_GrdXml") = GRDChargeDetails.GetGridXml
                 .Item("ChargeDetails_TotXml") = GRDChargeDetails.GetTotXml
                 .Item("ChargeDetails_DelRows") = GRDChargeDetails.GetDelRows
                 .Item("ChargeDetails_GridRecCnt") = GRDChargeDetails.GetRecCnt
-                .Item("DDurSlab") = DVLBDurSlab.Text.ToString()
-                .Item("DurSlab") = VLBDurSlab.Text.ToString()
-                .Item("DAmtSlab") = DVLBAmtSlab.Text.ToString()
-                .Item("AmtSlab") = VLBAmtSlab.Text.ToString()
-                .Item("DPerSlab") = DVLBPerSlab.Text.ToString()
-                .Item("PerSlab") = VLBPerSlab.Text.ToString()
+                .Item("DDurSlab") = DVLBDurSlab.Text
+                .Item("DurSlab") = VLBDurSlab.Text
+                .Item("DAmtSlab") = DVLBAmtSlab.Text
+                .Item("AmtSlab") = VLBAmtSlab.Text
+                .Item("DPerSlab") = DVLBPerSlab.Text
+                .Item("PerSlab") = VLBPerSlab.Text
             End With
 
             If dsFlds.Tables("SAM_tPrdChrgDetl").Rows.Count <= 0 Then
@@ -366,11 +366,11 @@ Partial Public Class UL_ProdCharges_View
                 dsFlds.Tables("SAM_tPrdChrgDetl").Rows.Add(drowPcd)
             End If
             With dsFlds.Tables("SAM_tPrdChrgDetl").Rows(0)
-                .Item("ChrgType") = CBOChrgType.SelectedItem.Value.ToString()
-                .Item("ChrgAmt") = VLBChrgAmt.Text.ToString()
-                .Item("DurSlabID") = HDNDurSlabID.Value.ToString()
-                .Item("AmtSlabID") = HDNAmtSlabID.Value.ToString()
-                .Item("PercSlabID") = HDNPercSlabID.Value.ToString()
+                .Item("ChrgType") = CBOChrgType.SelectedItem.Value
+                .Item("ChrgAmt") = VLBChrgAmt.Text
+                .Item("DurSlabID") = HDNDurSlabID.Value
+                .Item("AmtSlabID") = HDNAmtSlabID.Value
+                .Item("PercSlabID") = HDNPercSlabID.Value
             End With
 
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
@@ -378,7 +378,7 @@ Partial Public Class UL_ProdCharges_View
                 dsFlds.Tables("TBLCONTROLDEF").Rows.Add(drowDef)
             End If
             With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
-                .Item("HDU_PK_ID") = HDN_HDU_PK_ID.Value.ToString()
+                .Item("HDU_PK_ID") = HDN_HDU_PK_ID.Value
             End With
 
             ' The TBLOMTASK row must exist before ProcClearOMTaskDS runs on the dataset.

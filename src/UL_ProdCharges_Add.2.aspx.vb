@@ -54,7 +54,7 @@ Partial Public Class UL_ProdCharges_Add
             Session("UNQID") = Session.SessionID
             Dim strMnuacc() As String
             strMnuacc = objSecurity.FuncisMnuValid(CType(Session("UNQID"), String), CType(Session("evUsrId"), String), _
-                        FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), _
+                        FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now().Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString(), _
                         CType(Session("evBrId"), String), CType(Session("evJobRole"), String), StrErrMsg)
 
             ' Only "-1" lets the page go on. Otherwise the first pass shows strMnuacc(1) and sets
@@ -113,7 +113,7 @@ Partial Public Class UL_ProdCharges_Add
                 StrDetXmlSchema = dsFlds.GetXmlSchema()
                 objOMan.ScrXmlSchema = StrDetXmlSchema
                 ViewState("StrDetXmlSchema") = StrDetXmlSchema
-                objAudTrl.FnCallFrmUIInsertAudit(CType(Session("UNQID"), String), "Screen", CType(Session("evUsrId"), String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "PageLoad")
+                objAudTrl.FnCallFrmUIInsertAudit(CType(Session("UNQID"), String), "Screen", CType(Session("evUsrId"), String), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now().Date, Global_asax.DateFormat), "PageLoad")
                 FnFillcombo(CBOCyID, "CY")
                 FnFillcombo(CBODurSlabType, "DST")
                 FnFillcombo(CBOAmtSlabType, "AST")
@@ -134,13 +134,13 @@ Partial Public Class UL_ProdCharges_Add
                         Session.Remove("PrntIDs")
                         ' The parent's toolbar action and dataset are stored under keys prefixed
                         ' with the second hidden page value.
-                        FnChangeColValues("evOprtnTag", CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN"), String), False)
+                        FnChangeColValues("evOprtnTag", CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID) + "PrntTlBarAXN"), String), False)
                         GetEntColFrmStorage()
                         GetDsfldsFrmSession()
-                        Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "Dsflds")
+                        Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID) + "Dsflds")
                         FnExecuteTask(False)
                         FnRetriveFromDs()
-                        ToolTxt.Value = CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN"), String)
+                        ToolTxt.Value = CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID) + "PrntTlBarAXN"), String)
                         FnToolbarActions(ToolTxt.Value, True)
                         ' After the toolbar actions, dsFlds is replaced by the parent dataset
                         ' copied into "Dsflds", and that key is dropped.
@@ -205,7 +205,7 @@ Partial Public Class UL_ProdCharges_Add
         Dim strExecTaskScript As String
         Dim strPrntPg As String
         Try
-            strPrntPg = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strPrntPg = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID)
             'Clearing the Session Variables
 
             If Not IsPostBack Then

@@ -39,10 +39,10 @@ Partial Class UL_ProdCharges_Add
             ' Positions 1 to 4 of the hidden page value are the menu code, form name, MPT and
             ' access rights. They are sent back unchanged as MID, SCR, MPT and ACR when the entry
             ' page is reopened.
-            strMnuTrnCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strFormName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMnuTrnCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
+            strFormName = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuPath)
+            strAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.AccessRights)
 
             ' A letter with no matching Case skips the audit and the mode change and only stores
             ' the page state at the end.
@@ -51,7 +51,7 @@ Partial Class UL_ProdCharges_Add
                     If blnFrmShowMsg = False Then
                         ' The audit entry records the date only, formatted with DateFormat,
                         ' together with the session's unique id, the user id and the menu code.
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Draft")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Draft")
                     End If
                     ' From view mode the action is deferred. The form-specific "CALLED" session
                     ' key carries the letter to the reopened entry page, and the columns and
@@ -79,14 +79,14 @@ Partial Class UL_ProdCharges_Add
                 ' opens the main page in place.
                 Case "V"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "View")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "View")
                     End If
                     FnChangeColValues("evOprtnTag", Action)
                     Call ProcMainPgOpenAction()
 
                 Case "D"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Delete")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Delete")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "D")  '' on pressing the update button then only the session value is sent to decide the action
@@ -104,7 +104,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "N"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Add")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Add")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "N")  '' on pressing the update button then only the session value is sent to decide the action
@@ -123,7 +123,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "M"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Modify")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Modify")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "M")  '' on pressing the update button then only the session value is sent to decide the action
@@ -142,7 +142,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "Z"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Cancel")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Cancel")
                     End If
                     ' Cancel differs from the other actions. Only a non-child page is reopened
                     ' from view mode; a child page in view mode saves its state and then falls
@@ -172,7 +172,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "C"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Confirm")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Confirm")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "C")  '' on pressing the update button then only the session value is sent to decide the action
@@ -191,7 +191,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "A"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Approval")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Approval")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "A")  '' on pressing the update button then only the session value is sent to decide the action
@@ -209,7 +209,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "R"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Reject")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Reject")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "R")  '' on pressing the update button then only the session value is sent to decide the action
@@ -227,7 +227,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "L"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Clear")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Clear")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "L")  '' on pressing the update button then only the session value is sent to decide the action
@@ -246,14 +246,14 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "P"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Print")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Print")
                     End If
                     ' Print only audits and sets the mode. It calls no routine and reopens no
                     ' page, even from view mode.
                     FnChangeColValues("evOprtnTag", Action)
                 Case "H"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "History")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "H")  '' on pressing the update button then only the session value is sent to decide the action
@@ -271,7 +271,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "G"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "GetDraft")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "G")  '' on pressing the update button then only the session value is sent to decide the action
@@ -290,7 +290,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "U"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "GetUnauthorised")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "U")  '' on pressing the update button then only the session value is sent to decide the action
@@ -309,7 +309,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "E"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Execute")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Execute")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "E")  '' on pressing the update button then only the session value is sent to decide the action

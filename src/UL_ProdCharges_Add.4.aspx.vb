@@ -59,7 +59,7 @@ Partial Class UL_ProdCharges_Add
             ViewState("ClrNonKeyFlds") = True
             ViewState("FocusToCtrl") = Nothing
             'Clear the Parent action session variable
-            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN") = Nothing
+            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID) & "PrntTlBarAXN") = Nothing
             'OMTask Start when Screen comes from Hit on ActionBar
             ViewState("OMTaskGroup") = ViewState("DefaultOMTask")
             ' The late-bound comparison treats Nothing as an empty string, so a missing or empty
@@ -194,10 +194,10 @@ Partial Class UL_ProdCharges_Add
         Try
             ' Positions 1 to 4 of the pipe-separated hidden value are menu id, screen id, menu
             ' path and access rights.
-            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID)
+            strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuPath)
+            strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.AccessRights)
             retVal = FnRetValues()
             ' On failure the message page is shown and the context menu is marked not to load.
             If retVal <> "-1" Then
@@ -327,7 +327,7 @@ Partial Class UL_ProdCharges_Add
     End Sub
     'Assign Control Value to normal caption
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
         Try
             Dim strXpath, varParentNode As String
             Dim intPosCnt As Integer
@@ -356,7 +356,7 @@ Partial Class UL_ProdCharges_Add
         Try
             'Here Mentioed Label and Tool Tip Details Page Wise 
             'To Assign the caption into captions
-            Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
 
             ' Resource keys take the form strPgCtlNm & "_" & the short control name, the same
             ' prefix form stripped in ProcAsgnCaptn.
@@ -388,15 +388,15 @@ Partial Class UL_ProdCharges_Add
         Try
             'Set the hidden variable to know which tool bar button is clicked 
             Dim strMnuId, strScrId, strScrPath, strAcRgts As String
-            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID)
+            strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuPath)
+            strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.AccessRights)
             If ToolTxt.Value.Trim = "G" Then
                 If blnFrmShowMsg = False Then
                     ' Audit rows are written only when blnFrmShowMsg is False. The date is
                     ' Now.Date in Global_asax.DateFormat, so it carries no time of day.
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 ' In view mode the action does not run on this page. The letter is left under
                 ' screen id & "CALLED", state is stored, and the add page is opened. Session.Add
@@ -427,7 +427,7 @@ Partial Class UL_ProdCharges_Add
                 End If
             ElseIf ToolTxt.Value.Trim = "H" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(strScrId & "CALLED", "H")
@@ -454,7 +454,7 @@ Partial Class UL_ProdCharges_Add
                 End If
             ElseIf ToolTxt.Value.Trim = "U" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(strScrId & "CALLED", "U")
@@ -493,7 +493,7 @@ Partial Class UL_ProdCharges_Add
             Dim colGetIt As New Collection
             Dim retVariant As Object
 
-            colGetIt = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            colGetIt = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID), Session("evUsrId"), Session("evJobRole"))
             ' With no match, focus returns to the box and nothing else changes.
             If IsNothing(colGetIt) = True Then
                 SetFocus("txtGetIt")

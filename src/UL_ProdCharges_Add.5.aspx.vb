@@ -228,33 +228,33 @@ Partial Public Class UL_ProdCharges_Add
             If Request.QueryString("MID") <> "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrHdnVal, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrHdnVal, enmPageCtlIndex.MenuId) & "|"
             End If
 
             '--------SCREEN ID------------
             If Request.QueryString("SCR") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 2) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, enmPageCtlIndex.ScreenID) & "|"
             End If
 
             '--------SCREEN PATH------------
             If Request.QueryString("MPT") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 3) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, enmPageCtlIndex.MenuPath) & "|"
             End If
 
             '--------SCREEN ACCESS RIGHTS------------
             If Request.QueryString("ACR") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 4)
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, enmPageCtlIndex.AccessRights)
             End If
 
             ''--------SCREEN STRING TAG (CRITERIA) --------
-            If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then
-                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            If FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.AccessRights) <> "" Then
+                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.AccessRights)
             End If
 
         Catch
@@ -323,7 +323,7 @@ Partial Public Class UL_ProdCharges_Add
     Private Function FnGetItAction()
         Dim StrSessPreFix As String
         Try
-            StrSessPreFix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrSessPreFix = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID)
             If Session(StrSessPreFix & "PrntTlBarAXN") Is Nothing Then Exit Function
             If Session(StrSessPreFix & "CALLED") Is Nothing Then Exit Function
             Call FnChangeColValues("evOprtnTag", Session(StrSessPreFix & "PrntTlBarAXN"))

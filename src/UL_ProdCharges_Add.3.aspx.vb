@@ -22,12 +22,10 @@ Partial Class UL_ProdCharges_Add
     ''' </summary>
     Private Function FnToolbarActions(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrPrevUIAction As String
             Dim strMnuTrnCode As String
             'New form and Screen code parameter
             Dim strFormName As String
-            'ScrCode contains "^" after every field Value
-            Dim strScrCode As String
+            Dim strAccessRights As String
             Dim strMPT As String
 
             If blnFrmShowMsg = False And Right(FnRtnColValue("evOprtnTag"), 1) = Action Then
@@ -39,23 +37,21 @@ Partial Class UL_ProdCharges_Add
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
 
             ' Positions 1 to 4 of the hidden page value are the menu code, form name, MPT and
-            ' screen code. They are sent back unchanged as MID, SCR, MPT and ACR when the entry
+            ' access rights. They are sent back unchanged as MID, SCR, MPT and ACR when the entry
             ' page is reopened.
-            strMnuTrnCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strFormName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
-
-            StrPrevUIAction = Action
+            strMnuTrnCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
+            strFormName = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID)
+            strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuPath)
+            strAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.AccessRights)
 
             ' A letter with no matching Case skips the audit and the mode change and only stores
             ' the page state at the end.
-            Select Case StrPrevUIAction
+            Select Case Action
                 Case "F"
                     If blnFrmShowMsg = False Then
                         ' The audit entry records the date only, formatted with DateFormat,
                         ' together with the session's unique id, the user id and the menu code.
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Draft")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Draft")
                     End If
                     ' From view mode the action is deferred. The form-specific "CALLED" session
                     ' key carries the letter to the reopened entry page, and the columns and
@@ -70,9 +66,9 @@ Partial Class UL_ProdCharges_Add
                             ' Execution continues through End Select and stores the page state
                             ' again. Child pages keep CHILD=YES so the reopened page stays a
                             ' child.
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -83,14 +79,14 @@ Partial Class UL_ProdCharges_Add
                 ' opens the main page in place.
                 Case "V"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "View")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "View")
                     End If
                     FnChangeColValues("evOprtnTag", Action)
                     Call ProcMainPgOpenAction()
 
                 Case "D"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Delete")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Delete")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "D")  '' on pressing the update button then only the session value is sent to decide the action
@@ -98,9 +94,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -108,7 +104,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "N"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Add")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Add")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "N")  '' on pressing the update button then only the session value is sent to decide the action
@@ -116,9 +112,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -127,7 +123,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "M"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Modify")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Modify")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "M")  '' on pressing the update button then only the session value is sent to decide the action
@@ -135,9 +131,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -146,7 +142,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "Z"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Cancel")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Cancel")
                     End If
                     ' Cancel differs from the other actions. Only a non-child page is reopened
                     ' from view mode; a child page in view mode saves its state and then falls
@@ -157,7 +153,7 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                             ' Leaving here skips the final storage at the end, which already
                             ' happened just above.
                             Exit Function
@@ -176,7 +172,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "C"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Confirm")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Confirm")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "C")  '' on pressing the update button then only the session value is sent to decide the action
@@ -184,9 +180,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -195,7 +191,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "A"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Approval")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Approval")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "A")  '' on pressing the update button then only the session value is sent to decide the action
@@ -203,9 +199,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -213,7 +209,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "R"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Reject")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Reject")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "R")  '' on pressing the update button then only the session value is sent to decide the action
@@ -221,9 +217,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -231,7 +227,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "L"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Clear")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Clear")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "L")  '' on pressing the update button then only the session value is sent to decide the action
@@ -239,9 +235,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         ' Outside view mode, Clear runs without changing the mode, so the screen
@@ -250,14 +246,14 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "P"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Print")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Print")
                     End If
                     ' Print only audits and sets the mode. It calls no routine and reopens no
                     ' page, even from view mode.
                     FnChangeColValues("evOprtnTag", Action)
                 Case "H"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "History")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "History")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "H")  '' on pressing the update button then only the session value is sent to decide the action
@@ -265,9 +261,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -275,7 +271,7 @@ Partial Class UL_ProdCharges_Add
                     End If
                 Case "G"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "GetDraft")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "GetDraft")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "G")  '' on pressing the update button then only the session value is sent to decide the action
@@ -283,9 +279,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -294,7 +290,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "U"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "GetUnauthorised")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "GetUnauthorised")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "U")  '' on pressing the update button then only the session value is sent to decide the action
@@ -302,9 +298,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -313,7 +309,7 @@ Partial Class UL_ProdCharges_Add
 
                 Case "E"
                     If blnFrmShowMsg = False Then
-                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, DateFormat), "Execute")
+                        objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, DateFormat), "Execute")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(strFormName + "CALLED", "E")  '' on pressing the update button then only the session value is sent to decide the action
@@ -321,9 +317,9 @@ Partial Class UL_ProdCharges_Add
                         Call AsgnEntColintoStorage()
                         Call AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT + "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName + "?ACR=" + strScrCode + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
+                            Response.Redirect(StrAddPageName + "?ACR=" + strAccessRights + "&MID=" + strMnuTrnCode + "&SCR=" + strFormName + "&MPT=" + strMPT, False)
                         End If
                     Else
                         ' Worked example: from mode "M", Execute sets "E", runs the action, then

@@ -59,7 +59,7 @@ Partial Class UL_ProdCharges_Add
             ViewState("ClrNonKeyFlds") = True
             ViewState("FocusToCtrl") = Nothing
             'Clear the Parent action session variable
-            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN") = Nothing
+            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID) & "PrntTlBarAXN") = Nothing
             'OMTask Start when Screen comes from Hit on ActionBar
             ViewState("OMTaskGroup") = ViewState("DefaultOMTask")
             ' The late-bound comparison treats Nothing as an empty string, so a missing or empty
@@ -190,17 +190,17 @@ Partial Class UL_ProdCharges_Add
         ' Stores the screen state in session, then sends the user to the query page with the same
         ' four values, adding CHILD=YES for a child page.
         Dim strMnuId, strScrId, strScrPath, strAcRgts As String
-        Dim retColl As Object
+        Dim retVal As Object
         Try
             ' Positions 1 to 4 of the pipe-separated hidden value are menu id, screen id, menu
             ' path and access rights.
-            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
-            retColl = FnRetValues()
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID)
+            strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuPath)
+            strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.AccessRights)
+            retVal = FnRetValues()
             ' On failure the message page is shown and the context menu is marked not to load.
-            If retColl <> "-1" Then
+            If retVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 ViewState("DoLdCMenu") = "N"
                 Exit Sub
@@ -327,16 +327,16 @@ Partial Class UL_ProdCharges_Add
     End Sub
     'Assign Control Value to normal caption
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
         Try
-            Dim varCaptn, varParentNode As String
+            Dim strXpath, varParentNode As String
             Dim intPosCnt As Integer
             For intPosCnt = 0 To DView.Count - 1
                 ' Mid is 1-based, so starting at the prefix length plus 2 drops the prefix and one
                 ' separator. With strPgCtlNm "ABC" and Name "ABC_PrdID", Mid starts at 5 and gives
                 ' "PrdID".
-                varCaptn = "DETAIL/Table[PageCtlName='" & Mid(DView(intPosCnt)("Name"), strPgCtlNm.Length + 2) & "']/PageCtlName"
-                Dim xmlSlctNd As XmlNode = xmlDoc.SelectSingleNode(varCaptn)
+                strXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(intPosCnt)("Name"), strPgCtlNm.Length + 2) & "']/PageCtlName"
+                Dim xmlSlctNd As XmlNode = xmlDoc.SelectSingleNode(strXpath)
                 If Not IsNothing(xmlSlctNd) Then
                     ' Only the first PageCtlCaption under the matched node is changed. A view row
                     ' with no matching node is skipped.
@@ -356,7 +356,7 @@ Partial Class UL_ProdCharges_Add
         Try
             'Here Mentioed Label and Tool Tip Details Page Wise 
             'To Assign the caption into captions
-            Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strPgCtlNm As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
 
             ' Resource keys take the form strPgCtlNm & "_" & the short control name, the same
             ' prefix form stripped in ProcAsgnCaptn.
@@ -388,15 +388,15 @@ Partial Class UL_ProdCharges_Add
         Try
             'Set the hidden variable to know which tool bar button is clicked 
             Dim strMnuId, strScrId, strScrPath, strAcRgts As String
-            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID)
+            strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuPath)
+            strAcRgts = FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.AccessRights)
             If ToolTxt.Value.Trim = "G" Then
                 If blnFrmShowMsg = False Then
                     ' Audit rows are written only when blnFrmShowMsg is False. The date is
                     ' Now.Date in Global_asax.DateFormat, so it carries no time of day.
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 ' In view mode the action does not run on this page. The letter is left under
                 ' screen id & "CALLED", state is stored, and the add page is opened. Session.Add
@@ -427,7 +427,7 @@ Partial Class UL_ProdCharges_Add
                 End If
             ElseIf ToolTxt.Value.Trim = "H" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(strScrId & "CALLED", "H")
@@ -454,7 +454,7 @@ Partial Class UL_ProdCharges_Add
                 End If
             ElseIf ToolTxt.Value.Trim = "U" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.MenuId), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(strScrId & "CALLED", "U")
@@ -493,7 +493,7 @@ Partial Class UL_ProdCharges_Add
             Dim colGetIt As New Collection
             Dim retVariant As Object
 
-            colGetIt = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            colGetIt = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, enmPageCtlIndex.ScreenID), Session("evUsrId"), Session("evJobRole"))
             ' With no match, focus returns to the box and nothing else changes.
             If IsNothing(colGetIt) = True Then
                 SetFocus("txtGetIt")
@@ -502,9 +502,9 @@ Partial Class UL_ProdCharges_Add
             Session("BtnTriggered") = "btnGetIt"
             ' Only -1 (True) leads to a jump.
             If colGetIt("HasValues") = -1 Then
-                ' This saves the whole hidden value, not just the menu id. It is put back at the
+                ' This saves the whole hidden value. It is put back at the
                 ' end so this page keeps its own string after the jump is set up.
-                Dim strMnuId As String = HdnPageQryStrVal.Value
+                Dim strOldHdnVal As String = HdnPageQryStrVal.Value
                 ' Built in the same menu id|screen id|menu path|access rights order that
                 ' FnRetPageHdnVal positions 1 to 4 read.
                 HdnPageQryStrVal.Value = colGetIt("MnuId") + "|"
@@ -538,7 +538,7 @@ Partial Class UL_ProdCharges_Add
                 Else
                     Response.Redirect(colGetIt("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = strMnuId
+                HdnPageQryStrVal.Value = strOldHdnVal
             End If
         Catch
             Throw

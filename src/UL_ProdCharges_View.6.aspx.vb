@@ -54,7 +54,7 @@ Partial Public Class UL_ProdCharges_View
     End Function
 
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
-        Dim nodelist As Integer
+        Dim intCount As Integer
         Dim errnode As XmlNode
 
         Try
@@ -68,8 +68,8 @@ Partial Public Class UL_ProdCharges_View
             ' The message XML must have an ERRMSG root element. The result is False when no child
             ' of the given type exists.
             errnode = xmlDoc.SelectSingleNode("ERRMSG")
-            nodelist = errnode.SelectNodes(MsgType).Count
-            If nodelist > 0 Then FnIsMsgTypeExist = True
+            intCount = errnode.SelectNodes(MsgType).Count
+            If intCount > 0 Then FnIsMsgTypeExist = True
         Catch ex As Exception
             Throw
         End Try
@@ -234,46 +234,44 @@ Partial Public Class UL_ProdCharges_View
 
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim UnAuthorizedId(2) As String
         Dim UniqueId As String
         Try
             ' The unique ID comes from the UNQID session value.
             UniqueId = CType(Session.Item("UNQID"), String)
-            UnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(UniqueId, ScrId, KeyFields)
-            Return UnAuthorizedId
+            Return objUIFunctions.FnGetUnAuthorizedId(UniqueId, ScrId, KeyFields)
         Catch ex As Exception
             Throw
         End Try
     End Function
 
     Private Function FnInitScrSessions()
-        Dim ValueArr As String
+        Dim StrHdnVal As String
         Try
             ' The old hidden value is captured before the field is rebuilt piece by piece. Each
             ' part missing from the query string then falls back to the value kept from the last
             ' postback. Example: with only MID=10 in the query string, "9|S|P|R" becomes
             ' "10|S|P|R".
-            ValueArr = HdnPageQryStrVal.Value
+            StrHdnVal = HdnPageQryStrVal.Value
             If Request.QueryString("MID") <> "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(ValueArr, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(StrHdnVal, 1) & "|"
             End If
             If Request.QueryString("SCR") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(ValueArr, 2) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 2) & "|"
             End If
 
             If Request.QueryString("MPT") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(ValueArr, 3) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 3) & "|"
             End If
             If Request.QueryString("ACR") <> "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(ValueArr, 4)
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(StrHdnVal, 4)
             End If
             If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then
                 HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -492,10 +490,8 @@ Partial Public Class UL_ProdCharges_View
     End Function
 
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
-        Dim ValueArr() As String
         Try
-            ValueArr = Split(Value, Splitter)
-            FnSplit = ValueArr
+            FnSplit = Split(Value, Splitter)
         Catch ex As Exception
             Throw
         End Try

@@ -332,17 +332,17 @@ Partial Public Class UL_PrdIRDetail_Add
 
 
     ''' <summary>
-    ''' Positions 1 to 4 of the hidden page value are read as screen code, menu id, module id and
-    ''' action code. DoLdCMenu records whether the child menu should be loaded.
+    ''' Positions 1 to 4 of the hidden page value are read as menu id, screen id, menu path and
+    ''' access rights. DoLdCMenu records whether the child menu should be loaded.
     ''' </summary>
     Private Sub ProcMainPgOpenAction()
         Dim objResult As Object
-        Dim ScrCode, MenuId, ModuleId, ActionCode As String
+        Dim StrMnuId, StrScrId, StrMenuPath, StrAccessRights As String
         Try
-            ScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            ModuleId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            ActionCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             objResult = FnRetValues()
             If objResult <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
@@ -356,9 +356,9 @@ Partial Public Class UL_PrdIRDetail_Add
             If IsChildPage Then
                 ' Passing False to Redirect does not end the response, so the request keeps
                 ' running after this line. CHILD=YES is added only for child pages.
-                Response.Redirect(StrOpenPageName + "?ACR=" & ActionCode & "&MID=" & ScrCode & "&SCR=" & MenuId & "&MPT=" & ModuleId & "&SCRTYP=" & StrScrType + "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName + "?ACR=" & StrAccessRights & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType + "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName + "?ACR=" & ActionCode & "&MID=" & ScrCode & "&SCR=" & MenuId & "&MPT=" & ModuleId & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName + "?ACR=" & StrAccessRights & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
             End If
         Catch
             Throw
@@ -479,16 +479,16 @@ Partial Public Class UL_PrdIRDetail_Add
     ''' are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strCtlName As String
+        Dim strMnuId As String
         Dim intCnt As Integer
         Dim ctrlNode As XmlNode
         Dim ctrlNodeList As XmlNodeList
-        Dim Divstr As String
+        Dim strXPath As String
         Try
-            strCtlName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For intCnt = 0 To DView.Count - 1
-                Divstr = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt)("Name"), strCtlName.Length + 2) & "']/PageCtlName"
-                ctrlNode = xmlDoc.SelectSingleNode(Divstr)
+                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt)("Name"), strMnuId.Length + 2) & "']/PageCtlName"
+                ctrlNode = xmlDoc.SelectSingleNode(strXPath)
                 If Not (IsNothing(ctrlNode)) Then
                     ctrlNodeList = ctrlNode.ParentNode.SelectNodes("PageCtlCaption")
                     If ctrlNodeList.Count > 0 Then

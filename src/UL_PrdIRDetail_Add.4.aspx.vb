@@ -45,8 +45,8 @@ Inherits System.Web.UI.Page
 			' the redirect. SCRTYP comes from StrScrType instead.
 			Dim strMNUID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 			Dim strScreenName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-			Dim strScreenType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-			Dim strCallerProg As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+			Dim strMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+			Dim strAccessRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 			Select Case Action
 
 				Case "F"
@@ -72,9 +72,9 @@ Inherits System.Web.UI.Page
 						If IsChildPage = True Then
                             ' Redirect is called with False, so the request is not ended here.
                             ' Execution continues past the Select and saves state again.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -99,9 +99,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)
@@ -118,9 +118,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)
@@ -137,9 +137,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)
@@ -160,7 +160,7 @@ Inherits System.Web.UI.Page
 						' From view mode on a non-child page, it redirects and returns at once. A
 						' child page does not redirect and goes on to the child handling below.
 						If IsChildPage = False Then
-							Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+							Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
 							Exit Function
 						End If
 					End If
@@ -186,9 +186,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action, True)
@@ -205,9 +205,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)
@@ -224,9 +224,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)
@@ -243,9 +243,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						' Clear outside view mode leaves the operation tag as it was before
@@ -274,9 +274,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)
@@ -293,9 +293,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)
@@ -312,9 +312,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)
@@ -331,9 +331,9 @@ Inherits System.Web.UI.Page
 						AsgnEntColintoStorage()
 						AsgnDsfldsintoSession()
                         If IsChildPage = True Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strCallerProg & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strScreenType & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccessRights & "&MID=" & strMNUID & "&SCR=" & strScreenName & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 						FnChangeColValues("evOprtnTag", Action)

@@ -45,7 +45,7 @@ Partial Public Class UL_PrdIRDetail_Add
 #Region "Local Procedure"
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrScreen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -59,9 +59,9 @@ Partial Public Class UL_PrdIRDetail_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -79,9 +79,9 @@ Partial Public Class UL_PrdIRDetail_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -99,9 +99,9 @@ Partial Public Class UL_PrdIRDetail_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")
@@ -226,42 +226,42 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             Dim XNode As XmlNode
             Dim strCall As String
-            Dim StrDefFocus, StrDefEvent, StrBtnType As String, Msg As String
+            Dim StrDefEvent, StrDefFocus, StrBtnType As String, Msg As String
 
             Dim XmlDoc As New XmlDocument
             XmlDoc.LoadXml(StrRtnErrMsg)
 
             XNode = XmlDoc.SelectSingleNode("ERRMSG")
             If XNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XmlDoc, StrBtnType, StrDefEvent, StrDefFocus)
+                FnMsgBoxSettings(XmlDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D"
                     Case "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrBtnType = "ok"
-                        StrDefEvent = "ok"
                         StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
-                            StrDefEvent = "yes"
-                            StrDefFocus = "no"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
                             StrBtnType = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
                             Msg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
-                            StrDefEvent = "yes"
                             StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
                             StrBtnType = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -269,7 +269,7 @@ Partial Public Class UL_PrdIRDetail_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                strCall = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Msg) & "');"
+                strCall = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Msg) & "');"
 
                 If (AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))) = True Then
                     Dim ScrTp As String

@@ -201,7 +201,7 @@ Partial Public Class UL_PrdIRDetail_View
     Private Sub ProcBtnUp()
 
         Dim dsMenuDetl As DataSet
-        Dim strLink, ParentFullLink, strMnuType, strScript, strMenuRefId As String
+        Dim strLink, ParentFullLink, strMnuType, strScript, strSavedHdnVal As String
 
         Try
 
@@ -214,7 +214,7 @@ Partial Public Class UL_PrdIRDetail_View
                 With dsMenuDetl.Tables(0).Rows(0)
 
                     'Save the TtransUpLink
-                    strMenuRefId = HdnPageQryStrVal.Value
+                    strSavedHdnVal = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = Trim(CStr(FnChkDBNull(.Item("MId"), "String"))) + "|"
                     HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("ScrId"), "String"))) + "|"
                     HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("MenuPath"), "String"))) + "|"
@@ -228,7 +228,7 @@ Partial Public Class UL_PrdIRDetail_View
                     Else
                         ParentFullLink = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
-                    HdnPageQryStrVal.Value = strMenuRefId
+                    HdnPageQryStrVal.Value = strSavedHdnVal
 
                 End With
 
@@ -246,7 +246,7 @@ Partial Public Class UL_PrdIRDetail_View
     Private Sub ProcBtnClose()
 
         Dim dsMenuDetl As DataSet
-        Dim strLink, ParentFullLink, strMnuType, strScript, strMenuRefId As String
+        Dim strLink, ParentFullLink, strMnuType, strScript, strSavedHdnVal As String
 
         Try
 
@@ -259,7 +259,7 @@ Partial Public Class UL_PrdIRDetail_View
                 With dsMenuDetl.Tables(0).Rows(0)
 
                     'Save the TtransUpLink
-                    strMenuRefId = HdnPageQryStrVal.Value
+                    strSavedHdnVal = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = Trim(CStr(FnChkDBNull(.Item("MId"), "String"))) + "|"
                     HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("ScrId"), "String"))) + "|"
                     HdnPageQryStrVal.Value += Trim(CStr(FnChkDBNull(.Item("MenuPath"), "String"))) + "|"
@@ -274,7 +274,7 @@ Partial Public Class UL_PrdIRDetail_View
                         ParentFullLink = strLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
 
-                    HdnPageQryStrVal.Value = strMenuRefId
+                    HdnPageQryStrVal.Value = strSavedHdnVal
 
                 End With
 

@@ -229,22 +229,22 @@ Partial Public Class UL_PrdIRDetail_View
     Private Sub FnChangeToPreTBAction()
         Try
             Dim strTBScript As String
-            Dim strId As String
+            Dim sScrType As String
             ' A screen type already saved in ViewState wins. Otherwise the type is "Y" or "N"
             ' depending on whether the page has a child page.
             If Me.ViewState("ScrType") <> Nothing Then
-                strId = Me.ViewState("ScrType")
+                sScrType = Me.ViewState("ScrType")
             Else
                 If blnHasChildPage = True Then
-                    strId = "Y"
+                    sScrType = "Y"
                 Else
-                    strId = "N"
+                    sScrType = "N"
                 End If
             End If
-            HdnScrType.Value = Trim(strId)
+            HdnScrType.Value = Trim(sScrType)
             ' Encoding keeps a quote inside the value from ending the single-quoted script
             ' literal.
-            strTBScript = "<SCRIPT language='javascript'>objTB.Build('" & HttpUtility.JavaScriptStringEncode(Trim(strId)) & "');objTB.fnChangeTBBtn('" & HttpUtility.JavaScriptStringEncode(Trim(strId)) & "');</SCRIPT>"
+            strTBScript = "<SCRIPT language='javascript'>objTB.Build('" & HttpUtility.JavaScriptStringEncode(Trim(sScrType)) & "');objTB.fnChangeTBBtn('" & HttpUtility.JavaScriptStringEncode(Trim(sScrType)) & "');</SCRIPT>"
             RegisterStartupScript("ChangeToPreTBAction", strTBScript)
         Catch
             Throw
@@ -263,14 +263,14 @@ Partial Public Class UL_PrdIRDetail_View
     End Sub
     Private Sub ProcRegStartOMTask(ByVal strTaskGroup As String, Optional ByVal IsFromPB As Boolean = False)
         Try
-            Dim strOMFocusScript As String
+            Dim strOMTaskScript As String
             ' The task group text becomes the script body exactly as given. Each source uses its
             ' own key, so both scripts can be registered on one page.
-            strOMFocusScript = "<SCRIPT language='javascript'>" & strTaskGroup & "</SCRIPT>"
+            strOMTaskScript = "<SCRIPT language='javascript'>" & strTaskGroup & "</SCRIPT>"
             If IsFromPB = False Then
-                RegisterStartupScript("OMTask", strOMFocusScript)
+                RegisterStartupScript("OMTask", strOMTaskScript)
             Else
-                RegisterStartupScript("DefaultOMTask", strOMFocusScript)
+                RegisterStartupScript("DefaultOMTask", strOMTaskScript)
             End If
         Catch
             Throw
@@ -297,7 +297,7 @@ Partial Public Class UL_PrdIRDetail_View
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
-        Dim processChar As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
+        Dim strMenuID As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
         Try
 
             Dim xNodeList As XmlNodeList
@@ -307,7 +307,7 @@ Partial Public Class UL_PrdIRDetail_View
 
             For i = 0 To DView.Count - 1
 
-                strSrchStr = "DETAIL/Table[PageCtlName='" & Mid(DView(i)("Name"), processChar.Length + 2) & "']/PageCtlName"
+                strSrchStr = "DETAIL/Table[PageCtlName='" & Mid(DView(i)("Name"), strMenuID.Length + 2) & "']/PageCtlName"
                 xNode = xmlDoc.SelectSingleNode(strSrchStr)
 
                 If Not IsNothing(xNode) Then

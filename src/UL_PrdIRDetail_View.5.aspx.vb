@@ -315,9 +315,9 @@ Partial Public Class UL_PrdIRDetail_View
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
             Dim Str(2) As String
-            Dim Str1 As String
-            Str1 = Session("UNQID")
-            Str = objUIFunctions.FnGetUnAuthorizedId(Str1, ScrId, KeyFields)
+            Dim strUnqId As String
+            strUnqId = Session("UNQID")
+            Str = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
             FnGetUnAuthorizedId = Str
         Catch
             Throw

@@ -219,7 +219,7 @@ Partial Class UL_PrdIRDetail_View
         Try
             Dim ArrSplit() As String
             Dim ArrSplitCnt As Integer
-            Dim StrFnName As String
+            Dim StrFnCalls As String
 
             ' Task names arrive separated by "|".
             ArrSplit = Split(Value, "|")
@@ -229,7 +229,7 @@ Partial Class UL_PrdIRDetail_View
                 If FnName <> "" Then
                     ' For "A|B" with FnName "FnExecuteTasks" this builds
                     ' "FnExecuteTasks('A');FnExecuteTasks('B');".
-                    StrFnName = StrFnName & FnName & "('" & ArrSplit(ArrSplitCnt) & "');"
+                    StrFnCalls = StrFnCalls & FnName & "('" & ArrSplit(ArrSplitCnt) & "');"
                 Else
                     ' With an empty FnName, each task is run on the server one by one, and the
                     ' returned string stays empty.
@@ -238,7 +238,7 @@ Partial Class UL_PrdIRDetail_View
 
             Next
 
-            Return StrFnName
+            Return StrFnCalls
         Catch
             Throw
         End Try

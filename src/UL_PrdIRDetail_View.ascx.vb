@@ -19,34 +19,34 @@ Partial Public Class UL_PrdIRDetail_View
 #Region "CODE FOR INITIATING THE PAGE"
     Private Function FnInitScrSessions()
         Try
-            Dim strCom As String
+            Dim strPrevHdnVal As String
             ' The hidden value is built as MID|SCR|MPT|ACR. A query-string value wins; otherwise
             ' the value at the same position of the previous postback's value is kept. The
             ' position order 1 to 4 must stay as it is, and the last field has no trailing
             ' separator.
-            strCom = HdnPageQryStrVal.Value
+            strPrevHdnVal = HdnPageQryStrVal.Value
             If Request.QueryString("MID") <> "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(strCom, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(strPrevHdnVal, 1) & "|"
             End If
 
             If Request.QueryString("SCR") <> "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strCom, 2) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, 2) & "|"
             End If
 
             If Request.QueryString("MPT") <> "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strCom, 3) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, 3) & "|"
             End If
 
             If Request.QueryString("ACR") <> "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strCom, 4)
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, 4)
             End If
             ' HdnStrTag is only overwritten when ACR is non-empty; otherwise it keeps its posted
             ' value.
@@ -381,7 +381,7 @@ Partial Public Class UL_PrdIRDetail_View
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
         Try
             Dim StrArrRetVal() As String
-            Dim NewVal As Integer
+            Dim intCol As Integer
             Dim Ind As Integer
             Dim intColsCount As Integer
 
@@ -390,8 +390,8 @@ Partial Public Class UL_PrdIRDetail_View
             ' currency.
             StrArrRetVal = Split(KeyWords, StrSeperator)
             intColsCount = StrArrRetVal.Length - 1
-            For NewVal = 3 To intColsCount
-                Select Case NewVal
+            For intCol = 3 To intColsCount
+                Select Case intCol
                     Case 3
                         TXTPrdID.Text = StrArrRetVal(3).ToString
                     Case 4

@@ -344,10 +344,8 @@ Partial Public Class UL_PrdIRDetail_Add
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim UnAuthKeyFields(2) As String
             Dim strTmpUnqID As String = Session("UNQID")
-            UnAuthKeyFields = objUIFunctions.FnGetUnAuthorizedId(strTmpUnqID, ScrId, KeyFields)
-            Return UnAuthKeyFields
+            Return objUIFunctions.FnGetUnAuthorizedId(strTmpUnqID, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -809,7 +809,7 @@ Partial Public Class UL_PrdIRDetail_Add
             Next
             With dsFlds.Tables("SAM_tPrdIRHdr").Rows(0)
                 .Item("DPrdID") = DTXTPrdID.Text.ToString
-                .Item("PrdID") = CType(TXTPrdID, TextBox).Text.ToString
+                .Item("PrdID") = TXTPrdID.Text.ToString
                 .Item("CyID") = CBOCyID.SelectedItem.Value.ToString
                 .Item("IRType") = CBOIRType.SelectedItem.Value.ToString
                 .Item("EffDate") = TTDEffDate.Text.ToString
@@ -827,11 +827,11 @@ Partial Public Class UL_PrdIRDetail_Add
                 .Item("GrdIRDET_DelRows") = GRDGrdIRDET.GetDelRows
                 .Item("GrdIRDET_GridRecCnt") = GRDGrdIRDET.GetRecCnt
                 .Item("DDurSlab") = DTXTDurSlab.Text.ToString
-                .Item("DurSlab") = CType(TXTDurSlab, TextBox).Text.ToString
+                .Item("DurSlab") = TXTDurSlab.Text.ToString
                 .Item("DAmtSlab") = DTXTAmtSlab.Text.ToString
-                .Item("AmtSlab") = CType(TXTAmtSlab, TextBox).Text.ToString
+                .Item("AmtSlab") = TXTAmtSlab.Text.ToString
                 .Item("DPerSlab") = DTXTPerSlab.Text.ToString
-                .Item("PerSlab") = CType(TXTPerSlab, TextBox).Text.ToString
+                .Item("PerSlab") = TXTPerSlab.Text.ToString
             End With
             With dsFlds.Tables("SAM_tPrdIRDetl").Rows(0)
                 .Item("ROI") = TTNROI.NumericValue
@@ -866,7 +866,7 @@ Partial Public Class UL_PrdIRDetail_Add
             Next
             With dsFlds.Tables("SAM_tPrdIRHdr").Rows(0)
                 DTXTPrdID.Text = FnChkDBNull(.Item("DPrdID"), "String")
-                CType(TXTPrdID, TextBox).Text = FnChkDBNull(.Item("PrdID"), "String")
+                TXTPrdID.Text = FnChkDBNull(.Item("PrdID"), "String")
                 CBOCyID.ClearSelection()
                 CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 CBOIRType.ClearSelection()
@@ -889,18 +889,18 @@ Partial Public Class UL_PrdIRDetail_Add
                 GRDGrdIRDET.GetDelRows = FnChkDBNull(.Item("GrdIRDET_DelRows"), "String")
                 GRDGrdIRDET.GetRecCnt = FnChkDBNull(.Item("GrdIRDET_GridRecCnt"), "Int32")
                 DTXTDurSlab.Text = FnChkDBNull(.Item("DDurSlab"), "String")
-                CType(TXTDurSlab, TextBox).Text = FnChkDBNull(.Item("DurSlab"), "String")
+                TXTDurSlab.Text = FnChkDBNull(.Item("DurSlab"), "String")
                 DTXTAmtSlab.Text = FnChkDBNull(.Item("DAmtSlab"), "String")
-                CType(TXTAmtSlab, TextBox).Text = FnChkDBNull(.Item("AmtSlab"), "String")
+                TXTAmtSlab.Text = FnChkDBNull(.Item("AmtSlab"), "String")
                 DTXTPerSlab.Text = FnChkDBNull(.Item("DPerSlab"), "String")
-                CType(TXTPerSlab, TextBox).Text = FnChkDBNull(.Item("PerSlab"), "String")
+                TXTPerSlab.Text = FnChkDBNull(.Item("PerSlab"), "String")
             End With
             With dsFlds.Tables("SAM_tPrdIRDetl").Rows(0)
-                CType(TTNROI, TextBox).Text = FnChkDBNull(.Item("ROI"), "Double")
-                CType(TTNPenalROI, TextBox).Text = FnChkDBNull(.Item("PenalROI"), "Double")
-                CType(TTNPenalty, TextBox).Text = FnChkDBNull(.Item("Penalty"), "Double")
-                CType(TTNExpiryROI, TextBox).Text = FnChkDBNull(.Item("ExpiryROI"), "Double")
-                CType(TTNPreClsROI, TextBox).Text = FnChkDBNull(.Item("PreClsROI"), "Double")
+                TTNROI.Text = FnChkDBNull(.Item("ROI"), "Double")
+                TTNPenalROI.Text = FnChkDBNull(.Item("PenalROI"), "Double")
+                TTNPenalty.Text = FnChkDBNull(.Item("Penalty"), "Double")
+                TTNExpiryROI.Text = FnChkDBNull(.Item("ExpiryROI"), "Double")
+                TTNPreClsROI.Text = FnChkDBNull(.Item("PreClsROI"), "Double")
                 HDNDurSlabID.Value = FnChkDBNull(.Item("DurSlabID"), "String")
                 HDNAmtSlabID.Value = FnChkDBNull(.Item("AmtSlabID"), "String")
                 HDNPercSlabID.Value = FnChkDBNull(.Item("PercSlabID"), "String")
@@ -935,16 +935,16 @@ Partial Public Class UL_PrdIRDetail_Add
             HDNPKID.Value = ""
             GRDGrdIRDET.ClearGrid()
             DTXTDurSlab.Text = ""
-            CType(TXTDurSlab, TextBox).Text = ""
+            TXTDurSlab.Text = ""
             DTXTAmtSlab.Text = ""
-            CType(TXTAmtSlab, TextBox).Text = ""
+            TXTAmtSlab.Text = ""
             DTXTPerSlab.Text = ""
-            CType(TXTPerSlab, TextBox).Text = ""
-            CType(TTNROI, TextBox).Text = ""
-            CType(TTNPenalROI, TextBox).Text = ""
-            CType(TTNPenalty, TextBox).Text = ""
-            CType(TTNExpiryROI, TextBox).Text = ""
-            CType(TTNPreClsROI, TextBox).Text = ""
+            TXTPerSlab.Text = ""
+            TTNROI.Text = ""
+            TTNPenalROI.Text = ""
+            TTNPenalty.Text = ""
+            TTNExpiryROI.Text = ""
+            TTNPreClsROI.Text = ""
             HDNDurSlabID.Value = ""
             HDNAmtSlabID.Value = ""
             HDNPercSlabID.Value = ""
@@ -960,7 +960,7 @@ Partial Public Class UL_PrdIRDetail_Add
     Function FnClearKeyCtls()
         Try
             DTXTPrdID.Text = ""
-            CType(TXTPrdID, TextBox).Text = ""
+            TXTPrdID.Text = ""
             CBOCyID.ClearSelection()
             CBOIRType.ClearSelection()
             TTDEffDate.Text = ""
@@ -1002,14 +1002,14 @@ Partial Public Class UL_PrdIRDetail_Add
             CBOPerSlabType.Enabled = Enabled
             GRDGrdIRDET.Enabled = Enabled
             btnAddToGRDGrdIRDET.Disabled = Not Enabled
-            CType(TXTDurSlab, WebControl).Enabled = Enabled
-            CType(TXTAmtSlab, WebControl).Enabled = Enabled
-            CType(TXTPerSlab, WebControl).Enabled = Enabled
-            CType(TTNROI, WebControl).Enabled = Enabled
-            CType(TTNPenalROI, WebControl).Enabled = Enabled
-            CType(TTNPenalty, WebControl).Enabled = Enabled
-            CType(TTNExpiryROI, WebControl).Enabled = Enabled
-            CType(TTNPreClsROI, WebControl).Enabled = Enabled
+            TXTDurSlab.Enabled = Enabled
+            TXTAmtSlab.Enabled = Enabled
+            TXTPerSlab.Enabled = Enabled
+            TTNROI.Enabled = Enabled
+            TTNPenalROI.Enabled = Enabled
+            TTNPenalty.Enabled = Enabled
+            TTNExpiryROI.Enabled = Enabled
+            TTNPreClsROI.Enabled = Enabled
         Catch
             Throw
         End Try
@@ -1017,7 +1017,7 @@ Partial Public Class UL_PrdIRDetail_Add
 
     Function FnEnableKeyCtls(ByVal Enabled As Boolean)
         Try
-            CType(TXTPrdID, WebControl).Enabled = Enabled
+            TXTPrdID.Enabled = Enabled
             CBOCyID.Enabled = Enabled
             CBOIRType.Enabled = Enabled
             TTDEffDate.Enabled = Enabled

@@ -314,11 +314,9 @@ Partial Public Class UL_PrdIRDetail_View
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim Str(2) As String
             Dim strUnqId As String
             strUnqId = Session("UNQID")
-            Str = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
-            FnGetUnAuthorizedId = Str
+            FnGetUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -344,7 +344,7 @@ Partial Public Class UL_PrdIRDetail_View
             Next
             With dsFlds.Tables("SAM_tPrdIRHdr").Rows(0)
                 .Item("DPrdID") = DTXTPrdID.Text.ToString
-                .Item("PrdID") = CType(TXTPrdID, TextBox).Text.ToString
+                .Item("PrdID") = TXTPrdID.Text.ToString
                 .Item("CyID") = CBOCyID.SelectedItem.Value.ToString
                 .Item("IRType") = CBOIRType.SelectedItem.Value.ToString
                 .Item("EffDate") = TTDEffDate.Text.ToString
@@ -401,7 +401,7 @@ Partial Public Class UL_PrdIRDetail_View
             Next
             With dsFlds.Tables("SAM_tPrdIRHdr").Rows(0)
                 DTXTPrdID.Text = FnChkDBNull(.Item("DPrdID"), "String")
-                CType(TXTPrdID, TextBox).Text = FnChkDBNull(.Item("PrdID"), "String")
+                TXTPrdID.Text = FnChkDBNull(.Item("PrdID"), "String")
                 CBOCyID.ClearSelection()
                 CBOCyID.Items.FindByValue(FnChkDBNull(.Item("CyID"), "String")).Selected = True
                 CBOIRType.ClearSelection()
@@ -495,7 +495,7 @@ Partial Public Class UL_PrdIRDetail_View
     Function FnClearKeyCtls()
         Try
             DTXTPrdID.Text = ""
-            CType(TXTPrdID, TextBox).Text = ""
+            TXTPrdID.Text = ""
             CBOCyID.ClearSelection()
             CBOIRType.ClearSelection()
             TTDEffDate.Text = ""
@@ -552,7 +552,7 @@ Partial Public Class UL_PrdIRDetail_View
 
     Function FnEnableKeyCtls(ByVal Enabled As Boolean)
         Try
-            CType(TXTPrdID, WebControl).Enabled = Enabled
+            TXTPrdID.Enabled = Enabled
             CBOCyID.Enabled = Enabled
             CBOIRType.Enabled = Enabled
             TTDEffDate.Enabled = Enabled

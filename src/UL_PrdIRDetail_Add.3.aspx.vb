@@ -235,7 +235,7 @@ Partial Public Class UL_PrdIRDetail_Add
             ViewState("FocusToCtrl") = Nothing
             ' The session key is prefixed with position 2 of the hidden page value, so each screen
             ' keeps its own entry.
-            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN") = Nothing                                      'AutoSearch related function
+            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID) + "PrntTlBarAXN") = Nothing                                      'AutoSearch related function
             ViewState("OMTaskGroup") = Nothing                                                                                  'AutoSearch related Function
             FnChangeColValues("evTaskName", "", False)
             FnClearCtls()           'Subroutine for clearing the Control values in Non Key Fields 
@@ -339,10 +339,10 @@ Partial Public Class UL_PrdIRDetail_Add
         Dim objResult As Object
         Dim StrMnuId, StrScrId, StrMenuPath, StrAccessRights As String
         Try
-            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID)
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUPATH)
+            StrAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.ACCESSRIGHT)
             objResult = FnRetValues()
             If objResult <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
@@ -485,7 +485,7 @@ Partial Public Class UL_PrdIRDetail_Add
         Dim ctrlNodeList As XmlNodeList
         Dim strXPath As String
         Try
-            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
             For intCnt = 0 To DView.Count - 1
                 strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt)("Name"), strMnuId.Length + 2) & "']/PageCtlName"
                 ctrlNode = xmlDoc.SelectSingleNode(strXPath)
@@ -519,12 +519,12 @@ Partial Public Class UL_PrdIRDetail_Add
             If Request.QueryString("MID") <> "" Then                                            'Get the Menu Id
                 StrMenuId = Request.QueryString("MID")
             Else
-                StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
             End If
             With ObjOmMgr
                 ' The first argument joins the user id, position 2 of the hidden page value,
                 ' today's date and the time of day, so each call passes a different string.
-                ds = .FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
+                ds = .FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
 
                 ds.DataSetName = "menubars"
             End With
@@ -603,7 +603,7 @@ Partial Public Class UL_PrdIRDetail_Add
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
         Dim ScrCode As String
         Try
-            ScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            ScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
             Me.LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Product Interest Rate Detail", "PGCaption", objTdll.FNReadResource(ScrCode + "_PGCaption", strlang, "CAPTION"))
             Me.LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "Product ID", "PrdID", objTdll.FNReadResource(ScrCode + "_PrdID", strlang, "CAPTION"))
             Me.LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ", "CyID", objTdll.FNReadResource(ScrCode + "_CyID", strlang, "CAPTION"))

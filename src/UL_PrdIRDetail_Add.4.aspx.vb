@@ -43,17 +43,17 @@ Inherits System.Web.UI.Page
 
 			' Positions 1 to 4 of the hidden value feed the MID, SCR, MPT and ACR query keys of
 			' the redirect. SCRTYP comes from StrScrType instead.
-			Dim strMNUID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-			Dim strScreenName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-			Dim strMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-			Dim strAccessRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+			Dim strMNUID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
+			Dim strScreenName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID)
+			Dim strMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUPATH)
+			Dim strAccessRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.ACCESSRIGHT)
 			Select Case Action
 
 				Case "F"
 					' The audit date is the server's current date only, formatted with
 					' Global_asax.DateFormat, with no time part.
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Draft")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Draft")
 					End If
 					' Coming from view mode, the action is not run here. The page state is saved
 					' and the entry page is requested instead.
@@ -83,14 +83,14 @@ Inherits System.Web.UI.Page
 
 				Case "V"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "View")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "View")
 					End If
 					FnChangeColValues("evOprtnTag", Action)
 					ProcMainPgOpenAction()
 
 				Case "D"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Delete")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Delete")
 					End If
 
 					If FnRtnColValue("evOprtnTag") = "V" Then
@@ -110,7 +110,7 @@ Inherits System.Web.UI.Page
 
 				Case "N"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Add")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Add")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName + "CALLED", "N")
@@ -129,7 +129,7 @@ Inherits System.Web.UI.Page
 
 				Case "M"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Modify")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Modify")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName + "CALLED", "M")
@@ -150,7 +150,7 @@ Inherits System.Web.UI.Page
 				' are skipped.
 				Case "Z"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Cancel")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Cancel")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName + "CALLED", "Z")
@@ -178,7 +178,7 @@ Inherits System.Web.UI.Page
 
 				Case "C"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Confirm")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName + "CALLED", "C")
@@ -197,7 +197,7 @@ Inherits System.Web.UI.Page
 
 				Case "A"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Approval")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Approval")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName + "CALLED", "A")
@@ -216,7 +216,7 @@ Inherits System.Web.UI.Page
 
 				Case "R"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Reject")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Reject")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName + "CALLED", "R")
@@ -235,7 +235,7 @@ Inherits System.Web.UI.Page
 
 				Case "L"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Clear")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Clear")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName + "CALLED", "L")
@@ -256,7 +256,7 @@ Inherits System.Web.UI.Page
 				' Print never redirects, even from view mode. It always runs in place.
 				Case "P"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Print")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Print")
 					End If
 					FnChangeColValues("evOprtnTag", Action)
 					ProcPrintAction()
@@ -266,7 +266,7 @@ Inherits System.Web.UI.Page
 
 				Case "H"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "History")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName & "CALLED", "H")
@@ -285,7 +285,7 @@ Inherits System.Web.UI.Page
 
 				Case "G"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName & "CALLED", "G")
@@ -304,7 +304,7 @@ Inherits System.Web.UI.Page
 
 				Case "U"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName & "CALLED", "U")
@@ -323,7 +323,7 @@ Inherits System.Web.UI.Page
 
 				Case "E"
 					If blnFrmShowMsg = False Then
-						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Execute")
+						objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "Execute")
 					End If
 					If FnRtnColValue("evOprtnTag") = "V" Then
 						Session.Add(strScreenName & "CALLED", "E")

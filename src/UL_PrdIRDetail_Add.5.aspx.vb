@@ -45,13 +45,13 @@ Partial Public Class UL_PrdIRDetail_Add
 #Region "Local Procedure"
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim StrScreen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
+            Dim StrScreen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUPATH)
+            Dim StrRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.ACCESSRIGHT)
             If ToolTxt.Value.Trim = "G" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrScreen & "CALLED", "G")
@@ -71,7 +71,7 @@ Partial Public Class UL_PrdIRDetail_Add
                 End If
             ElseIf ToolTxt.Value.Trim = "H" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrScreen & "CALLED", "H")
@@ -91,7 +91,7 @@ Partial Public Class UL_PrdIRDetail_Add
                 End If
             ElseIf ToolTxt.Value.Trim = "U" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrScreen & "CALLED", "U")
@@ -119,7 +119,7 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             Dim StrGtVal As String = Request.Form("txtGetIt").ToUpper
             Dim ColnGetItRtrned As New Collection
-            ColnGetItRtrned = objUIFunctions.FnGetItCommon(StrGtVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColnGetItRtrned = objUIFunctions.FnGetItCommon(StrGtVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID), Session("evUsrId"), Session("evJobRole"))
             If IsNothing(ColnGetItRtrned) Then
                 SetFocus("txtGetIt")
                 Exit Function

@@ -252,30 +252,30 @@ Partial Public Class UL_PrdIRDetail_Add
             If Request.QueryString("MID") <> "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(strPrevHdnVal, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(strPrevHdnVal, Page_Enum.MNUID) & "|"
             End If
 
             If Request.QueryString("SCR") <> "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, 2) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, Page_Enum.SCREENID) & "|"
             End If
 
             If Request.QueryString("MPT") <> "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, 3) & "|"
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, Page_Enum.MNUPATH) & "|"
             End If
 
             If Request.QueryString("ACR") <> "" Then
                 HdnPageQryStrVal.Value += Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, 4)
+                HdnPageQryStrVal.Value += FnRetPageHdnVal(strPrevHdnVal, Page_Enum.ACCESSRIGHT)
             End If
             ' HdnStrTag is only overwritten when ACR is non-empty; otherwise it keeps its posted
             ' value.
-            If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then
-                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            If FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.ACCESSRIGHT) <> "" Then
+                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.ACCESSRIGHT)
             End If
         Catch
             Throw
@@ -347,7 +347,7 @@ Partial Public Class UL_PrdIRDetail_Add
     Private Function FnGetItAction()
         Try
             Dim strCurrKeyFrmID As String
-            strCurrKeyFrmID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strCurrKeyFrmID = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID)
 
             ' Session keys are prefixed with the SCR value, so each screen reads only its own
             ' values. Both keys must be present.

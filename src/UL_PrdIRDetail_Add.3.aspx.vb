@@ -597,31 +597,31 @@ Partial Public Class UL_PrdIRDetail_Add
     End Sub
 
     ''' <summary>
-    ''' Each caption is resolved from the screen code plus "_" and the control name. The English
+    ''' Each caption is resolved from the menu id plus "_" and the control name. The English
     ''' text is passed as the default.
     ''' </summary>
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
-        Dim ScrCode As String
+        Dim StrMnuId As String
         Try
-            ScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
-            Me.LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Product Interest Rate Detail", "PGCaption", objTdll.FNReadResource(ScrCode + "_PGCaption", strlang, "CAPTION"))
-            Me.LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "Product ID", "PrdID", objTdll.FNReadResource(ScrCode + "_PrdID", strlang, "CAPTION"))
-            Me.LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ", "CyID", objTdll.FNReadResource(ScrCode + "_CyID", strlang, "CAPTION"))
-            Me.LTTDEffDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Effect Date", "EffDate", objTdll.FNReadResource(ScrCode + "_EffDate", strlang, "CAPTION"))
-            Me.LCBOIRType.Text = FnAsgnCaptn(xmlDoc, "Int.Rate Type", "IRType", objTdll.FNReadResource(ScrCode + "_IRType", strlang, "CAPTION"))
-            Me.LCBODurSlabType.Text = FnAsgnCaptn(xmlDoc, "DurSlabType", "DurSlabType", objTdll.FNReadResource(ScrCode + "_DurSlabType", strlang, "CAPTION"))
-            Me.LCBOAmtSlabType.Text = FnAsgnCaptn(xmlDoc, "AmtSlabType", "AmtSlabType", objTdll.FNReadResource(ScrCode + "_AmtSlabType", strlang, "CAPTION"))
-            Me.LCBOPerSlabType.Text = FnAsgnCaptn(xmlDoc, "PerSlabType", "PerSlabType", objTdll.FNReadResource(ScrCode + "_PerSlabType", strlang, "CAPTION"))
-            Me.LTTNROI.Text = FnAsgnCaptn(xmlDoc, "ROI", "ROI", objTdll.FNReadResource(ScrCode + "_ROI", strlang, "CAPTION"))
-            Me.LTTNPenalROI.Text = FnAsgnCaptn(xmlDoc, "PenalROI", "PenalROI", objTdll.FNReadResource(ScrCode + "_PenalROI", strlang, "CAPTION"))
-            Me.LTTNPenalty.Text = FnAsgnCaptn(xmlDoc, "Penalty", "Penalty", objTdll.FNReadResource(ScrCode + "_Penalty", strlang, "CAPTION"))
-            Me.LTTNExpiryROI.Text = FnAsgnCaptn(xmlDoc, "ExpiryROI", "ExpiryROI", objTdll.FNReadResource(ScrCode + "_ExpiryROI", strlang, "CAPTION"))
-            Me.LTTNPreClsROI.Text = FnAsgnCaptn(xmlDoc, "PreClsROI", "PreClsROI", objTdll.FNReadResource(ScrCode + "_PreClsROI", strlang, "CAPTION"))
-            Me.LTXTDurSlab.Text = FnAsgnCaptn(xmlDoc, "Duration Slab", "DurSlab", objTdll.FNReadResource(ScrCode + "_DurSlab", strlang, "CAPTION"))
-            Me.LTXTAmtSlab.Text = FnAsgnCaptn(xmlDoc, "Amount Slab", "AmtSlab", objTdll.FNReadResource(ScrCode + "_AmtSlab", strlang, "CAPTION"))
-            Me.LTXTPerSlab.Text = FnAsgnCaptn(xmlDoc, "Percenatage Slab", "PerSlab", objTdll.FNReadResource(ScrCode + "_PerSlab", strlang, "CAPTION"))
-            Me.LCHKIsRevActLvl.Text = FnAsgnCaptn(xmlDoc, "IsRevActLvl", "IsRevActLvl", objTdll.FNReadResource(ScrCode + "_IsRevActLvl", strlang, "CAPTION"))
-            Me.LTXTGN_IRDetails.Text = FnAsgnCaptn(xmlDoc, "IRDetails", "IRDetails", objTdll.FNReadResource(ScrCode + "_IRDetails", strlang, "CAPTION"))
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
+            Me.LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Product Interest Rate Detail", "PGCaption", objTdll.FNReadResource(StrMnuId + "_PGCaption", strlang, "CAPTION"))
+            Me.LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "Product ID", "PrdID", objTdll.FNReadResource(StrMnuId + "_PrdID", strlang, "CAPTION"))
+            Me.LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ", "CyID", objTdll.FNReadResource(StrMnuId + "_CyID", strlang, "CAPTION"))
+            Me.LTTDEffDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Effect Date", "EffDate", objTdll.FNReadResource(StrMnuId + "_EffDate", strlang, "CAPTION"))
+            Me.LCBOIRType.Text = FnAsgnCaptn(xmlDoc, "Int.Rate Type", "IRType", objTdll.FNReadResource(StrMnuId + "_IRType", strlang, "CAPTION"))
+            Me.LCBODurSlabType.Text = FnAsgnCaptn(xmlDoc, "DurSlabType", "DurSlabType", objTdll.FNReadResource(StrMnuId + "_DurSlabType", strlang, "CAPTION"))
+            Me.LCBOAmtSlabType.Text = FnAsgnCaptn(xmlDoc, "AmtSlabType", "AmtSlabType", objTdll.FNReadResource(StrMnuId + "_AmtSlabType", strlang, "CAPTION"))
+            Me.LCBOPerSlabType.Text = FnAsgnCaptn(xmlDoc, "PerSlabType", "PerSlabType", objTdll.FNReadResource(StrMnuId + "_PerSlabType", strlang, "CAPTION"))
+            Me.LTTNROI.Text = FnAsgnCaptn(xmlDoc, "ROI", "ROI", objTdll.FNReadResource(StrMnuId + "_ROI", strlang, "CAPTION"))
+            Me.LTTNPenalROI.Text = FnAsgnCaptn(xmlDoc, "PenalROI", "PenalROI", objTdll.FNReadResource(StrMnuId + "_PenalROI", strlang, "CAPTION"))
+            Me.LTTNPenalty.Text = FnAsgnCaptn(xmlDoc, "Penalty", "Penalty", objTdll.FNReadResource(StrMnuId + "_Penalty", strlang, "CAPTION"))
+            Me.LTTNExpiryROI.Text = FnAsgnCaptn(xmlDoc, "ExpiryROI", "ExpiryROI", objTdll.FNReadResource(StrMnuId + "_ExpiryROI", strlang, "CAPTION"))
+            Me.LTTNPreClsROI.Text = FnAsgnCaptn(xmlDoc, "PreClsROI", "PreClsROI", objTdll.FNReadResource(StrMnuId + "_PreClsROI", strlang, "CAPTION"))
+            Me.LTXTDurSlab.Text = FnAsgnCaptn(xmlDoc, "Duration Slab", "DurSlab", objTdll.FNReadResource(StrMnuId + "_DurSlab", strlang, "CAPTION"))
+            Me.LTXTAmtSlab.Text = FnAsgnCaptn(xmlDoc, "Amount Slab", "AmtSlab", objTdll.FNReadResource(StrMnuId + "_AmtSlab", strlang, "CAPTION"))
+            Me.LTXTPerSlab.Text = FnAsgnCaptn(xmlDoc, "Percenatage Slab", "PerSlab", objTdll.FNReadResource(StrMnuId + "_PerSlab", strlang, "CAPTION"))
+            Me.LCHKIsRevActLvl.Text = FnAsgnCaptn(xmlDoc, "IsRevActLvl", "IsRevActLvl", objTdll.FNReadResource(StrMnuId + "_IsRevActLvl", strlang, "CAPTION"))
+            Me.LTXTGN_IRDetails.Text = FnAsgnCaptn(xmlDoc, "IRDetails", "IRDetails", objTdll.FNReadResource(StrMnuId + "_IRDetails", strlang, "CAPTION"))
         Catch
             Throw
         End Try

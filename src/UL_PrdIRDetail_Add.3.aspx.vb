@@ -235,7 +235,7 @@ Partial Public Class UL_PrdIRDetail_Add
             ViewState("FocusToCtrl") = Nothing
             ' The session key is prefixed with position 2 of the hidden page value, so each screen
             ' keeps its own entry.
-            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN") = Nothing                                      'AutoSearch related function
+            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID) + "PrntTlBarAXN") = Nothing                                      'AutoSearch related function
             ViewState("OMTaskGroup") = Nothing                                                                                  'AutoSearch related Function
             FnChangeColValues("evTaskName", "", False)
             FnClearCtls()           'Subroutine for clearing the Control values in Non Key Fields 
@@ -332,17 +332,17 @@ Partial Public Class UL_PrdIRDetail_Add
 
 
     ''' <summary>
-    ''' Positions 1 to 4 of the hidden page value are read as screen code, menu id, module id and
-    ''' action code. DoLdCMenu records whether the child menu should be loaded.
+    ''' Positions 1 to 4 of the hidden page value are read as menu id, screen id, menu path and
+    ''' access rights. DoLdCMenu records whether the child menu should be loaded.
     ''' </summary>
     Private Sub ProcMainPgOpenAction()
         Dim objResult As Object
-        Dim ScrCode, MenuId, ModuleId, ActionCode As String
+        Dim StrMnuId, StrScrId, StrMenuPath, StrAccessRights As String
         Try
-            ScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            MenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            ModuleId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            ActionCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID)
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUPATH)
+            StrAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.ACCESSRIGHT)
             objResult = FnRetValues()
             If objResult <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim(), False)
@@ -356,9 +356,9 @@ Partial Public Class UL_PrdIRDetail_Add
             If IsChildPage Then
                 ' Passing False to Redirect does not end the response, so the request keeps
                 ' running after this line. CHILD=YES is added only for child pages.
-                Response.Redirect(StrOpenPageName + "?ACR=" & ActionCode & "&MID=" & ScrCode & "&SCR=" & MenuId & "&MPT=" & ModuleId & "&SCRTYP=" & StrScrType + "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName + "?ACR=" & StrAccessRights & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType + "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName + "?ACR=" & ActionCode & "&MID=" & ScrCode & "&SCR=" & MenuId & "&MPT=" & ModuleId & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName + "?ACR=" & StrAccessRights & "&MID=" & StrMnuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
             End If
         Catch
             Throw
@@ -479,16 +479,16 @@ Partial Public Class UL_PrdIRDetail_Add
     ''' are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strCtlName As String
+        Dim strMnuId As String
         Dim intCnt As Integer
         Dim ctrlNode As XmlNode
         Dim ctrlNodeList As XmlNodeList
-        Dim Divstr As String
+        Dim strXPath As String
         Try
-            strCtlName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
             For intCnt = 0 To DView.Count - 1
-                Divstr = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt)("Name"), strCtlName.Length + 2) & "']/PageCtlName"
-                ctrlNode = xmlDoc.SelectSingleNode(Divstr)
+                strXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt)("Name"), strMnuId.Length + 2) & "']/PageCtlName"
+                ctrlNode = xmlDoc.SelectSingleNode(strXPath)
                 If Not (IsNothing(ctrlNode)) Then
                     ctrlNodeList = ctrlNode.ParentNode.SelectNodes("PageCtlCaption")
                     If ctrlNodeList.Count > 0 Then
@@ -519,12 +519,12 @@ Partial Public Class UL_PrdIRDetail_Add
             If Request.QueryString("MID") <> "" Then                                            'Get the Menu Id
                 StrMenuId = Request.QueryString("MID")
             Else
-                StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
             End If
             With ObjOmMgr
                 ' The first argument joins the user id, position 2 of the hidden page value,
                 ' today's date and the time of day, so each call passes a different string.
-                ds = .FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
+                ds = .FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMenuId, Session("evJobRole"))
 
                 ds.DataSetName = "menubars"
             End With
@@ -597,31 +597,31 @@ Partial Public Class UL_PrdIRDetail_Add
     End Sub
 
     ''' <summary>
-    ''' Each caption is resolved from the screen code plus "_" and the control name. The English
+    ''' Each caption is resolved from the menu id plus "_" and the control name. The English
     ''' text is passed as the default.
     ''' </summary>
     Private Sub ProcAsgnValToCaptn(ByRef xmlDoc As XmlDocument)
-        Dim ScrCode As String
+        Dim StrMnuId As String
         Try
-            ScrCode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Me.LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Product Interest Rate Detail", "PGCaption", objTdll.FNReadResource(ScrCode + "_PGCaption", strlang, "CAPTION"))
-            Me.LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "Product ID", "PrdID", objTdll.FNReadResource(ScrCode + "_PrdID", strlang, "CAPTION"))
-            Me.LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ", "CyID", objTdll.FNReadResource(ScrCode + "_CyID", strlang, "CAPTION"))
-            Me.LTTDEffDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Effect Date", "EffDate", objTdll.FNReadResource(ScrCode + "_EffDate", strlang, "CAPTION"))
-            Me.LCBOIRType.Text = FnAsgnCaptn(xmlDoc, "Int.Rate Type", "IRType", objTdll.FNReadResource(ScrCode + "_IRType", strlang, "CAPTION"))
-            Me.LCBODurSlabType.Text = FnAsgnCaptn(xmlDoc, "DurSlabType", "DurSlabType", objTdll.FNReadResource(ScrCode + "_DurSlabType", strlang, "CAPTION"))
-            Me.LCBOAmtSlabType.Text = FnAsgnCaptn(xmlDoc, "AmtSlabType", "AmtSlabType", objTdll.FNReadResource(ScrCode + "_AmtSlabType", strlang, "CAPTION"))
-            Me.LCBOPerSlabType.Text = FnAsgnCaptn(xmlDoc, "PerSlabType", "PerSlabType", objTdll.FNReadResource(ScrCode + "_PerSlabType", strlang, "CAPTION"))
-            Me.LTTNROI.Text = FnAsgnCaptn(xmlDoc, "ROI", "ROI", objTdll.FNReadResource(ScrCode + "_ROI", strlang, "CAPTION"))
-            Me.LTTNPenalROI.Text = FnAsgnCaptn(xmlDoc, "PenalROI", "PenalROI", objTdll.FNReadResource(ScrCode + "_PenalROI", strlang, "CAPTION"))
-            Me.LTTNPenalty.Text = FnAsgnCaptn(xmlDoc, "Penalty", "Penalty", objTdll.FNReadResource(ScrCode + "_Penalty", strlang, "CAPTION"))
-            Me.LTTNExpiryROI.Text = FnAsgnCaptn(xmlDoc, "ExpiryROI", "ExpiryROI", objTdll.FNReadResource(ScrCode + "_ExpiryROI", strlang, "CAPTION"))
-            Me.LTTNPreClsROI.Text = FnAsgnCaptn(xmlDoc, "PreClsROI", "PreClsROI", objTdll.FNReadResource(ScrCode + "_PreClsROI", strlang, "CAPTION"))
-            Me.LTXTDurSlab.Text = FnAsgnCaptn(xmlDoc, "Duration Slab", "DurSlab", objTdll.FNReadResource(ScrCode + "_DurSlab", strlang, "CAPTION"))
-            Me.LTXTAmtSlab.Text = FnAsgnCaptn(xmlDoc, "Amount Slab", "AmtSlab", objTdll.FNReadResource(ScrCode + "_AmtSlab", strlang, "CAPTION"))
-            Me.LTXTPerSlab.Text = FnAsgnCaptn(xmlDoc, "Percenatage Slab", "PerSlab", objTdll.FNReadResource(ScrCode + "_PerSlab", strlang, "CAPTION"))
-            Me.LCHKIsRevActLvl.Text = FnAsgnCaptn(xmlDoc, "IsRevActLvl", "IsRevActLvl", objTdll.FNReadResource(ScrCode + "_IsRevActLvl", strlang, "CAPTION"))
-            Me.LTXTGN_IRDetails.Text = FnAsgnCaptn(xmlDoc, "IRDetails", "IRDetails", objTdll.FNReadResource(ScrCode + "_IRDetails", strlang, "CAPTION"))
+            StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
+            Me.LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Product Interest Rate Detail", "PGCaption", objTdll.FNReadResource(StrMnuId + "_PGCaption", strlang, "CAPTION"))
+            Me.LTXTPrdID.Text = FnAsgnCaptn(xmlDoc, "Product ID", "PrdID", objTdll.FNReadResource(StrMnuId + "_PrdID", strlang, "CAPTION"))
+            Me.LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ", "CyID", objTdll.FNReadResource(StrMnuId + "_CyID", strlang, "CAPTION"))
+            Me.LTTDEffDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Effect Date", "EffDate", objTdll.FNReadResource(StrMnuId + "_EffDate", strlang, "CAPTION"))
+            Me.LCBOIRType.Text = FnAsgnCaptn(xmlDoc, "Int.Rate Type", "IRType", objTdll.FNReadResource(StrMnuId + "_IRType", strlang, "CAPTION"))
+            Me.LCBODurSlabType.Text = FnAsgnCaptn(xmlDoc, "DurSlabType", "DurSlabType", objTdll.FNReadResource(StrMnuId + "_DurSlabType", strlang, "CAPTION"))
+            Me.LCBOAmtSlabType.Text = FnAsgnCaptn(xmlDoc, "AmtSlabType", "AmtSlabType", objTdll.FNReadResource(StrMnuId + "_AmtSlabType", strlang, "CAPTION"))
+            Me.LCBOPerSlabType.Text = FnAsgnCaptn(xmlDoc, "PerSlabType", "PerSlabType", objTdll.FNReadResource(StrMnuId + "_PerSlabType", strlang, "CAPTION"))
+            Me.LTTNROI.Text = FnAsgnCaptn(xmlDoc, "ROI", "ROI", objTdll.FNReadResource(StrMnuId + "_ROI", strlang, "CAPTION"))
+            Me.LTTNPenalROI.Text = FnAsgnCaptn(xmlDoc, "PenalROI", "PenalROI", objTdll.FNReadResource(StrMnuId + "_PenalROI", strlang, "CAPTION"))
+            Me.LTTNPenalty.Text = FnAsgnCaptn(xmlDoc, "Penalty", "Penalty", objTdll.FNReadResource(StrMnuId + "_Penalty", strlang, "CAPTION"))
+            Me.LTTNExpiryROI.Text = FnAsgnCaptn(xmlDoc, "ExpiryROI", "ExpiryROI", objTdll.FNReadResource(StrMnuId + "_ExpiryROI", strlang, "CAPTION"))
+            Me.LTTNPreClsROI.Text = FnAsgnCaptn(xmlDoc, "PreClsROI", "PreClsROI", objTdll.FNReadResource(StrMnuId + "_PreClsROI", strlang, "CAPTION"))
+            Me.LTXTDurSlab.Text = FnAsgnCaptn(xmlDoc, "Duration Slab", "DurSlab", objTdll.FNReadResource(StrMnuId + "_DurSlab", strlang, "CAPTION"))
+            Me.LTXTAmtSlab.Text = FnAsgnCaptn(xmlDoc, "Amount Slab", "AmtSlab", objTdll.FNReadResource(StrMnuId + "_AmtSlab", strlang, "CAPTION"))
+            Me.LTXTPerSlab.Text = FnAsgnCaptn(xmlDoc, "Percenatage Slab", "PerSlab", objTdll.FNReadResource(StrMnuId + "_PerSlab", strlang, "CAPTION"))
+            Me.LCHKIsRevActLvl.Text = FnAsgnCaptn(xmlDoc, "IsRevActLvl", "IsRevActLvl", objTdll.FNReadResource(StrMnuId + "_IsRevActLvl", strlang, "CAPTION"))
+            Me.LTXTGN_IRDetails.Text = FnAsgnCaptn(xmlDoc, "IRDetails", "IRDetails", objTdll.FNReadResource(StrMnuId + "_IRDetails", strlang, "CAPTION"))
         Catch
             Throw
         End Try

@@ -45,13 +45,13 @@ Partial Public Class UL_PrdIRDetail_Add
 #Region "Local Procedure"
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim StrScreen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim StrRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID)
+            Dim StrScreen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID)
+            Dim StrMPT As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUPATH)
+            Dim StrRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.ACCESSRIGHT)
             If ToolTxt.Value.Trim = "G" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrScreen & "CALLED", "G")
@@ -59,9 +59,9 @@ Partial Public Class UL_PrdIRDetail_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -71,7 +71,7 @@ Partial Public Class UL_PrdIRDetail_Add
                 End If
             ElseIf ToolTxt.Value.Trim = "H" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrScreen & "CALLED", "H")
@@ -79,9 +79,9 @@ Partial Public Class UL_PrdIRDetail_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -91,7 +91,7 @@ Partial Public Class UL_PrdIRDetail_Add
                 End If
             ElseIf ToolTxt.Value.Trim = "U" Then
                 If blnFrmShowMsg = False Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.MNUID), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrScreen & "CALLED", "U")
@@ -99,9 +99,9 @@ Partial Public Class UL_PrdIRDetail_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrAcr & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrRights & "&MID=" & StrMnuId & "&SCR=" & StrScreen & "&MPT=" & StrMPT & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")
@@ -119,7 +119,7 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             Dim StrGtVal As String = Request.Form("txtGetIt").ToUpper
             Dim ColnGetItRtrned As New Collection
-            ColnGetItRtrned = objUIFunctions.FnGetItCommon(StrGtVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            ColnGetItRtrned = objUIFunctions.FnGetItCommon(StrGtVal, FnRetPageHdnVal(HdnPageQryStrVal.Value, Page_Enum.SCREENID), Session("evUsrId"), Session("evJobRole"))
             If IsNothing(ColnGetItRtrned) Then
                 SetFocus("txtGetIt")
                 Exit Function
@@ -226,42 +226,42 @@ Partial Public Class UL_PrdIRDetail_Add
         Try
             Dim XNode As XmlNode
             Dim strCall As String
-            Dim StrDefFocus, StrDefEvent, StrBtnType As String, Msg As String
+            Dim StrDefEvent, StrDefFocus, StrBtnType As String, Msg As String
 
             Dim XmlDoc As New XmlDocument
             XmlDoc.LoadXml(StrRtnErrMsg)
 
             XNode = XmlDoc.SelectSingleNode("ERRMSG")
             If XNode.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XmlDoc, StrBtnType, StrDefEvent, StrDefFocus)
+                FnMsgBoxSettings(XmlDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D"
                     Case "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         StrBtnType = "ok"
-                        StrDefEvent = "ok"
                         StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         If FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnType = "yesno"
-                            StrDefEvent = "yes"
-                            StrDefFocus = "no"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
                             StrBtnType = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
                             Msg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
-                            StrDefEvent = "yes"
                             StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
                             StrBtnType = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -269,7 +269,7 @@ Partial Public Class UL_PrdIRDetail_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                strCall = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Msg) & "');"
+                strCall = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & System.Web.HttpUtility.JavaScriptStringEncode(StrBtnType) & "', 'Alert',true,'" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(StrDefEvent) & "','" & System.Web.HttpUtility.JavaScriptStringEncode(Msg) & "');"
 
                 If (AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))) = True Then
                     Dim ScrTp As String
@@ -344,10 +344,8 @@ Partial Public Class UL_PrdIRDetail_Add
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim UnAuthKeyFields(2) As String
             Dim strTmpUnqID As String = Session("UNQID")
-            UnAuthKeyFields = objUIFunctions.FnGetUnAuthorizedId(strTmpUnqID, ScrId, KeyFields)
-            Return UnAuthKeyFields
+            Return objUIFunctions.FnGetUnAuthorizedId(strTmpUnqID, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -314,11 +314,9 @@ Partial Public Class UL_PrdIRDetail_View
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim Str(2) As String
-            Dim Str1 As String
-            Str1 = Session("UNQID")
-            Str = objUIFunctions.FnGetUnAuthorizedId(Str1, ScrId, KeyFields)
-            FnGetUnAuthorizedId = Str
+            Dim strUnqId As String
+            strUnqId = Session("UNQID")
+            FnGetUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(strUnqId, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -44,13 +44,13 @@ Partial Public Class UL_FRWprdIRDetail_Add
     ''' </summary>
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrScreenName As String
+            Dim StrAcr As String
             ' Position 1 is also sent as MID in the redirect and as the id in the audit row.
-            Dim StrUnAuthId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) 'Get UnAuthorized Id for ByIndicator
+            Dim StrMenuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) 'Get ScrId for ByIndicator
-            Dim StrKeyFields As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3) 'Get KeyFields for ByIndicator
-            StrScreenName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) 'Get MnuAcronym(ScreenName) for GetIt
+            Dim StrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case ToolTxt.Value.Trim
                 Case "G"
@@ -73,9 +73,9 @@ Partial Public Class UL_FRWprdIRDetail_Add
                         ' CHILD=YES is added only for a child page. Both redirects pass False, so
                         ' the request is not ended here.
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScreenName & "&MID=" & StrUnAuthId & "&SCR=" & StrScrId & "&MPT=" & StrKeyFields & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScreenName & "&MID=" & StrUnAuthId & "&SCR=" & StrScrId & "&MPT=" & StrKeyFields & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' The tag is set before the fetch, and the fields are stored after it.
@@ -101,9 +101,9 @@ Partial Public Class UL_FRWprdIRDetail_Add
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScreenName & "&MID=" & StrUnAuthId & "&SCR=" & StrScrId & "&MPT=" & StrKeyFields & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScreenName & "&MID=" & StrUnAuthId & "&SCR=" & StrScrId & "&MPT=" & StrKeyFields & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H") 'Change the evOprtnTag value to H(History)
@@ -127,9 +127,9 @@ Partial Public Class UL_FRWprdIRDetail_Add
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScreenName & "&MID=" & StrUnAuthId & "&SCR=" & StrScrId & "&MPT=" & StrKeyFields & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=" & "YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & StrScreenName & "&MID=" & StrUnAuthId & "&SCR=" & StrScrId & "&MPT=" & StrKeyFields & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuId & "&SCR=" & StrScrId & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U") 'Change the evOprtnTag value to U(Unauthorised)
@@ -220,17 +220,17 @@ Partial Public Class UL_FRWprdIRDetail_Add
     Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False)
         Try
             Dim iCount As Integer
-            Dim itemExists As Object
+            Dim objOldValue As Object
 
             For iCount = 0 To UBound(ColnEntVar) 'ColnEntVar Defined Globally
                 If ColnEntVar(iCount).Item("NAME") = ItemName Then
-                    itemExists = ColnEntVar(iCount).Item("INNERTEXT")
+                    objOldValue = ColnEntVar(iCount).Item("INNERTEXT")
                     ' A Collection item can't be reassigned by key, so it is removed and added
                     ' again. The new item goes to the end, which key lookup ignores.
                     ColnEntVar(iCount).Remove("INNERTEXT")
                     If Append = True Then 'This Variable specifies whether the prev value of named fld need to be appended or replaced in dynamic array
                         ' Append joins old and new text, e.g. "AB" plus "C" gives "ABC".
-                        ColnEntVar(iCount).Add(itemExists + ItemValue, "INNERTEXT")
+                        ColnEntVar(iCount).Add(objOldValue + ItemValue, "INNERTEXT")
                     Else
                         ColnEntVar(iCount).Add(ItemValue, "INNERTEXT")
                     End If

@@ -99,8 +99,8 @@ Partial Public Class UL_FRWprdIRDetail_Add
 
         Dim BlnFrmDirtySession As Boolean = False
         Try
-            Dim FrmDirtyMsgInSession As String = HdnErrMsgvalue.Value
-            If FrmDirtyMsgInSession = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
+            Dim StrPopupAction As String = HdnErrMsgvalue.Value
+            If StrPopupAction = "Y" And FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -118,15 +118,15 @@ Partial Public Class UL_FRWprdIRDetail_Add
                 Exit Sub
 
             ElseIf Not IsNothing(Me.ViewState("IsFromEvent")) Then
-                Dim arrScrType() As String = Me.ViewState("IsFromEvent").Split("#")
-                Select Case arrScrType.Length
+                Dim arrIsFromEvent() As String = Me.ViewState("IsFromEvent").Split("#")
+                Select Case arrIsFromEvent.Length
                     Case 0
                         Me.ViewState("IsFromEvent") = "False"
                     Case 1
-                        Me.ViewState("IsFromEvent") = arrScrType(0)
+                        Me.ViewState("IsFromEvent") = arrIsFromEvent(0)
                     Case 2
-                        Me.ViewState("IsFromEvent") = arrScrType(0)
-                        SetFocus(arrScrType(1))
+                        Me.ViewState("IsFromEvent") = arrIsFromEvent(0)
+                        SetFocus(arrIsFromEvent(1))
 
                 End Select
             End If
@@ -134,7 +134,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
             If Me.ViewState("IsFromEvent") <> "True" Then
                 If ToolTxt.Value = "C" Then
                     If (FnIsMsgTypeExist(Me.ViewState("StrRtnErrMsg"), UCase("Process"))) Then
-                        If FrmDirtyMsgInSession = "N" Then
+                        If StrPopupAction = "N" Then
                             BlnFrmDirtySession = True
                         ElseIf blnHasChildPage Then
                             Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
@@ -316,17 +316,17 @@ Partial Public Class UL_FRWprdIRDetail_Add
     Private Sub ProcBtnUp()
         Try
             Dim DsUpMenu As New DataSet
-            Dim DsUpRow As DataRow
+            Dim DrUpRow As DataRow
             DsUpMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If DsUpMenu.Tables.Count > 0 AndAlso DsUpMenu.Tables(0).Rows.Count > 0 Then
-                DsUpRow = DsUpMenu.Tables(0).Rows(0)
+                DrUpRow = DsUpMenu.Tables(0).Rows(0)
                 Dim StrQSTemp As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DsUpRow.Item("MId"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("ScrId"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("MenuPath"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DsUpRow.Item("AccessRights"), "String").Trim
-                Dim StrPageExeLink As String = FnChkDBNull(DsUpRow.Item("link"), "String").Trim
-                Dim StrMnuType As String = FnChkDBNull(DsUpRow.Item("MnuType"), "String").Trim
+                HdnPageQryStrVal.Value = FnChkDBNull(DrUpRow.Item("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrUpRow.Item("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrUpRow.Item("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrUpRow.Item("AccessRights"), "String").Trim
+                Dim StrPageExeLink As String = FnChkDBNull(DrUpRow.Item("link"), "String").Trim
+                Dim StrMnuType As String = FnChkDBNull(DrUpRow.Item("MnuType"), "String").Trim
                 Dim StrScript As String
                 Dim StrFinalUpPage As String
                 If StrMnuType = "M" Then
@@ -335,7 +335,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
                     StrFinalUpPage = StrPageExeLink + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) + "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = StrQSTemp
-                DsUpRow = Nothing
+                DrUpRow = Nothing
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('" & StrFinalUpPage & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", StrScript)
             End If

@@ -261,7 +261,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
 #Region "OnPreRender..."
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
-            Dim strTT As String
+            Dim strScript As String
             Dim strChildSessVar As String
 
             strChildSessVar = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
@@ -290,12 +290,12 @@ Partial Public Class UL_FRWprdIRDetail_Add
                 ProcRegStartOMTask(Me.ViewState("OMTaskGroup"), False)
             End If
 
-            strTT = "<script language=JavaScript>"
+            strScript = "<script language=JavaScript>"
             ' The closing tag is split across two strings, but the registered script still ends
             ' with a full "</script>".
-            strTT = strTT & "fnOnProcessEnd();<"
-            strTT = strTT & "/script>"
-            RegisterStartupScript("OnProcessEnd", strTT)
+            strScript = strScript & "fnOnProcessEnd();<"
+            strScript = strScript & "/script>"
+            RegisterStartupScript("OnProcessEnd", strScript)
         Catch Exp As Exception
             'Display the Error...
             WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(Exp)

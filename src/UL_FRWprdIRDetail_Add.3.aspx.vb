@@ -22,7 +22,7 @@ Partial Class UL_FRWprdIRDetail_Add
 
     Private Sub ProcBtnClose()
         Try
-            Dim DsTop As New DataSet, LnStrValue As String
+            Dim DsTop As New DataSet, LstrScript As String
             Dim LstrQString As String
             Dim LstrPrevQStr As String, LdrTop As DataRow
             Dim LstrOpenMnuLnk As String, LstrMnuType As String
@@ -51,8 +51,8 @@ Partial Class UL_FRWprdIRDetail_Add
                 ' rest of the page still expects this screen's menu and screen ids in it.
                 HdnPageQryStrVal.Value = LstrPrevQStr
                 LdrTop = Nothing
-                LnStrValue = "<SCRIPT language='javascript'>" & "FnLinkUp('" & LstrQString & "')" & "</SCRIPT>"
-                RegisterStartupScript("CloseMenu", LnStrValue)
+                LstrScript = "<SCRIPT language='javascript'>" & "FnLinkUp('" & LstrQString & "')" & "</SCRIPT>"
+                RegisterStartupScript("CloseMenu", LstrScript)
             End If
         Catch ex As Exception
             Throw
@@ -66,12 +66,12 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             ' Session keys are prefixed with the screen id, the second field of the hidden value.
             ' Screens open in the same session therefore keep separate entry collections.
-            Dim StrSrcId As String
-            StrSrcId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrSrcId & "EntColl") Is Nothing Then
-                Session.Add(StrSrcId & "EntColl", ColnEntVar)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId & "EntColl") Is Nothing Then
+                Session.Add(StrScrId & "EntColl", ColnEntVar)
             Else
-                Session(StrSrcId & "EntColl") = ColnEntVar
+                Session(StrScrId & "EntColl") = ColnEntVar
             End If
         Catch
             Throw
@@ -80,10 +80,10 @@ Partial Class UL_FRWprdIRDetail_Add
 
     Private Sub GetEntColFrmStorage()
         Try
-            Dim StrSrcId As String
-            StrSrcId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(StrSrcId & "EntColl") Is Nothing Then
-                ColnEntVar = Session(StrSrcId & "EntColl")
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(StrScrId & "EntColl") Is Nothing Then
+                ColnEntVar = Session(StrScrId & "EntColl")
             Else
                 'Don't Restore back the entries to Controls, if collection is empty(Session Expire)
                 procInitEntVar()
@@ -95,12 +95,12 @@ Partial Class UL_FRWprdIRDetail_Add
 
     Private Sub AsgnDsfldsintoSession()
         Try
-            Dim StrSrcId As String
-            StrSrcId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrSrcId & "Dsflds") Is Nothing Then
-                Session.Add(StrSrcId & "Dsflds", dsFlds)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId & "Dsflds") Is Nothing Then
+                Session.Add(StrScrId & "Dsflds", dsFlds)
             Else
-                Session(StrSrcId & "Dsflds") = dsFlds
+                Session(StrScrId & "Dsflds") = dsFlds
             End If
         Catch
             Throw
@@ -109,11 +109,11 @@ Partial Class UL_FRWprdIRDetail_Add
 
     Private Sub GetDsfldsFrmSession()
         Try
-            Dim StrSrcId As String
-            StrSrcId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' If nothing is stored, dsFlds keeps whatever value it already had.
-            If Not Session(StrSrcId & "Dsflds") Is Nothing Then
-                dsFlds = Session(StrSrcId & "Dsflds")
+            If Not Session(StrScrId & "Dsflds") Is Nothing Then
+                dsFlds = Session(StrScrId & "Dsflds")
             End If
         Catch
             Throw
@@ -526,14 +526,14 @@ Partial Class UL_FRWprdIRDetail_Add
 #Region "Processes Called from Main Page on Open Window"
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim DoLdCMenu As Object, LstrScrId As String, LstrMenuId As String
+            Dim objResetTBAct As Object, LstrScrId As String, LstrMenuId As String
             Dim LstrMenuPath As String, LstrAcr As String
             LstrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             LstrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             LstrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             LstrAcr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
-            DoLdCMenu = FnRetValues()
-            If DoLdCMenu <> "-1" Then
+            objResetTBAct = FnRetValues()
+            If objResetTBAct <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 ' A failed load records "N", so the context menu is not loaded for this screen.
                 ViewState("DoLdCMenu") = "N"

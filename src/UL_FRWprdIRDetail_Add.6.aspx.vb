@@ -13,11 +13,11 @@ Partial Class UL_FRWprdIRDetail_Add
             ' any part missing from the query string is copied from that old value. The result is
             ' always four parts, "MID|SCR|MPT|ACR", so a postback without query values keeps the
             ' earlier ones.
-            Dim StrIndx As String = HdnPageQryStrVal.Value
-            If Request.QueryString("MID") <> "" Then HdnPageQryStrVal.Value = Request.QueryString("MID") & "|" Else HdnPageQryStrVal.Value = FnRetPageHdnVal(StrIndx, 1) & "|"
-            If Request.QueryString("SCR") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("SCR") & "|" Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrIndx, 2) & "|"
-            If Request.QueryString("MPT") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("MPT") & "|" Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrIndx, 3) & "|"
-            If Request.QueryString("ACR") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("ACR") Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrIndx, 4)
+            Dim StrPrevQStr As String = HdnPageQryStrVal.Value
+            If Request.QueryString("MID") <> "" Then HdnPageQryStrVal.Value = Request.QueryString("MID") & "|" Else HdnPageQryStrVal.Value = FnRetPageHdnVal(StrPrevQStr, 1) & "|"
+            If Request.QueryString("SCR") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("SCR") & "|" Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrPrevQStr, 2) & "|"
+            If Request.QueryString("MPT") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("MPT") & "|" Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrPrevQStr, 3) & "|"
+            If Request.QueryString("ACR") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("ACR") Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrPrevQStr, 4)
             ' HdnStrTag changes only when the fourth part is non-empty; otherwise it keeps its
             ' posted value.
             If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -81,15 +81,15 @@ Partial Class UL_FRWprdIRDetail_Add
     End Function
     Private Function FnGetItAction()
         Try
-            Dim StrPageIndex As String
-            StrPageIndex = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(StrPageIndex & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrPageIndex & "CALLED") Is Nothing Then
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
                     ' The parent's toolbar action is stored as the operation tag before the key
                     ' values are restored. Both session entries, keyed by the SCR part of the
                     ' hidden field, must exist or nothing happens.
-                    FnChangeColValues("evOprtnTag", CType(Session(StrPageIndex & "PrntTlBarAXN"), String), False)
-                    ProcRetKeyFldValFrmSes(CType(Session(StrPageIndex & "CALLED"), String))
+                    FnChangeColValues("evOprtnTag", CType(Session(StrScrId & "PrntTlBarAXN"), String), False)
+                    ProcRetKeyFldValFrmSes(CType(Session(StrScrId & "CALLED"), String))
                 End If
             End If
         Catch

@@ -58,11 +58,11 @@ Partial Public Class UL_FRWprdIRDetail_Add
             ' day. For example, if DateFormat is dd/MM/yyyy, this gives "05/03/2024
             ' 14:07:09.1234567".
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            Dim Val As String() = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            Dim strMsgs As String() = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' The dataset is refreshed from the result before FnExecuteTask runs, so the task
             ' step sees the values as they stand after the delete.
-            objXmlMsg.FuncGetXMLString(Val(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnDeleteValues = Val(0)
+            objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            FnDeleteValues = strMsgs(0)
             FnExecuteTask(False)
         Catch
             ' A bare Throw rethrows with the original stack trace. The Catch adds nothing else

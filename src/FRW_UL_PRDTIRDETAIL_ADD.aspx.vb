@@ -471,10 +471,8 @@ Partial Public Class UL_FRWprdIRDetail_Add
     ''' </summary>
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim arrUnAuthDts(2) As String
             Dim StrUnqId As String = Session("UNQID")
-            arrUnAuthDts = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
-            Return arrUnAuthDts
+            Return objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -33,8 +33,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If Not FnRtnColValue("evOMSplValue") = "" Then
-                    Dim StrTempScript As String = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("btnHidden", StrTempScript)
+                    RegisterStartupScript("btnHidden", FnRtnColValue("evOMSplValue"))
                 End If
             End If
 

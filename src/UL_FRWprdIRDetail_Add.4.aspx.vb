@@ -51,7 +51,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
             ' A missing MID gives Nothing, which compares equal to an empty string. In that case
             ' the first hidden-field value is used.
             If Request.QueryString("MID") <> "" Then
-                StrMId = CType(Request.QueryString("MID"), String)
+                StrMId = Request.QueryString("MID")
             Else
                 StrMId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If

@@ -298,13 +298,13 @@ Partial Class UL_FRWprdIRDetail_Add
             For i As Integer = 3 To icount
                 Select Case i
                     Case 3
-                        CType(TXTRefid, TextBox).Text = strKeyArr(3).ToString
+                        TXTRefid.Text = strKeyArr(3).ToString
                     Case 4
-                        CType(TXTRefAcctID, TextBox).Text = strKeyArr(4).ToString
+                        TXTRefAcctID.Text = strKeyArr(4).ToString
                     Case 5
-                        CType(TXTBorrwid, TextBox).Text = strKeyArr(5).ToString
+                        TXTBorrwid.Text = strKeyArr(5).ToString
                     Case 6
-                        CType(TXTClamno, TextBox).Text = strKeyArr(6).ToString
+                        TXTClamno.Text = strKeyArr(6).ToString
                     Case 7
                         CBOCyID.ClearSelection()
                         CBOCyID.Items.FindByValue(strKeyArr(7).ToString).Selected = True

@@ -179,10 +179,10 @@ Partial Public Class UL_FRWprdIRDetail_Add
             End If
             With dsFlds.Tables("Ref_tFRWPrdIRHdr").Rows(0)
                 .Item("DTXTRefid") = DTXTRefid.Text.ToString
-                .Item("RefID") = CType(TXTRefid, TextBox).Text.ToString
-                .Item("RefAccID") = CType(TXTRefAcctID, TextBox).Text.ToString
-                .Item("BorrwID") = CType(TXTBorrwid, TextBox).Text.ToString
-                .Item("ClaimNo") = CType(TXTClamno, TextBox).Text.ToString
+                .Item("RefID") = TXTRefid.Text.ToString
+                .Item("RefAccID") = TXTRefAcctID.Text.ToString
+                .Item("BorrwID") = TXTBorrwid.Text.ToString
+                .Item("ClaimNo") = TXTClamno.Text.ToString
                 ' Each list must have a selected item here. If SelectedItem is Nothing,
                 ' reading its Value throws.
                 .Item("CyID") = CBOCyID.SelectedItem.Value.ToString
@@ -212,11 +212,11 @@ Partial Public Class UL_FRWprdIRDetail_Add
                 .Item("GrdIRDET_DelRows") = GRDGrdIRDET.GetDelRows
                 .Item("GrdIRDET_GridRecCnt") = GRDGrdIRDET.GetRecCnt
                 .Item("DDurSlab") = DTXTDurSlab.Text.ToString
-                .Item("DurSlab") = CType(TXTDurSlab, TextBox).Text.ToString
+                .Item("DurSlab") = TXTDurSlab.Text.ToString
                 .Item("DAmtSlab") = DTXTAmtSlab.Text.ToString
-                .Item("AmtSlab") = CType(TXTAmtSlab, TextBox).Text.ToString
+                .Item("AmtSlab") = TXTAmtSlab.Text.ToString
                 .Item("DPerSlab") = DTXTPerSlab.Text.ToString
-                .Item("PerSlab") = CType(TXTPerSlab, TextBox).Text.ToString
+                .Item("PerSlab") = TXTPerSlab.Text.ToString
             End With
 
 
@@ -275,10 +275,10 @@ Partial Public Class UL_FRWprdIRDetail_Add
             End If
             With dsFlds.Tables("Ref_tFRWPrdIRHdr").Rows(0)
                 DTXTRefid.Text = FnChkDBNull(.Item("DTXTRefid"), "String")
-                CType(TXTRefid, TextBox).Text = FnChkDBNull(.Item("RefID"), "String")
-                CType(TXTRefAcctID, TextBox).Text = FnChkDBNull(.Item("RefAccID"), "String")
-                CType(TXTBorrwid, TextBox).Text = FnChkDBNull(.Item("BorrwID"), "String")
-                CType(TXTClamno, TextBox).Text = FnChkDBNull(.Item("ClaimNo"), "String")
+                TXTRefid.Text = FnChkDBNull(.Item("RefID"), "String")
+                TXTRefAcctID.Text = FnChkDBNull(.Item("RefAccID"), "String")
+                TXTBorrwid.Text = FnChkDBNull(.Item("BorrwID"), "String")
+                TXTClamno.Text = FnChkDBNull(.Item("ClaimNo"), "String")
                 ' ClearSelection must run before an item is marked selected. A drop-down list
                 ' with two selected items throws when it renders.
                 CBOCyID.ClearSelection()
@@ -312,11 +312,11 @@ Partial Public Class UL_FRWprdIRDetail_Add
                 GRDGrdIRDET.GetDelRows = FnChkDBNull(.Item("GrdIRDET_DelRows"), "String")
                 GRDGrdIRDET.GetRecCnt = FnChkDBNull(.Item("GrdIRDET_GridRecCnt"), "Int32")
                 DTXTDurSlab.Text = FnChkDBNull(.Item("DDurSlab"), "String")
-                CType(TXTDurSlab, TextBox).Text = FnChkDBNull(.Item("DurSlab"), "String")
+                TXTDurSlab.Text = FnChkDBNull(.Item("DurSlab"), "String")
                 DTXTAmtSlab.Text = FnChkDBNull(.Item("DAmtSlab"), "String")
-                CType(TXTAmtSlab, TextBox).Text = FnChkDBNull(.Item("AmtSlab"), "String")
+                TXTAmtSlab.Text = FnChkDBNull(.Item("AmtSlab"), "String")
                 DTXTPerSlab.Text = FnChkDBNull(.Item("DPerSlab"), "String")
-                CType(TXTPerSlab, TextBox).Text = FnChkDBNull(.Item("PerSlab"), "String")
+                TXTPerSlab.Text = FnChkDBNull(.Item("PerSlab"), "String")
 
             End With
 
@@ -326,14 +326,14 @@ Partial Public Class UL_FRWprdIRDetail_Add
                 dsFlds.Tables("Ref_tFRWPrdIRdetl").Rows.Add(drTempRow2)
             End If
             With dsFlds.Tables("Ref_tFRWPrdIRdetl").Rows(0)
-                ' Rates are written as text through the TextBox cast, not through
+                ' Rates are written as text through the Text property, not through
                 ' NumericValue. The displayed form is therefore whatever FnChkDBNull returns
                 ' for "Double".
-                CType(TTNROI, TextBox).Text = FnChkDBNull(.Item("ROI"), "Double")
-                CType(TTNPenalROI, TextBox).Text = FnChkDBNull(.Item("PenalROI"), "Double")
-                CType(TTNPenalty, TextBox).Text = FnChkDBNull(.Item("Penalty"), "Double")
-                CType(TTNExpiryROI, TextBox).Text = FnChkDBNull(.Item("ExpiryROI"), "Double")
-                CType(TTNPreClsROI, TextBox).Text = FnChkDBNull(.Item("PreClsROI"), "Double")
+                TTNROI.Text = FnChkDBNull(.Item("ROI"), "Double")
+                TTNPenalROI.Text = FnChkDBNull(.Item("PenalROI"), "Double")
+                TTNPenalty.Text = FnChkDBNull(.Item("Penalty"), "Double")
+                TTNExpiryROI.Text = FnChkDBNull(.Item("ExpiryROI"), "Double")
+                TTNPreClsROI.Text = FnChkDBNull(.Item("PreClsROI"), "Double")
                 HDNDurSlabID.Value = FnChkDBNull(.Item("DurSlabID"), "String")
                 HDNAmtSlabID.Value = FnChkDBNull(.Item("AmtSlabID"), "String")
                 HDNPercSlabID.Value = FnChkDBNull(.Item("PercSlabID"), "String")
@@ -387,16 +387,16 @@ Partial Public Class UL_FRWprdIRDetail_Add
             ' The grid is cleared through its own method, not by blanking the grid XML fields.
             GRDGrdIRDET.ClearGrid()
             DTXTDurSlab.Text = ""
-            CType(TXTDurSlab, TextBox).Text = ""
+            TXTDurSlab.Text = ""
             DTXTAmtSlab.Text = ""
-            CType(TXTAmtSlab, TextBox).Text = ""
+            TXTAmtSlab.Text = ""
             DTXTPerSlab.Text = ""
-            CType(TXTPerSlab, TextBox).Text = ""
-            CType(TTNROI, TextBox).Text = ""
-            CType(TTNPenalROI, TextBox).Text = ""
-            CType(TTNPenalty, TextBox).Text = ""
-            CType(TTNExpiryROI, TextBox).Text = ""
-            CType(TTNPreClsROI, TextBox).Text = ""
+            TXTPerSlab.Text = ""
+            TTNROI.Text = ""
+            TTNPenalROI.Text = ""
+            TTNPenalty.Text = ""
+            TTNExpiryROI.Text = ""
+            TTNPreClsROI.Text = ""
             HDNDurSlabID.Value = ""
             HDNAmtSlabID.Value = ""
             HDNPercSlabID.Value = ""
@@ -422,10 +422,10 @@ Partial Public Class UL_FRWprdIRDetail_Add
     Public Function FnClearKeyCtls()
         Try
             DTXTRefid.Text = ""
-            CType(TXTRefid, TextBox).Text = ""
-            CType(TXTRefAcctID, TextBox).Text = ""
-            CType(TXTBorrwid, TextBox).Text = ""
-            CType(TXTClamno, TextBox).Text = ""
+            TXTRefid.Text = ""
+            TXTRefAcctID.Text = ""
+            TXTBorrwid.Text = ""
+            TXTClamno.Text = ""
             CBOCyID.ClearSelection()
             CBOIRType.ClearSelection()
             TTDEffDate.Text = ""
@@ -472,15 +472,14 @@ Partial Public Class UL_FRWprdIRDetail_Add
             ' The add button exposes Disabled instead of Enabled, so it takes the inverse of
             ' the flag.
             btnAddToGRDGrdIRDET.Disabled = Not Enabled
-            ' The cast to WebControl reaches the Enabled property on these custom text boxes.
-            CType(TXTDurSlab, WebControl).Enabled = Enabled
-            CType(TXTAmtSlab, WebControl).Enabled = Enabled
-            CType(TXTPerSlab, WebControl).Enabled = Enabled
-            CType(TTNROI, WebControl).Enabled = Enabled
-            CType(TTNPenalROI, WebControl).Enabled = Enabled
-            CType(TTNPenalty, WebControl).Enabled = Enabled
-            CType(TTNExpiryROI, WebControl).Enabled = Enabled
-            CType(TTNPreClsROI, WebControl).Enabled = Enabled
+            TXTDurSlab.Enabled = Enabled
+            TXTAmtSlab.Enabled = Enabled
+            TXTPerSlab.Enabled = Enabled
+            TTNROI.Enabled = Enabled
+            TTNPenalROI.Enabled = Enabled
+            TTNPenalty.Enabled = Enabled
+            TTNExpiryROI.Enabled = Enabled
+            TTNPreClsROI.Enabled = Enabled
         Catch
             Throw
         End Try
@@ -516,10 +515,10 @@ Partial Public Class UL_FRWprdIRDetail_Add
     'To enable all Key Controls
     Public Function FnEnableKeyCtls(ByVal Enabled As Boolean)
         Try
-            CType(TXTRefid, WebControl).Enabled = Enabled
-            CType(TXTRefAcctID, WebControl).Enabled = Enabled
-            CType(TXTBorrwid, WebControl).Enabled = Enabled
-            CType(TXTClamno, WebControl).Enabled = Enabled
+            TXTRefid.Enabled = Enabled
+            TXTRefAcctID.Enabled = Enabled
+            TXTBorrwid.Enabled = Enabled
+            TXTClamno.Enabled = Enabled
             CBOCyID.Enabled = Enabled
             CBOIRType.Enabled = Enabled
             TTDEffDate.Enabled = Enabled

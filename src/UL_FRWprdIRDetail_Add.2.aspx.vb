@@ -156,7 +156,6 @@ Partial Public Class UL_FRWprdIRDetail_Add
                 FnFillcombo(CBOIRType, "TYPE")
 
 
-                'Code added on FEB 16
                 Format(TTDEffDate.Text, Global_asax.DateFormat)
 
                 FnFillcombo(CBODurSlabType, "dst")

@@ -79,7 +79,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
             If ds.Tables.Count > 1 Then
                 ' An empty first child table hides the menu rather than showing top-level entries
                 ' with nothing under them.
-                If ds.Tables(1).Rows.Count = 0 Then   'ITS-5217 - 31-Oct-2011
+                If ds.Tables(1).Rows.Count = 0 Then
                     Xml2.Visible = False
                     Exit Sub
                 Else
@@ -160,7 +160,7 @@ Partial Public Class UL_FRWprdIRDetail_Add
                 LTXTRefAcctID.Text = FnAsgnCaptn(xmlDoc, "Refinace Acctount ID", "RefAccID", objTdll.FNReadResource(StrAppName & "_RefAccID", strlang, "CAPTION"))
                 LTXTBorrwid.Text = FnAsgnCaptn(xmlDoc, "Borrower ID", "BorrwID", objTdll.FNReadResource(StrAppName & "_BorrwID", strlang, "CAPTION"))
                 LTXTClamno.Text = FnAsgnCaptn(xmlDoc, "Claim No", "ClaimNo", objTdll.FNReadResource(StrAppName & "_ClaimNO", strlang, "CAPTION"))
-                LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ", "CyID", objTdll.FNReadResource(StrAppName & "_CyID", strlang, "CAPTION"))  'Change Log:18663 on 11/03/2012
+                LCBOCyID.Text = FnAsgnCaptn(xmlDoc, "Currency ", "CyID", objTdll.FNReadResource(StrAppName & "_CyID", strlang, "CAPTION"))
                 LTTDEffDate_TEXT.Text = FnAsgnCaptn(xmlDoc, "Effect Date", "EffDate", objTdll.FNReadResource(StrAppName & "_EffDate", strlang, "CAPTION"))
                 LCBOIRType.Text = FnAsgnCaptn(xmlDoc, "Int.Rate Type", "IRType", objTdll.FNReadResource(StrAppName & "_IRType", strlang, "CAPTION"))
                 LCBODurSlabType.Text = FnAsgnCaptn(xmlDoc, "DurSlabType", "DurSlabType", objTdll.FNReadResource(StrAppName & "_DurSlabType", strlang, "CAPTION"))

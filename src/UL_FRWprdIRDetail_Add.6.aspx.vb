@@ -373,7 +373,6 @@ Partial Class UL_FRWprdIRDetail_Add
             ' request carries the current screen values.
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Part 1 of the reply is read back into ColnEntVar and dsFlds before FnExecuteTask
             ' runs, so the tasks work on the returned values.
@@ -389,7 +388,6 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Returns TTK. Error Code is set in OMTasks
@@ -408,7 +406,6 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Returns TTK. Error Code is set in OMTasks
@@ -426,7 +423,6 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Returns TTK. Error Code is set in OMTasks
@@ -444,7 +440,6 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Returns TTK. Error Code is set in OMTasks

@@ -13,11 +13,11 @@ Partial Class UL_FRWprdIRDetail_Add
             ' any part missing from the query string is copied from that old value. The result is
             ' always four parts, "MID|SCR|MPT|ACR", so a postback without query values keeps the
             ' earlier ones.
-            Dim StrIndx As String = HdnPageQryStrVal.Value
-            If Request.QueryString("MID") <> "" Then HdnPageQryStrVal.Value = Request.QueryString("MID") & "|" Else HdnPageQryStrVal.Value = FnRetPageHdnVal(StrIndx, 1) & "|"
-            If Request.QueryString("SCR") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("SCR") & "|" Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrIndx, 2) & "|"
-            If Request.QueryString("MPT") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("MPT") & "|" Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrIndx, 3) & "|"
-            If Request.QueryString("ACR") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("ACR") Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrIndx, 4)
+            Dim StrPrevQStr As String = HdnPageQryStrVal.Value
+            If Request.QueryString("MID") <> "" Then HdnPageQryStrVal.Value = Request.QueryString("MID") & "|" Else HdnPageQryStrVal.Value = FnRetPageHdnVal(StrPrevQStr, 1) & "|"
+            If Request.QueryString("SCR") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("SCR") & "|" Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrPrevQStr, 2) & "|"
+            If Request.QueryString("MPT") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("MPT") & "|" Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrPrevQStr, 3) & "|"
+            If Request.QueryString("ACR") <> "" Then HdnPageQryStrVal.Value &= Request.QueryString("ACR") Else HdnPageQryStrVal.Value &= FnRetPageHdnVal(StrPrevQStr, 4)
             ' HdnStrTag changes only when the fourth part is non-empty; otherwise it keeps its
             ' posted value.
             If FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) <> "" Then HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -81,15 +81,15 @@ Partial Class UL_FRWprdIRDetail_Add
     End Function
     Private Function FnGetItAction()
         Try
-            Dim StrPageIndex As String
-            StrPageIndex = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Not Session(StrPageIndex & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrPageIndex & "CALLED") Is Nothing Then
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
                     ' The parent's toolbar action is stored as the operation tag before the key
                     ' values are restored. Both session entries, keyed by the SCR part of the
                     ' hidden field, must exist or nothing happens.
-                    FnChangeColValues("evOprtnTag", CType(Session(StrPageIndex & "PrntTlBarAXN"), String), False)
-                    ProcRetKeyFldValFrmSes(CType(Session(StrPageIndex & "CALLED"), String))
+                    FnChangeColValues("evOprtnTag", CType(Session(StrScrId & "PrntTlBarAXN"), String), False)
+                    ProcRetKeyFldValFrmSes(CType(Session(StrScrId & "CALLED"), String))
                 End If
             End If
         Catch
@@ -298,13 +298,13 @@ Partial Class UL_FRWprdIRDetail_Add
             For i As Integer = 3 To icount
                 Select Case i
                     Case 3
-                        CType(TXTRefid, TextBox).Text = strKeyArr(3).ToString
+                        TXTRefid.Text = strKeyArr(3).ToString
                     Case 4
-                        CType(TXTRefAcctID, TextBox).Text = strKeyArr(4).ToString
+                        TXTRefAcctID.Text = strKeyArr(4).ToString
                     Case 5
-                        CType(TXTBorrwid, TextBox).Text = strKeyArr(5).ToString
+                        TXTBorrwid.Text = strKeyArr(5).ToString
                     Case 6
-                        CType(TXTClamno, TextBox).Text = strKeyArr(6).ToString
+                        TXTClamno.Text = strKeyArr(6).ToString
                     Case 7
                         CBOCyID.ClearSelection()
                         CBOCyID.Items.FindByValue(strKeyArr(7).ToString).Selected = True
@@ -373,7 +373,6 @@ Partial Class UL_FRWprdIRDetail_Add
             ' request carries the current screen values.
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             ' Part 1 of the reply is read back into ColnEntVar and dsFlds before FnExecuteTask
             ' runs, so the tasks work on the returned values.
@@ -389,7 +388,6 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Returns TTK. Error Code is set in OMTasks
@@ -408,7 +406,6 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Returns TTK. Error Code is set in OMTasks
@@ -426,7 +423,6 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Returns TTK. Error Code is set in OMTasks
@@ -444,7 +440,6 @@ Partial Class UL_FRWprdIRDetail_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now().TimeOfDay.ToString, False)
-            'Following statement is modified for Authorisation functinality in 18.1
             Dim strMsgs() As String = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strMsgs(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             'Returns TTK. Error Code is set in OMTasks

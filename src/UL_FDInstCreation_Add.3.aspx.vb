@@ -240,19 +240,19 @@ Partial Public Class UL_FDInstCreation_Add
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
-        Dim StrScript As String, strTaskType As String
+        Dim StrScript As String, strScrId As String
         Try
 
-            strTaskType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' On a first load, the parent toolbar action and CALLED keys for this task are removed
             ' once Page_Load has used them, so a later first load of the same task does not replay
             ' them.
             If Not IsPostBack Then
-                If Not Session(strTaskType + "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove((strTaskType + "PrntTlBarAXN"))
+                If Not Session(strScrId + "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove((strScrId + "PrntTlBarAXN"))
                 End If
-                If Not Session(strTaskType + "CALLED") Is Nothing Then
-                    Session.Remove((strTaskType + "CALLED"))
+                If Not Session(strScrId + "CALLED") Is Nothing Then
+                    Session.Remove((strScrId + "CALLED"))
                 End If
             End If
             ' The task runs here only if nothing registered an "ExecuteTask" script earlier in the
@@ -389,10 +389,10 @@ Partial Public Class UL_FDInstCreation_Add
                     Session("BtnTriggered") = "BtnUp"
                 End If
                 Me.ViewState("IsFromPostBack") = "False"
-                Dim ParentPageName As String
-                ParentPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(ParentPageName + "EntColl") = Nothing
-                Session(ParentPageName + "Dsflds") = Nothing
+                Dim strScrId As String
+                strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(strScrId + "EntColl") = Nothing
+                Session(strScrId + "Dsflds") = Nothing
                 Exit Sub
             ElseIf IsNothing(Me.ViewState("IsFromEvent")) = False Then
                 Result = Me.ViewState("IsFromEvent").Split("#")

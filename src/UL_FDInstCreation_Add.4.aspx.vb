@@ -21,11 +21,11 @@ Partial Public Class UL_FDInstCreation_Add
             Session("Img_CBOINTTYPE") = CBOINTTYPE.SelectedItem.Value.ToString
             Session("Img_CBOACTION") = CBOACTION.SelectedItem.Value.ToString
 
-            Dim ab As String = "<script language='javascript'>var objAdd=new Object();" & _
+            Dim StrScript As String = "<script language='javascript'>var objAdd=new Object();" & _
                                 "objAdd=window.open(""/Includes/UL_Image_add.aspx"",'Image'," & _
                                 "'height=450,fullscreen=no,width=550,status=yes,toolbar=no," & _
                                 "menubar=no,left=50,top=25,resizable=no,location=no');</script>"
-            RegisterStartupScript("Image", ab)
+            RegisterStartupScript("Image", StrScript)
         Catch ex As Exception
             ExceptionManager.Publish(ex)
             Session("TTErrMsg") = TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
@@ -39,7 +39,7 @@ Partial Public Class UL_FDInstCreation_Add
                 HDNHdnNom.Value = "Y"
             End If
 
-            Dim ab As String = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();" & _
+            Dim StrScript As String = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();" & _
                                 "argobject.strtag=document.getElementById('HDNHdnNom').value; " & _
                                 "argobject.str=document.getElementById('HDNNomAddr').value; " & _
                                 "objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px;" & _
@@ -47,7 +47,7 @@ Partial Public Class UL_FDInstCreation_Add
                                 " status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;',function(objAdd) " & _
                                 "{document.getElementById('HDNNomAddr').value=objAdd.str; " & _
                                 "if (document.getElementById('ADDNomAddrs').disabled == false)document.getElementById('ADDNomAddrs').focus();});</script>"
-            RegisterStartupScript("Address", ab)
+            RegisterStartupScript("Address", StrScript)
 
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -56,7 +56,7 @@ Partial Public Class UL_FDInstCreation_Add
         End Try
     End Sub
     Private Sub btnChildMnu_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnChildMnu.ServerClick
-        Dim ab As String
+        Dim StrScript As String
         Dim var, intUpper As Integer
         Dim FuncCall As String
         Dim strArr() As String
@@ -80,8 +80,8 @@ Partial Public Class UL_FDInstCreation_Add
                 End If
             Next var
             HDNCommon.Value = ""
-            ab = "<SCRIPT language='javascript'>" & FuncCall & "</SCRIPT>"
-            RegisterStartupScript("OpenChildPage", ab)
+            StrScript = "<SCRIPT language='javascript'>" & FuncCall & "</SCRIPT>"
+            RegisterStartupScript("OpenChildPage", StrScript)
 
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -92,10 +92,10 @@ Partial Public Class UL_FDInstCreation_Add
     Private Sub TXTCusID_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TXTCusID.TextChanged
         Try
             CType(TXTCusID, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
-            Dim strSplVal2 As String
-            Dim SplFuncName2 As Object
-            SplFuncName2 = FnUIEventRtnFuncs("TXTCusID", "TextChanged")
-            If SplFuncName2 <> "-1" Then
+            Dim StrUIValue As String
+            Dim ObjResult As Object
+            ObjResult = FnUIEventRtnFuncs("TXTCusID", "TextChanged")
+            If ObjResult <> "-1" Then
                 ViewState("IsFromEvent") = "True#TXTCusID"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -103,8 +103,8 @@ Partial Public Class UL_FDInstCreation_Add
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    strSplVal2 = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("TXTCusID", strSplVal2)
+                    StrUIValue = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("TXTCusID", StrUIValue)
                 End If
                 SetFocus("TXTCusID")
 
@@ -119,10 +119,10 @@ Partial Public Class UL_FDInstCreation_Add
     Private Sub TXTNominID_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TXTNominID.TextChanged
         Try
             CType(TXTNominID, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
-            Dim strSplVal2 As String
-            Dim SplFuncName2 As Object
-            SplFuncName2 = FnUIEventRtnFuncs("TXTNominID", "TextChanged")
-            If SplFuncName2 <> "-1" Then
+            Dim StrUIValue As String
+            Dim ObjResult As Object
+            ObjResult = FnUIEventRtnFuncs("TXTNominID", "TextChanged")
+            If ObjResult <> "-1" Then
                 ViewState("IsFromEvent") = "True#TXTNominID"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -130,8 +130,8 @@ Partial Public Class UL_FDInstCreation_Add
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    strSplVal2 = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("TXTNominID", strSplVal2)
+                    StrUIValue = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("TXTNominID", StrUIValue)
                 End If
                 SetFocus("TXTNominID")
 
@@ -146,10 +146,10 @@ Partial Public Class UL_FDInstCreation_Add
     Private Sub CHKAcctLvlAddr_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CHKAcctLvlAddr.CheckedChanged
         Try
             CHKAcctLvlAddr.Attributes.Add("OnCheckedChanged", "fnOnProcessStart();")
-            Dim strSplVal2 As String
-            Dim SplFuncName2 As Object
-            SplFuncName2 = FnUIEventRtnFuncs("CHKAcctLvlAddr", "CheckedChanged")
-            If SplFuncName2 <> "-1" Then
+            Dim StrUIValue As String
+            Dim ObjResult As Object
+            ObjResult = FnUIEventRtnFuncs("CHKAcctLvlAddr", "CheckedChanged")
+            If ObjResult <> "-1" Then
                 ViewState("IsFromEvent") = "True#CHKAcctLvlAddr"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -157,8 +157,8 @@ Partial Public Class UL_FDInstCreation_Add
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    strSplVal2 = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("CHKAcctLvlAddr", strSplVal2)
+                    StrUIValue = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("CHKAcctLvlAddr", StrUIValue)
                 End If
                 SetFocus("CHKAcctLvlAddr")
 
@@ -173,10 +173,10 @@ Partial Public Class UL_FDInstCreation_Add
     Private Sub TXTGuardID_DEP_tAcctGuardLnk_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TXTGuardID_DEP_tAcctGuardLnk.TextChanged
         Try
             CType(TXTGuardID_DEP_tAcctGuardLnk, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
-            Dim strSplVal2 As String
-            Dim SplFuncName2 As Object
-            SplFuncName2 = FnUIEventRtnFuncs("TXTGuardID_DEP_tAcctGuardLnk", "TextChanged")
-            If SplFuncName2 <> "-1" Then
+            Dim StrUIValue As String
+            Dim ObjResult As Object
+            ObjResult = FnUIEventRtnFuncs("TXTGuardID_DEP_tAcctGuardLnk", "TextChanged")
+            If ObjResult <> "-1" Then
                 ViewState("IsFromEvent") = "True#TXTGuardID_DEP_tAcctGuardLnk"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -184,8 +184,8 @@ Partial Public Class UL_FDInstCreation_Add
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    strSplVal2 = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("TXTGuardID_DEP_tAcctGuardLnk", strSplVal2)
+                    StrUIValue = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("TXTGuardID_DEP_tAcctGuardLnk", StrUIValue)
                 End If
                 SetFocus("TXTGuardID_DEP_tAcctGuardLnk")
 
@@ -200,10 +200,10 @@ Partial Public Class UL_FDInstCreation_Add
     Private Sub BTNMaturityAmt_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNMaturityAmt.ServerClick
         Try
             BTNMaturityAmt.Attributes.Add("onclick", "fnOnProcessStart();")
-            Dim strSplVal2 As String
-            Dim SplFuncName2 As Object
-            SplFuncName2 = FnUIEventRtnFuncs("BTNMaturityAmt", "ServerClick")
-            If SplFuncName2 <> "-1" Then
+            Dim StrUIValue As String
+            Dim ObjResult As Object
+            ObjResult = FnUIEventRtnFuncs("BTNMaturityAmt", "ServerClick")
+            If ObjResult <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNMaturityAmt"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -211,8 +211,8 @@ Partial Public Class UL_FDInstCreation_Add
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    strSplVal2 = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("BTNMaturityAmt", strSplVal2)
+                    StrUIValue = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("BTNMaturityAmt", StrUIValue)
                 End If
                 SetFocus("BTNMaturityAmt")
 
@@ -226,10 +226,10 @@ Partial Public Class UL_FDInstCreation_Add
     Private Sub BTNintparam_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNintparam.ServerClick
         Try
             BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
-            Dim strSplVal2, scrFuncName2 As String
-            Dim SplFuncName2 As Object
-            SplFuncName2 = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
-            If SplFuncName2 <> "-1" Then
+            Dim StrUIValue, StrScript As String
+            Dim ObjResult As Object
+            ObjResult = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
+            If ObjResult <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNintparam"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -239,11 +239,11 @@ Partial Public Class UL_FDInstCreation_Add
                 FnAssgnSessValFrmOM()
 
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    strSplVal2 = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("BTNintparam", strSplVal2)
+                    StrUIValue = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("BTNintparam", StrUIValue)
                 End If
-                scrFuncName2 = "<script type=""text/javascript"">FnInterestPaymentEn();</script>"
-                RegisterStartupScript("investmentScript2", scrFuncName2)
+                StrScript = "<script type=""text/javascript"">FnInterestPaymentEn();</script>"
+                RegisterStartupScript("investmentScript2", StrScript)
                 SetFocus("BTNintparam")
             End If
         Catch ex As Exception
@@ -255,10 +255,10 @@ Partial Public Class UL_FDInstCreation_Add
     Private Sub BTNRateofInt_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNRateofInt.ServerClick
         Try
             BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
-            Dim strSplVal2 As String
-            Dim SplFuncName2 As Object
-            SplFuncName2 = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
-            If SplFuncName2 <> "-1" Then
+            Dim StrUIValue As String
+            Dim ObjResult As Object
+            ObjResult = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
+            If ObjResult <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNRateofInt"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -266,8 +266,8 @@ Partial Public Class UL_FDInstCreation_Add
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    strSplVal2 = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("BTNRateofInt", strSplVal2)
+                    StrUIValue = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("BTNRateofInt", StrUIValue)
                 End If
                 SetFocus("BTNRateofInt")
 

@@ -518,12 +518,12 @@ Partial Class UL_FDInstCreation_Add
     End Sub
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim intMenuID As String
+            Dim strMenuID As String
             Dim strScrId As String
             Dim strMnPth As String
             Dim strAccRights As String
             Dim strResp As Object
-            intMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            strMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strMnPth = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             strAccRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -541,11 +541,11 @@ Partial Class UL_FDInstCreation_Add
             If (IsChildPage) Then
                 ' CHILD=YES is added only for child pages, so the opened page keeps running as a
                 ' child.
-                Response.Redirect(StrOpenPageName + "?ACR=" + strAccRights + "&MID=" + intMenuID + "&SCR=" + strScrId + "&MPT=" + strMnPth + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName + "?ACR=" + strAccRights + "&MID=" + strMenuID + "&SCR=" + strScrId + "&MPT=" + strMnPth + "&SCRTYP=" + StrScrType + "&CHILD=YES", False)
             Else
                 ' Passing False to Redirect does not end the response at once. The rest of the
                 ' page lifecycle still runs after this call.
-                Response.Redirect(StrOpenPageName + "?ACR=" + strAccRights + "&MID=" + intMenuID + "&SCR=" + strScrId + "&MPT=" + strMnPth + "&SCRTYP=" + StrScrType, False)
+                Response.Redirect(StrOpenPageName + "?ACR=" + strAccRights + "&MID=" + strMenuID + "&SCR=" + strScrId + "&MPT=" + strMnPth + "&SCRTYP=" + StrScrType, False)
             End If
         Catch
             Throw

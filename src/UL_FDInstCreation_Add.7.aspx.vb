@@ -37,13 +37,13 @@ Partial Public Class UL_FDInstCreation_Add
             ' The hidden field carries the query values by position: 1 is the MID value, 2 the SCR
             ' page name, 3 the MPT mode and 4 the ACR value. The redirects below rebuild the add
             ' page address from them.
-            Dim strUnique As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)    '
+            Dim strMenuID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)    '
             Dim strPageName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)  '
             Dim strPageMode As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)  '
             Dim strAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)         '
-            Dim MatDate As Object
-            Dim EffDate As Object
-            Dim NPermit As Object
+            Dim ObjEffDt As Object
+            Dim ObjMatDt As Object
+            Dim ObjPerdMnth As Object
             ' Most actions follow one pattern. When the stored operation is "V", the action is
             ' saved in Session under the page name plus "CALLED", the tag is switched, storage and
             ' session fields are written, and the page redirects to the add page with the same
@@ -68,9 +68,9 @@ Partial Public Class UL_FDInstCreation_Add
                         If IsChildPage Then
                             ' Redirect with False does not end the request. Execution goes on to
                             ' the storage calls after the Select, which then run a second time.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)          ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)          ''
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         ' Draft and Confirm are the only branches that pass True as the third
@@ -98,9 +98,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)  'Resetting the operation tag
@@ -117,9 +117,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action) 'Resetting the operation tag
@@ -136,9 +136,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action) 'Resetting the operation tag
@@ -157,7 +157,7 @@ Partial Public Class UL_FDInstCreation_Add
                         ' Only a non-child page redirects here, and it exits at once, so the
                         ' storage calls after the Select are skipped.
                         If IsChildPage = False Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -178,20 +178,20 @@ Partial Public Class UL_FDInstCreation_Add
                         FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
                     End If
                     ' This check runs before the V-mode redirect, so it applies in both modes.
-                    ' MatDate is read from the effective date box, and EffDate receives that date
-                    ' plus NPermit months and the days. DateAdd keeps the day of month and clamps it to the
+                    ' ObjEffDt is read from the effective date box, and ObjMatDt receives that date
+                    ' plus ObjPerdMnth months and the days. DateAdd keeps the day of month and clamps it to the
                     ' last day when the target month is shorter, so the 31st plus one month into a
                     ' 30-day month gives the 30th.
-                    NPermit = CType(TTNPerdMnth, TextBox).Text
-                    MatDate = TTDDepEffDt.Text
+                    ObjPerdMnth = CType(TTNPerdMnth, TextBox).Text
+                    ObjEffDt = TTDDepEffDt.Text
                     ' The dates are dd/MM/yyyy text: read and compared in that format, so that a
                     ' blank or unreadable period, date or maturity date refuses with the alert below.
                     Dim dtEff As Date
-                    EffDate = If(IsNumeric(NPermit) AndAlso Date.TryParseExact(MatDate, Global_asax.DateFormat, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtEff), Format(DateAdd("M", NPermit, dtEff).AddDays(TTNPerdDays.NumericValue), Global_asax.DateFormat), "")
+                    ObjMatDt = If(IsNumeric(ObjPerdMnth) AndAlso Date.TryParseExact(ObjEffDt, Global_asax.DateFormat, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtEff), Format(DateAdd("M", ObjPerdMnth, dtEff).AddDays(TTNPerdDays.NumericValue), Global_asax.DateFormat), "")
                     ' If the label no longer matches, confirmation is refused. The user is
                     ' alerted, the maturity amount label is emptied, and the function exits before
                     ' the tag, session or storage is changed.
-                    If EffDate = "" OrElse LBLMatDt.Text <> EffDate Then
+                    If ObjMatDt = "" OrElse LBLMatDt.Text <> ObjMatDt Then
                         ClientScript.RegisterStartupScript(GetType(String), "alert", "alert('Deposit Effective Date is Modified.!');", True)
                         LBLMatAmt.Text = ""
                         Exit Function
@@ -202,9 +202,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)  'Resetting the operation tag 
@@ -222,9 +222,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action) 'Resetting the operation tag
@@ -241,9 +241,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action) 'Resetting the operation tag
@@ -260,9 +260,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Unlike the other branches, Clear leaves evOprtnTag unchanged when not in
@@ -293,9 +293,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action) 'Resetting the operation tag
@@ -313,9 +313,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action) 'Resetting the operation tag
@@ -334,9 +334,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)   ''
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)  'Resetting the operation tag 
@@ -353,9 +353,9 @@ Partial Public Class UL_FDInstCreation_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strUnique & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAcr & "&MID=" & strMenuID & "&SCR=" & strPageName & "&MPT=" & strPageMode & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Execute restores the previous tag only outside V mode. The V-mode

@@ -185,28 +185,28 @@ Partial Public Class UL_FDInstCreation_View
 
  
     ''' <summary>
-    ''' Builds one separator-joined value under the key pkTV + "CALLED" with six parts in a fixed
-    ''' order: pkTV, "E", the parent toolbar action, branch, product and account. There is no
-    ''' trailing separator after the account, so with a separator S the value reads pkTV S E S
+    ''' Builds one separator-joined value under the key StrScrId + "CALLED" with six parts in a fixed
+    ''' order: StrScrId, "E", the parent toolbar action, branch, product and account. There is no
+    ''' trailing separator after the account, so with a separator S the value reads StrScrId S E S
     ''' action S branch S product S account. Reordering or adding parts changes what every later
     ''' position holds.
     ''' </summary>
     Function ProcAsgnKeyFldValToSes()
         Try
-            Dim pkTV As String
-            pkTV = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' This starts the value and replaces anything stored under the same key by an earlier
             ' call.
-            Session(pkTV + "CALLED") = pkTV + StrSeperator
+            Session(StrScrId + "CALLED") = StrScrId + StrSeperator
 
-            Session(pkTV + "CALLED") += "E" + StrSeperator
+            Session(StrScrId + "CALLED") += "E" + StrSeperator
 
-            Session(pkTV + "CALLED") += Session(pkTV + "PrntTlBarAXN") + StrSeperator
-            Session(pkTV + "CALLED") += TXTBrID.Text.ToString + StrSeperator
+            Session(StrScrId + "CALLED") += Session(StrScrId + "PrntTlBarAXN") + StrSeperator
+            Session(StrScrId + "CALLED") += TXTBrID.Text.ToString + StrSeperator
 
-            Session(pkTV + "CALLED") += LBLPrdID.Text.ToString + StrSeperator
+            Session(StrScrId + "CALLED") += LBLPrdID.Text.ToString + StrSeperator
 
-            Session(pkTV + "CALLED") += TXTAcctID.Text.ToString
+            Session(StrScrId + "CALLED") += TXTAcctID.Text.ToString
 
 
         Catch

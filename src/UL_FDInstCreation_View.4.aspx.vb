@@ -40,12 +40,12 @@ Partial Class UL_FDInstCreation_View
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object,
        ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
 
-        Dim blnIsFromEvent As Boolean
+        Dim blnCancelAction As Boolean
         Dim StrErrAction As String
         Dim strarrData() As String
 
         Try
-            blnIsFromEvent = False
+            blnCancelAction = False
 
             StrErrAction = HdnErrMsgvalue.Value
 
@@ -62,10 +62,10 @@ Partial Class UL_FDInstCreation_View
                 End If
                 Me.ViewState("IsFromPostBack") = "False"
 
-                Dim StrPrntID As String
-                StrPrntID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(StrPrntID + "EntColl") = Nothing
-                Session(StrPrntID + "Dsflds") = Nothing
+                Dim StrScrId As String
+                StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(StrScrId + "EntColl") = Nothing
+                Session(StrScrId + "Dsflds") = Nothing
 
                 Exit Sub
             Else
@@ -86,7 +86,7 @@ Partial Class UL_FDInstCreation_View
                     If ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrErrAction = "N" Then
-                                blnIsFromEvent = True
+                                blnCancelAction = True
                             Else
                                 'moving the value from evOprtn to OprtnTag
                                 'save previous toolbar actoin and chage the toolbar to
@@ -109,7 +109,7 @@ Partial Class UL_FDInstCreation_View
                     FnRetriveFromDs()
                     ''else below, btn dis is called
 
-                    If blnIsFromEvent = True Then
+                    If blnCancelAction = True Then
                         ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                     ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then
@@ -293,7 +293,7 @@ Partial Class UL_FDInstCreation_View
 
     Private Sub BTNintparam_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNintparam.ServerClick
 
-        Dim evArgument As Object
+        Dim ReturnVal As Object
         Dim strValue As String
 
         Try
@@ -301,8 +301,8 @@ Partial Class UL_FDInstCreation_View
             'Associate javascript functions to client events
             BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
 
-            evArgument = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
-            If evArgument <> "-1" Then
+            ReturnVal = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
+            If ReturnVal <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNintparam"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -327,7 +327,7 @@ Partial Class UL_FDInstCreation_View
     End Sub
     Private Sub BTNRateofInt_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNRateofInt.ServerClick
 
-        Dim evArgument As Object
+        Dim ReturnVal As Object
         Dim strValue As String
 
         Try
@@ -335,8 +335,8 @@ Partial Class UL_FDInstCreation_View
             'Associate javascript functions to client events
             BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
 
-            evArgument = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
-            If evArgument <> "-1" Then
+            ReturnVal = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
+            If ReturnVal <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNRateofInt"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)

@@ -24,7 +24,7 @@ Partial Public Class UL_FDInstCreation_View
 
     Private Sub ProcBtnUp()
         Dim ObjDSMenuUp As New DataSet
-        Dim strLvImg As String
+        Dim strLink As String
         Dim strJavaFuncn As String
         Dim StrLvlType As String
         Dim StrSave As String
@@ -47,12 +47,12 @@ Partial Public Class UL_FDInstCreation_View
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
-                    strLvImg = FnChkDBNull(.Item("link"), "String").Trim
+                    strLink = FnChkDBNull(.Item("link"), "String").Trim
                     StrLvlType = FnChkDBNull(.Item("MnuType"), "String").Trim
                     ' A menu of type "M" opens its link as it is. Any other type gets ACR, MID,
                     ' SCR and MPT added to the query string, taken from the target row rather than
                     ' the current page.
-                    If StrLvlType = "M" Then MenuLink = strLvImg Else MenuLink = strLvImg & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MPT)
+                    If StrLvlType = "M" Then MenuLink = strLink Else MenuLink = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MPT)
                     HdnPageQryStrVal.Value = StrSave
                 End With
                 strJavaFuncn = "<SCRIPT language='javascript'>FnLinkUp('" & MenuLink & "')</SCRIPT>"
@@ -66,7 +66,7 @@ Partial Public Class UL_FDInstCreation_View
     End Sub
     Private Sub ProcBtnClose()
         Dim ObjDSMenuTop As New DataSet
-        Dim strLvImg As String
+        Dim strLink As String
         Dim strJavaFuncn As String
         Dim StrSave As String
         Dim StrLvlType As String
@@ -83,9 +83,9 @@ Partial Public Class UL_FDInstCreation_View
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
-                    strLvImg = FnChkDBNull(.Item("link"), "String").Trim
+                    strLink = FnChkDBNull(.Item("link"), "String").Trim
                     StrLvlType = FnChkDBNull(.Item("MnuType"), "String").Trim
-                    If StrLvlType = "M" Then MenuLink = strLvImg Else MenuLink = strLvImg & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MPT)
+                    If StrLvlType = "M" Then MenuLink = strLink Else MenuLink = strLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MPT)
                     HdnPageQryStrVal.Value = StrSave
                 End With
                 strJavaFuncn = "<SCRIPT language='javascript'>FnLinkUp('" & MenuLink & "')</SCRIPT>"

@@ -97,7 +97,7 @@ Partial Public Class UL_FDInstCreation_View
         Try
             Dim strToGO As String
             Dim Collvar As Collection
-            Dim StrMPath As String
+            Dim StrOldPageQryStrVal As String
             strToGO = Request.Form("txtGetIt").ToUpper
             Collvar = New Collection
             Collvar = objUIFunctions.FnGetItCommon(strToGO, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
@@ -106,7 +106,7 @@ Partial Public Class UL_FDInstCreation_View
             Else
                 Session("BtnTriggered") = "btnGetIt"
                 If Collvar("HasValues") = -1 Then
-                    StrMPath = HdnPageQryStrVal.Value
+                    StrOldPageQryStrVal = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = Collvar("MnuId") + "|"
                     HdnPageQryStrVal.Value += Collvar("ScreenId") + "|"
                     HdnPageQryStrVal.Value += Collvar("MenuPath") + "|"
@@ -132,7 +132,7 @@ Partial Public Class UL_FDInstCreation_View
                         Response.Redirect(Collvar("PageType"), False)
                     End If
 
-                    HdnPageQryStrVal.Value = StrMPath
+                    HdnPageQryStrVal.Value = StrOldPageQryStrVal
                 End If
             End If
         Catch
@@ -238,40 +238,40 @@ Partial Public Class UL_FDInstCreation_View
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrRtnErrMsg)
             Xnode = XDoc.SelectSingleNode("ERRMSG")
-            Dim StrBtnTyp As String, StrDefEvent As String, StrDefFocus As String, StrChBxText As String
+            Dim StrBtnTyp As String, StrDefFocus As String, StrDefEvent As String, StrChBxText As String
 
             If Xnode.SelectNodes("MSGBOXSET").Count > 0 Then
                 'Get Value Of Msgbox Setting
-                Call FnMsgBoxSettings(XDoc, StrBtnTyp, StrDefEvent, StrDefFocus)
+                Call FnMsgBoxSettings(XDoc, StrBtnTyp, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP" '"Success (Save/Authorize/Reject/Delete) Cases
                         StrBtnTyp = "ok"
-                        StrDefEvent = "ok"
                         StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E", "P"
                         Dim blnIS_BRExp As Boolean
                         blnIS_BRExp = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIS_BRExp Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnTyp = "yesno"
-                            StrDefEvent = "yes"
-                            StrDefFocus = "no"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
                             StrBtnTyp = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
                             StrChBxText = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnTyp = "yesno"
-                            StrDefEvent = "yes"
                             StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
                             StrBtnTyp = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
 
                 End Select
@@ -280,7 +280,7 @@ Partial Public Class UL_FDInstCreation_View
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 Call FnRetriveFromDs()
             Else
-                StrScript = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & StrChBxText & "');"
+                StrScript = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrChBxText & "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
 
                     If Me.ViewState("ScrType") <> Nothing Then

@@ -119,15 +119,15 @@ Partial Public Class UL_FDInstCreation_View
     End Function
     Private Function FnGetItAction()
         Try
-            Dim UserAction As String
-            UserAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session entries are keyed by the SCR part, and both must exist. The operation
             ' tag is set before keys are restored so that the toolbar actions triggered there see
             ' it.
-            If Not Session(UserAction & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(UserAction & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(UserAction & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(UserAction & "CALLED"))
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch
@@ -141,7 +141,7 @@ Partial Public Class UL_FDInstCreation_View
     Private Function FnOMTaskGroupsProp(dsFlds As DataSet) As String
         Try
             Dim i As Integer
-            Dim blnReadOnly, strEIEnbl, strEIVisi, BlankRw As String
+            Dim strReadOnly, strEIEnbl, strEIVisi, strClearCtl As String
             Dim CtlID, hideRow, focusToCtrl As String
             Dim JSFnCall As String
             With dsFlds.Tables("TBLOMTASK")
@@ -151,13 +151,13 @@ Partial Public Class UL_FDInstCreation_View
                         CtlID = Trim(FnChkDBNull(.Item("CTLID"), "String"))
                         strEIEnbl = LCase(Trim(FnChkDBNull(.Item("ENABLE"), "String")))
                         strEIVisi = LCase(Trim(FnChkDBNull(.Item("VISIBLE"), "String")))
-                        blnReadOnly = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
+                        strReadOnly = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
                         hideRow = LCase(Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
-                        BlankRw = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
+                        strClearCtl = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
                         focusToCtrl = Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
                         If CtlID <> "" Then
 
-                            JSFnCall += "FnTaskGroupsProp('" + CtlID + "','" + strEIEnbl + "','" + strEIVisi + "','" + blnReadOnly + "','" + hideRow + "','" + BlankRw + "')" & vbCrLf
+                            JSFnCall += "FnTaskGroupsProp('" + CtlID + "','" + strEIEnbl + "','" + strEIVisi + "','" + strReadOnly + "','" + hideRow + "','" + strClearCtl + "')" & vbCrLf
 
                             'Setting focus to Control in seriality
                             If focusToCtrl <> "" Then

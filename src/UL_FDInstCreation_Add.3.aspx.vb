@@ -131,10 +131,10 @@ Partial Public Class UL_FDInstCreation_Add
 
                 ' These controls post back on change so the server sees the new customer, nominee
                 ' and guardian ids and the account-level address choice.
-                CType(TXTCusID, TextBox).AutoPostBack = True
-                CType(TXTNominID, TextBox).AutoPostBack = True
+                TXTCusID.AutoPostBack = True
+                TXTNominID.AutoPostBack = True
                 CHKAcctLvlAddr.AutoPostBack = True
-                CType(TXTGuardID_DEP_tAcctGuardLnk, TextBox).AutoPostBack = True
+                TXTGuardID_DEP_tAcctGuardLnk.AutoPostBack = True
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
@@ -221,7 +221,7 @@ Partial Public Class UL_FDInstCreation_Add
             AsgnEntColintoStorage()
             AsgnDsfldsintoSession()
             ' "N" turns off decimal entry for the deposit amount.
-            If CBool(HDNDecimalreq.Value = "N") Then
+            If HDNDecimalreq.Value = "N" Then
                 TTNDepAmt.TTTxtDecimal = Nothing
             End If
 

@@ -91,7 +91,7 @@ Partial Public Class UL_FDInstCreation_Add
     End Sub
     Private Sub TXTCusID_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TXTCusID.TextChanged
         Try
-            CType(TXTCusID, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
+            TXTCusID.Attributes.Add("OnTextChanged", "fnOnProcessStart();")
             Dim StrUIValue As String
             Dim ObjResult As Object
             ObjResult = FnUIEventRtnFuncs("TXTCusID", "TextChanged")
@@ -118,7 +118,7 @@ Partial Public Class UL_FDInstCreation_Add
 
     Private Sub TXTNominID_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TXTNominID.TextChanged
         Try
-            CType(TXTNominID, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
+            TXTNominID.Attributes.Add("OnTextChanged", "fnOnProcessStart();")
             Dim StrUIValue As String
             Dim ObjResult As Object
             ObjResult = FnUIEventRtnFuncs("TXTNominID", "TextChanged")
@@ -172,7 +172,7 @@ Partial Public Class UL_FDInstCreation_Add
 
     Private Sub TXTGuardID_DEP_tAcctGuardLnk_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TXTGuardID_DEP_tAcctGuardLnk.TextChanged
         Try
-            CType(TXTGuardID_DEP_tAcctGuardLnk, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
+            TXTGuardID_DEP_tAcctGuardLnk.Attributes.Add("OnTextChanged", "fnOnProcessStart();")
             Dim StrUIValue As String
             Dim ObjResult As Object
             ObjResult = FnUIEventRtnFuncs("TXTGuardID_DEP_tAcctGuardLnk", "TextChanged")

@@ -182,7 +182,7 @@ Partial Public Class UL_FDInstCreation_Add
                     ' plus ObjPerdMnth months and the days. DateAdd keeps the day of month and clamps it to the
                     ' last day when the target month is shorter, so the 31st plus one month into a
                     ' 30-day month gives the 30th.
-                    ObjPerdMnth = CType(TTNPerdMnth, TextBox).Text
+                    ObjPerdMnth = TTNPerdMnth.Text
                     ObjEffDt = TTDDepEffDt.Text
                     ' The dates are dd/MM/yyyy text: read and compared in that format, so that a
                     ' blank or unreadable period, date or maturity date refuses with the alert below.

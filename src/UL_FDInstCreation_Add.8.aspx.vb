@@ -436,13 +436,11 @@ Partial Public Class UL_FDInstCreation_Add
     ''' </summary>
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim StrUnAuthId(2) As String
 
             Dim StrUnqId As String = Session("UNQID")
 
 
-            StrUnAuthId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
-            Return StrUnAuthId
+            Return objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
         Catch ex As Exception
             Throw
         End Try

@@ -147,7 +147,6 @@ Partial Public Class UL_FDInstCreation_Add
 
     Private Function FnOMTaskGroupsProp(ByVal dsFlds As System.Data.DataSet) As String
         Try
-            Dim FnLoopCntr As Integer
             Dim rowCnt As Integer
             Dim strScript As String
             Dim dtrow As DataRow
@@ -536,13 +535,13 @@ Partial Public Class UL_FDInstCreation_Add
             For intKeyCntr = 3 To intTotKeys
                 Select Case intKeyCntr
                     Case 3
-                        CType(TXTBrID, TextBox).Text = strKeywords(3).ToString
+                        TXTBrID.Text = strKeywords(3)
 
                     Case 4
-                        LBLPrdID.Text = strKeywords(4).ToString
+                        LBLPrdID.Text = strKeywords(4)
 
                     Case 5
-                        CType(TXTAcctID, TextBox).Text = strKeywords(5).ToString
+                        TXTAcctID.Text = strKeywords(5)
 
 
                 End Select

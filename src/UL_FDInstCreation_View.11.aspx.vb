@@ -41,11 +41,11 @@ Partial Class UL_FDInstCreation_View
             ' screen.
             drDEP_tDepAcctMst = dsFlds.Tables("DEP_tDepAcctMst").Rows(0)
             DTXTBrID.Text = FnChkDBNull(drDEP_tDepAcctMst("DBrID"), "String")
-            CType(TXTBrID, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("BrID"), "String")
+            TXTBrID.Text = FnChkDBNull(drDEP_tDepAcctMst("BrID"), "String")
             DLBLPrdID.Text = FnChkDBNull(drDEP_tDepAcctMst("DPrdID"), "String")
             LBLPrdID.Text = FnChkDBNull(drDEP_tDepAcctMst("PrdID"), "String")
             DTXTAcctID.Text = FnChkDBNull(drDEP_tDepAcctMst("DAcctID"), "String")
-            CType(TXTAcctID, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("AcctID"), "String")
+            TXTAcctID.Text = FnChkDBNull(drDEP_tDepAcctMst("AcctID"), "String")
             VLBAltID.Text = FnChkDBNull(drDEP_tDepAcctMst("AltID"), "String")
             ' ClearSelection runs first so that only the item matched next is left selected.
             CBOAccType.ClearSelection()
@@ -349,7 +349,7 @@ Partial Class UL_FDInstCreation_View
         'This function should clear all key fields on the form
         Try
             DTXTAcctID.Text = ""
-            CType(TXTAcctID, TextBox).Text = ""
+            TXTAcctID.Text = ""
         Catch Ex As Exception
             Throw
         End Try

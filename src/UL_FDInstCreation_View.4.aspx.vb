@@ -207,9 +207,9 @@ Partial Class UL_FDInstCreation_View
         Try
 
             Session("Img_Purpose") = "A"
-            Session("Img_BrID") = CType(TXTBrID, TextBox).Text
+            Session("Img_BrID") = TXTBrID.Text
             Session("Img_PrdID") = LBLPrdID.Text
-            Session("Img_AcctID") = CType(TXTAcctID, TextBox).Text
+            Session("Img_AcctID") = TXTAcctID.Text
             Session("Img_CusID") = VLBCusID.Text
 
             Dim StrScriptString As String

@@ -126,13 +126,9 @@ Partial Public Class UL_FDInstCreation_View
         'this procedure will create dataset that contains dataset
 
         Dim objDSet As New DataSet
-        Dim IntCount As Integer
-        Dim ILoop As Integer
         Dim StrPgId As String
         Dim StrFnlXml As String
         Dim ObjXmlDoc As New XmlDocument
-        Dim mdatetime As DateTime
-        Dim mtimespn As TimeSpan
         Dim dtDate As DateTime
         Dim IntCounter As Integer
         Dim tmpChildCount As Integer

@@ -171,7 +171,6 @@ Partial Public Class UL_FDInstCreation_View
     Public Function FnRtnColValue(ByVal ItemName As String) As String
         Try
             FnRtnColValue = ""
-            Dim StrOutPut As String
             Dim i As Integer
             Dim cnt, start As Integer
             If Not IsNothing(ColnEntVar) Then
@@ -179,8 +178,7 @@ Partial Public Class UL_FDInstCreation_View
                 start = 0
                 For i = start To cnt
                     If ColnEntVar(i).Item("NAME") = ItemName Then
-                        StrOutPut = ColnEntVar(i).Item("INNERTEXT")
-                        FnRtnColValue = StrOutPut
+                        FnRtnColValue = ColnEntVar(i).Item("INNERTEXT")
                         Exit For
                     End If
                 Next
@@ -373,12 +371,10 @@ Partial Public Class UL_FDInstCreation_View
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim strvalue() As String = New String(2) {}
             Dim StrUnqId As String
 
             StrUnqId = Session("UNQID")
-            strvalue = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
-            Return strvalue
+            Return objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -481,11 +481,11 @@ Partial Public Class UL_FDInstCreation_View
             For IntLoop = 3 To ArrKeys.Length - 1
                 Select Case IntLoop
                     Case 3
-                        TXTBrID.Text = ArrKeys(3).ToString
+                        TXTBrID.Text = ArrKeys(3)
                     Case 4
-                        LBLPrdID.Text = ArrKeys(4).ToString
+                        LBLPrdID.Text = ArrKeys(4)
                     Case 5
-                        TXTAcctID.Text = ArrKeys(5).ToString
+                        TXTAcctID.Text = ArrKeys(5)
                 End Select
             Next
             If ArrKeys.Length > 2 Then

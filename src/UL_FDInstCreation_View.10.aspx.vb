@@ -194,7 +194,7 @@ Partial Public Class UL_FDInstCreation_View
     Function ProcAsgnKeyFldValToSes()
         Try
             Dim StrScrId As String
-            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             ' This starts the value and replaces anything stored under the same key by an earlier
             ' call.
             Session(StrScrId + "CALLED") = StrScrId + StrSeperator

@@ -61,7 +61,7 @@ Partial Public Class UL_FDInstCreation_View
             ' Element 0 of the result is "-1" when the menu is allowed. Otherwise element 1
             ' carries the message. The timestamp is the formatted date, two spaces, then the time
             ' of day.
-            RetSecurity = objSecurity.FuncisMnuValid(Session("UNQID"), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), CStr(Session("evJobRole")), StrErrMsg)
+            RetSecurity = objSecurity.FuncisMnuValid(Session("UNQID"), CStr(Session("evUsrId")), FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), CStr(Session("evJobRole")), StrErrMsg)
             'If not error stop and dont process
             If RetSecurity(0) <> "-1" Then
                 'Back End Validation
@@ -121,7 +121,7 @@ Partial Public Class UL_FDInstCreation_View
                     ' its values are read into View's own all-String tables, which View writes "" into.
                     FnInitDataset()
                     For Each dtView As DataTable In dsFlds.Tables : dtView.Rows.Clear() : Next
-                    dsFlds.ReadXml(New IO.StringReader(CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "Dsflds"), DataSet).GetXml()), XmlReadMode.IgnoreSchema)
+                    dsFlds.ReadXml(New IO.StringReader(CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) + "Dsflds"), DataSet).GetXml()), XmlReadMode.IgnoreSchema)
                 End If
                 'Assigning Collection values to class variables
                 ProcAsgnEntValues()
@@ -138,7 +138,7 @@ Partial Public Class UL_FDInstCreation_View
                 objOMan.ScrXmlSchema = StrDetXmlSchema
                 ViewState("StrDetXmlSchema") = StrDetXmlSchema
                 ' The audit entry is written only on first load, not on postbacks.
-                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
+                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
                 'To fill the combo while Page Load
                 FnFillcombo(CBOAccType, "AcctTyp")
                 ' All lists are filled only on first load, before any view-mode or parent action
@@ -165,7 +165,7 @@ Partial Public Class UL_FDInstCreation_View
                         Session.Remove("BtnTriggered")
                         Session.Remove("PrntIDs")
                         'Get the updated session values from the child page functions when the BtnUp is triggered from parent screen.
-                        Dim EvPrntToolBarAction As String = CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN"), String)
+                        Dim EvPrntToolBarAction As String = CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) & "PrntTlBarAXN"), String)
                         ' If the parent left no toolbar action, load stops here, so the
                         ' collections and dataset are not written back at the end of this method
                         ' on this request.
@@ -179,10 +179,10 @@ Partial Public Class UL_FDInstCreation_View
                         ' The page-tagged dataset is copied into the shared "Dsflds" slot for the
                         ' steps below. It is read back into dsFlds and the slot removed
                         ' afterwards, so the slot holds it only within this block.
-                        Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "Dsflds")
+                        Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) & "Dsflds")
                         FnExecuteTask(False)
                         FnRetriveFromDs()
-                        ToolTxt.Value = CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN"), String)
+                        ToolTxt.Value = CType(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) & "PrntTlBarAXN"), String)
                         FnToolbarActions(ToolTxt.Value, True)
                         ' The dataset is taken back from the shared slot after the toolbar
                         ' actions, then read again into the controls.
@@ -251,7 +251,7 @@ Partial Public Class UL_FDInstCreation_View
         Try
             Dim StrScript As String
             Dim StrPgHdnTag As String
-            StrPgHdnTag = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrPgHdnTag = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             If Not IsPostBack Then
                 ' On first load these page-tagged keys are cleared after Page_Load has already
                 ' read PrntTlBarAXN. Clearing them here means a later load does not replay the

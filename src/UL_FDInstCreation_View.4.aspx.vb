@@ -63,7 +63,7 @@ Partial Class UL_FDInstCreation_View
                 Me.ViewState("IsFromPostBack") = "False"
 
                 Dim StrScrId As String
-                StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
                 Session(StrScrId + "EntColl") = Nothing
                 Session(StrScrId + "Dsflds") = Nothing
 
@@ -261,8 +261,8 @@ Partial Class UL_FDInstCreation_View
 
         Try
 
-            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN") = ToolTxt.Value.Trim
-            Session("PrntIDs") = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "|" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) + "PrntTlBarAXN") = ToolTxt.Value.Trim
+            Session("PrntIDs") = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID) + "|" + FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             ProcAsgnKeyFldValToSes()
             FnAssignToDataset()
             FnAsgnSessionVar()
@@ -391,14 +391,14 @@ Partial Class UL_FDInstCreation_View
             'inserting the values 
 
             ColnEntVar(4) = New Collection()
-            ColnEntVar(4).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), "INNERTEXT", Nothing, Nothing)
+            ColnEntVar(4).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), "INNERTEXT", Nothing, Nothing)
             ColnEntVar(4).Add("evMnuId", "NAME", Nothing, Nothing)
 
             '7 Populating the evScrId
             'inserting the values 
 
             ColnEntVar(5) = New Collection()
-            ColnEntVar(5).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), "INNERTEXT", Nothing, Nothing)
+            ColnEntVar(5).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID), "INNERTEXT", Nothing, Nothing)
             ColnEntVar(5).Add("evScrId", "NAME", Nothing, Nothing)
 
             '8. Populating the evOprtnTag
@@ -459,7 +459,7 @@ Partial Class UL_FDInstCreation_View
             '16 Populating the evAccessRights
             'inserting the values 
             ColnEntVar(14) = New Collection()
-            ColnEntVar(14).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 4), "INNERTEXT", Nothing, Nothing)
+            ColnEntVar(14).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR), "INNERTEXT", Nothing, Nothing)
             ColnEntVar(14).Add("evAccessRights", "NAME", Nothing, Nothing)
 
             '18 Populating the evDatetime 

@@ -33,7 +33,7 @@ Partial Public Class UL_FDInstCreation_View
         Try
             ' The first argument joins field 2 of HdnPageQryStrVal, the user id and the current
             ' time of day, so it differs on every call even for the same user and screen.
-            ObjDSMenuUp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            ObjDSMenuUp = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Session("evUsrId"), Session("evJobRole"))
             If ObjDSMenuUp.Tables.Count > 0 AndAlso ObjDSMenuUp.Tables(0).Rows.Count > 0 Then
                 ' Both the table count and the row count are checked. If the first table has no
                 ' rows, nothing is done.
@@ -75,7 +75,7 @@ Partial Public Class UL_FDInstCreation_View
         Try
             ' This is the same as ProcBtnUp, but it uses the top-menu details, so the client goes
             ' straight to the top level.
-            ObjDSMenuTop = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
+            ObjDSMenuTop = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Session("evUsrId"), Session("evJobRole"))
             If ObjDSMenuTop.Tables.Count > 0 AndAlso ObjDSMenuTop.Tables(0).Rows.Count > 0 Then
                 With ObjDSMenuTop.Tables(0).Rows(0)
                     StrSave = HdnPageQryStrVal.Value
@@ -103,7 +103,7 @@ Partial Public Class UL_FDInstCreation_View
         Try
             ' Session keys are prefixed with field 2 of HdnPageQryStrVal. A stored value is found
             ' again only while that field is unchanged.
-            StrStorename = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrStorename = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             If Session(StrStorename + "EntColl") Is Nothing Then
                 Session.Add(StrStorename + "EntColl", ColnEntVar)
             Else
@@ -116,7 +116,7 @@ Partial Public Class UL_FDInstCreation_View
     Private Sub GetEntColFrmStorage()
         Dim StrStorename As String
         Try
-            StrStorename = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrStorename = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             If Not Session(StrStorename + "EntColl") Is Nothing Then
                 ' If no collection is stored under this prefix, it is rebuilt with procInitEntVar.
                 ' GetDsfldsFrmSession has no such fallback.
@@ -131,7 +131,7 @@ Partial Public Class UL_FDInstCreation_View
     Private Sub AsgnDsfldsintoSession()
         Dim StrStorename As String
         Try
-            StrStorename = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrStorename = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             If Session(StrStorename + "Dsflds") Is Nothing Then
                 Session.Add(StrStorename + "Dsflds", dsFlds)
             Else
@@ -144,7 +144,7 @@ Partial Public Class UL_FDInstCreation_View
     Private Sub GetDsfldsFrmSession()
         Dim StrStorename As String
         Try
-            StrStorename = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrStorename = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             If Not Session(StrStorename + "Dsflds") Is Nothing Then
                 ' If nothing is stored, dsFlds keeps its current value, which is Nothing at the
                 ' start of a request.

@@ -99,7 +99,7 @@ Partial Public Class UL_FDInstCreation_View
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As System.Data.DataView)
         Try
             Dim IntCount As Integer
-            Dim StrEntityType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrEntityType As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID)
             Dim xmlNList As System.Xml.XmlNodeList
             Dim xmlNode As System.Xml.XmlNode
             Dim strQuery As String
@@ -139,14 +139,14 @@ Partial Public Class UL_FDInstCreation_View
             If Request.QueryString("MID") <> "" Then
                 StrPgId = Request.QueryString("MID")
             Else
-                StrPgId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrPgId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID)
             End If
             dtDate = Now
             ' The first argument joins several values: the user id, position 2 of
             ' HdnPageQryStrVal, today's date in Global_asax.DateFormat, two spaces, and the time
             ' of day. The time of day has the default form hh:mm:ss.fffffff, for example
             ' 14:05:09.1234567.
-            objDSet = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(dtDate.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrPgId, Session("evJobRole"))
+            objDSet = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) + Format(dtDate.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrPgId, Session("evJobRole"))
 
             ' The data set name and table names become the root and row element names in GetXml:
             ' menubars and menus.
@@ -247,7 +247,7 @@ Partial Public Class UL_FDInstCreation_View
             ' to X, the branch caption is read from X_BrID. Each suffix is the label name without
             ' its L and type prefix, so LTXTBrID gives BrID. Group headers also drop GN_. A new
             ' label should keep this pattern so its key and control name line up.
-            StrBpId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrBpId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID)
             ' The second argument is a fixed English caption. All four arguments go to
             ' FnAsgnCaptn, and its result becomes the label text.
             LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Fixed Deposit", "PGCaption", objTdll.FNReadResource(StrBpId & "_PGCaption", strlang, "CAPTION"))

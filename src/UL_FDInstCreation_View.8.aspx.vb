@@ -18,14 +18,14 @@ Partial Public Class UL_FDInstCreation_View
             Dim StrAcsRts As String
 
 
-            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrSrc = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrAcsRts = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID)
+            StrSrc = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
+            StrMPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MPT)
+            StrAcsRts = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR)
 
             If ToolTxt.Value.Trim = "G" Then
                 If Not blnFrmShowMsg Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetDraft")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Format(Now().Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrSrc & "CALLED", "G")
@@ -45,7 +45,7 @@ Partial Public Class UL_FDInstCreation_View
                 End If
             ElseIf ToolTxt.Value.Trim = "H" Then
                 If Not blnFrmShowMsg Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "History")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Format(Now().Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrSrc & "CALLED", "H")
@@ -65,7 +65,7 @@ Partial Public Class UL_FDInstCreation_View
                 End If
             ElseIf ToolTxt.Value.Trim = "U" Then
                 If Not blnFrmShowMsg Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetUnauthorised")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Format(Now().Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrSrc & "CALLED", "U")
@@ -100,7 +100,7 @@ Partial Public Class UL_FDInstCreation_View
             Dim StrOldPageQryStrVal As String
             strToGO = Request.Form("txtGetIt").ToUpper
             Collvar = New Collection
-            Collvar = objUIFunctions.FnGetItCommon(strToGO, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            Collvar = objUIFunctions.FnGetItCommon(strToGO, FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID), Session("evUsrId"), Session("evJobRole"))
             If IsNothing(Collvar) Then
                 Call SetFocus("txtGetIt")
             Else

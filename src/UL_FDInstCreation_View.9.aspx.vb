@@ -27,29 +27,29 @@ Partial Public Class UL_FDInstCreation_View
             If Not Request.QueryString("MID") = "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(temp, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(temp, EnumHdnVal.MID) & "|"
             End If
             If Not Request.QueryString("SCR") = "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, 2) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, EnumHdnVal.SCRID) & "|"
             End If
             If Not Request.QueryString("MPT") = "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, 3) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, EnumHdnVal.MPT) & "|"
             End If
             'Appending the Startupscript "Tag" variable
             If Not Request.QueryString("ACR") = "" Then
                 ' The fourth part has no trailing separator, unlike the first three.
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, 4)
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, EnumHdnVal.ACR)
             End If
             ' HdnStrTag is only overwritten when the fourth part is non-empty; otherwise it keeps
             ' its previous value.
-            If Not FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) = "" Then
-                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            If Not FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR) = "" Then
+                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR)
             End If
         Catch
             Throw
@@ -120,7 +120,7 @@ Partial Public Class UL_FDInstCreation_View
     Private Function FnGetItAction()
         Try
             Dim StrScrId As String
-            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             ' Both session entries are keyed by the SCR part, and both must exist. The operation
             ' tag is set before keys are restored so that the toolbar actions triggered there see
             ' it.

@@ -87,7 +87,7 @@ Partial Class UL_FDInstCreation_Add
                 ' The remarks are stored encoded by objEncoder, so anything reading these columns
                 ' has to decode them first. objEncoder must be assigned before this runs.
                 .Item("Remarks") = objEncoder.Encode(MULRemarks.Text.ToString())
-                .Item("MULRejRemarks") = objEncoder.Encode(MULRejRemarks.Text.ToString()) 'added on 28022018
+                .Item("MULRejRemarks") = objEncoder.Encode(MULRejRemarks.Text.ToString())
 
                 ' The dates are copied as the text shown in the date controls, with no parsing
                 ' here.

@@ -96,7 +96,6 @@ Partial Public Class UL_FDInstCreation_Add
                 End If
                 ProcAsgnEntValues()
 
-                'XML CHANGE
                 Dim xmlDoc As XmlDocument
                 ' The caption XML and the dataset schema are built only on the first load. They
                 ' are kept in ViewState so postbacks restore them without rebuilding.
@@ -204,7 +203,6 @@ Partial Public Class UL_FDInstCreation_Add
 
                     FnRetriveFromDs()
 
-                    'Changes for DynToolBarChangeTo Parent
                     HdnDynTlBrChange.Value = ToolTxt.Value + "#" + HdnDynTlBrChange.Value
                     Me.ViewState("DefaultOMTask") = Me.ViewState("OMTaskGroup")
                 End If

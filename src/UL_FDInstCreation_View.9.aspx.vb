@@ -304,7 +304,7 @@ Partial Public Class UL_FDInstCreation_View
             Throw
         End Try
     End Function
-    Function FnSetToChkLst(ByVal ChkLstCtrl As CheckBoxList, ByVal SelectedItems As String, ByVal HdnCtrl As HtmlInputHidden) 'Created_Modified
+    Function FnSetToChkLst(ByVal ChkLstCtrl As CheckBoxList, ByVal SelectedItems As String, ByVal HdnCtrl As HtmlInputHidden)
         Try
             Dim ArrVal() As String
             Dim intArryLen, IntLoop, j As Integer
@@ -328,7 +328,7 @@ Partial Public Class UL_FDInstCreation_View
             Throw
         End Try
     End Function
-    Private Function FnFillChkList(ByVal ctrlName As CheckBoxList, ByVal strPurpose As String, ByVal HdnCtrl As HtmlInputHidden) 'created
+    Private Function FnFillChkList(ByVal ctrlName As CheckBoxList, ByVal strPurpose As String, ByVal HdnCtrl As HtmlInputHidden)
         Try
             Dim dsMsgs As DataSet
             Dim IntLen As Integer
@@ -451,7 +451,7 @@ Partial Public Class UL_FDInstCreation_View
     ''' Returns the selected values joined by "|" in list order, or "" when none are selected. This
     ''' is the format FnSetToChkLst reads.
     ''' </summary>
-    Public Function FnGetFromChkLst(ByVal ChkLstCtrl As CheckBoxList) As String 'Created_Modified
+    Public Function FnGetFromChkLst(ByVal ChkLstCtrl As CheckBoxList) As String
         Try
             Dim i As Integer
             Dim SelItem As String = ""

@@ -96,7 +96,6 @@ Partial Public Class UL_FDInstCreation_Add
                 End If
                 ProcAsgnEntValues()
 
-                'XML CHANGE
                 Dim xmlDoc As XmlDocument
                 ' The caption XML and the dataset schema are built only on the first load. They
                 ' are kept in ViewState so postbacks restore them without rebuilding.
@@ -131,10 +130,10 @@ Partial Public Class UL_FDInstCreation_Add
 
                 ' These controls post back on change so the server sees the new customer, nominee
                 ' and guardian ids and the account-level address choice.
-                CType(TXTCusID, TextBox).AutoPostBack = True
-                CType(TXTNominID, TextBox).AutoPostBack = True
+                TXTCusID.AutoPostBack = True
+                TXTNominID.AutoPostBack = True
                 CHKAcctLvlAddr.AutoPostBack = True
-                CType(TXTGuardID_DEP_tAcctGuardLnk, TextBox).AutoPostBack = True
+                TXTGuardID_DEP_tAcctGuardLnk.AutoPostBack = True
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
@@ -204,7 +203,6 @@ Partial Public Class UL_FDInstCreation_Add
 
                     FnRetriveFromDs()
 
-                    'Changes for DynToolBarChangeTo Parent
                     HdnDynTlBrChange.Value = ToolTxt.Value + "#" + HdnDynTlBrChange.Value
                     Me.ViewState("DefaultOMTask") = Me.ViewState("OMTaskGroup")
                 End If
@@ -221,7 +219,7 @@ Partial Public Class UL_FDInstCreation_Add
             AsgnEntColintoStorage()
             AsgnDsfldsintoSession()
             ' "N" turns off decimal entry for the deposit amount.
-            If CBool(HDNDecimalreq.Value = "N") Then
+            If HDNDecimalreq.Value = "N" Then
                 TTNDepAmt.TTTxtDecimal = Nothing
             End If
 
@@ -240,19 +238,19 @@ Partial Public Class UL_FDInstCreation_Add
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
-        Dim StrScript As String, strTaskType As String
+        Dim StrScript As String, strScrId As String
         Try
 
-            strTaskType = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' On a first load, the parent toolbar action and CALLED keys for this task are removed
             ' once Page_Load has used them, so a later first load of the same task does not replay
             ' them.
             If Not IsPostBack Then
-                If Not Session(strTaskType + "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove((strTaskType + "PrntTlBarAXN"))
+                If Not Session(strScrId + "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove((strScrId + "PrntTlBarAXN"))
                 End If
-                If Not Session(strTaskType + "CALLED") Is Nothing Then
-                    Session.Remove((strTaskType + "CALLED"))
+                If Not Session(strScrId + "CALLED") Is Nothing Then
+                    Session.Remove((strScrId + "CALLED"))
                 End If
             End If
             ' The task runs here only if nothing registered an "ExecuteTask" script earlier in the
@@ -389,10 +387,10 @@ Partial Public Class UL_FDInstCreation_Add
                     Session("BtnTriggered") = "BtnUp"
                 End If
                 Me.ViewState("IsFromPostBack") = "False"
-                Dim ParentPageName As String
-                ParentPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(ParentPageName + "EntColl") = Nothing
-                Session(ParentPageName + "Dsflds") = Nothing
+                Dim strScrId As String
+                strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(strScrId + "EntColl") = Nothing
+                Session(strScrId + "Dsflds") = Nothing
                 Exit Sub
             ElseIf IsNothing(Me.ViewState("IsFromEvent")) = False Then
                 Result = Me.ViewState("IsFromEvent").Split("#")

@@ -40,12 +40,12 @@ Partial Class UL_FDInstCreation_View
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object,
        ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
 
-        Dim blnIsFromEvent As Boolean
+        Dim blnCancelAction As Boolean
         Dim StrErrAction As String
         Dim strarrData() As String
 
         Try
-            blnIsFromEvent = False
+            blnCancelAction = False
 
             StrErrAction = HdnErrMsgvalue.Value
 
@@ -62,10 +62,10 @@ Partial Class UL_FDInstCreation_View
                 End If
                 Me.ViewState("IsFromPostBack") = "False"
 
-                Dim StrPrntID As String
-                StrPrntID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(StrPrntID + "EntColl") = Nothing
-                Session(StrPrntID + "Dsflds") = Nothing
+                Dim StrScrId As String
+                StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
+                Session(StrScrId + "EntColl") = Nothing
+                Session(StrScrId + "Dsflds") = Nothing
 
                 Exit Sub
             Else
@@ -86,7 +86,7 @@ Partial Class UL_FDInstCreation_View
                     If ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
                             If StrErrAction = "N" Then
-                                blnIsFromEvent = True
+                                blnCancelAction = True
                             Else
                                 'moving the value from evOprtn to OprtnTag
                                 'save previous toolbar actoin and chage the toolbar to
@@ -109,7 +109,7 @@ Partial Class UL_FDInstCreation_View
                     FnRetriveFromDs()
                     ''else below, btn dis is called
 
-                    If blnIsFromEvent = True Then
+                    If blnCancelAction = True Then
                         ViewState("PreTBAction") = "Z"
                         ProcCancelAction()
                     ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then
@@ -207,9 +207,9 @@ Partial Class UL_FDInstCreation_View
         Try
 
             Session("Img_Purpose") = "A"
-            Session("Img_BrID") = CType(TXTBrID, TextBox).Text
+            Session("Img_BrID") = TXTBrID.Text
             Session("Img_PrdID") = LBLPrdID.Text
-            Session("Img_AcctID") = CType(TXTAcctID, TextBox).Text
+            Session("Img_AcctID") = TXTAcctID.Text
             Session("Img_CusID") = VLBCusID.Text
 
             Dim StrScriptString As String
@@ -261,8 +261,8 @@ Partial Class UL_FDInstCreation_View
 
         Try
 
-            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN") = ToolTxt.Value.Trim
-            Session("PrntIDs") = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) + "|" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID) + "PrntTlBarAXN") = ToolTxt.Value.Trim
+            Session("PrntIDs") = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID) + "|" + FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             ProcAsgnKeyFldValToSes()
             FnAssignToDataset()
             FnAsgnSessionVar()
@@ -293,7 +293,7 @@ Partial Class UL_FDInstCreation_View
 
     Private Sub BTNintparam_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNintparam.ServerClick
 
-        Dim evArgument As Object
+        Dim ReturnVal As Object
         Dim strValue As String
 
         Try
@@ -301,8 +301,8 @@ Partial Class UL_FDInstCreation_View
             'Associate javascript functions to client events
             BTNintparam.Attributes.Add("onclick", "fnOnProcessStart();")
 
-            evArgument = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
-            If evArgument <> "-1" Then
+            ReturnVal = FnUIEventRtnFuncs("BTNintparam", "ServerClick")
+            If ReturnVal <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNintparam"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -327,7 +327,7 @@ Partial Class UL_FDInstCreation_View
     End Sub
     Private Sub BTNRateofInt_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNRateofInt.ServerClick
 
-        Dim evArgument As Object
+        Dim ReturnVal As Object
         Dim strValue As String
 
         Try
@@ -335,8 +335,8 @@ Partial Class UL_FDInstCreation_View
             'Associate javascript functions to client events
             BTNRateofInt.Attributes.Add("onclick", "fnOnProcessStart();")
 
-            evArgument = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
-            If evArgument <> "-1" Then
+            ReturnVal = FnUIEventRtnFuncs("BTNRateofInt", "ServerClick")
+            If ReturnVal <> "-1" Then
                 ViewState("IsFromEvent") = "True#BTNRateofInt"
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
@@ -391,14 +391,14 @@ Partial Class UL_FDInstCreation_View
             'inserting the values 
 
             ColnEntVar(4) = New Collection()
-            ColnEntVar(4).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), "INNERTEXT", Nothing, Nothing)
+            ColnEntVar(4).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), "INNERTEXT", Nothing, Nothing)
             ColnEntVar(4).Add("evMnuId", "NAME", Nothing, Nothing)
 
             '7 Populating the evScrId
             'inserting the values 
 
             ColnEntVar(5) = New Collection()
-            ColnEntVar(5).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), "INNERTEXT", Nothing, Nothing)
+            ColnEntVar(5).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID), "INNERTEXT", Nothing, Nothing)
             ColnEntVar(5).Add("evScrId", "NAME", Nothing, Nothing)
 
             '8. Populating the evOprtnTag
@@ -459,7 +459,7 @@ Partial Class UL_FDInstCreation_View
             '16 Populating the evAccessRights
             'inserting the values 
             ColnEntVar(14) = New Collection()
-            ColnEntVar(14).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, 4), "INNERTEXT", Nothing, Nothing)
+            ColnEntVar(14).Add(FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR), "INNERTEXT", Nothing, Nothing)
             ColnEntVar(14).Add("evAccessRights", "NAME", Nothing, Nothing)
 
             '18 Populating the evDatetime 

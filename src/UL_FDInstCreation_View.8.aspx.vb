@@ -18,14 +18,14 @@ Partial Public Class UL_FDInstCreation_View
             Dim StrAcsRts As String
 
 
-            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            StrSrc = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            StrMPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrAcsRts = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID)
+            StrSrc = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
+            StrMPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MPT)
+            StrAcsRts = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR)
 
             If ToolTxt.Value.Trim = "G" Then
                 If Not blnFrmShowMsg Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetDraft")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Format(Now().Date, Global_asax.DateFormat), "GetDraft")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrSrc & "CALLED", "G")
@@ -45,7 +45,7 @@ Partial Public Class UL_FDInstCreation_View
                 End If
             ElseIf ToolTxt.Value.Trim = "H" Then
                 If Not blnFrmShowMsg Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "History")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Format(Now().Date, Global_asax.DateFormat), "History")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrSrc & "CALLED", "H")
@@ -65,7 +65,7 @@ Partial Public Class UL_FDInstCreation_View
                 End If
             ElseIf ToolTxt.Value.Trim = "U" Then
                 If Not blnFrmShowMsg Then
-                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetUnauthorised")
+                    objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.MID), Format(Now().Date, Global_asax.DateFormat), "GetUnauthorised")
                 End If
                 If FnRtnColValue("evOprtnTag") = "V" Then
                     Session.Add(StrSrc & "CALLED", "U")
@@ -97,16 +97,16 @@ Partial Public Class UL_FDInstCreation_View
         Try
             Dim strToGO As String
             Dim Collvar As Collection
-            Dim StrMPath As String
+            Dim StrOldPageQryStrVal As String
             strToGO = Request.Form("txtGetIt").ToUpper
             Collvar = New Collection
-            Collvar = objUIFunctions.FnGetItCommon(strToGO, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
+            Collvar = objUIFunctions.FnGetItCommon(strToGO, FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID), Session("evUsrId"), Session("evJobRole"))
             If IsNothing(Collvar) Then
                 Call SetFocus("txtGetIt")
             Else
                 Session("BtnTriggered") = "btnGetIt"
                 If Collvar("HasValues") = -1 Then
-                    StrMPath = HdnPageQryStrVal.Value
+                    StrOldPageQryStrVal = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = Collvar("MnuId") + "|"
                     HdnPageQryStrVal.Value += Collvar("ScreenId") + "|"
                     HdnPageQryStrVal.Value += Collvar("MenuPath") + "|"
@@ -132,7 +132,7 @@ Partial Public Class UL_FDInstCreation_View
                         Response.Redirect(Collvar("PageType"), False)
                     End If
 
-                    HdnPageQryStrVal.Value = StrMPath
+                    HdnPageQryStrVal.Value = StrOldPageQryStrVal
                 End If
             End If
         Catch
@@ -171,7 +171,6 @@ Partial Public Class UL_FDInstCreation_View
     Public Function FnRtnColValue(ByVal ItemName As String) As String
         Try
             FnRtnColValue = ""
-            Dim StrOutPut As String
             Dim i As Integer
             Dim cnt, start As Integer
             If Not IsNothing(ColnEntVar) Then
@@ -179,8 +178,7 @@ Partial Public Class UL_FDInstCreation_View
                 start = 0
                 For i = start To cnt
                     If ColnEntVar(i).Item("NAME") = ItemName Then
-                        StrOutPut = ColnEntVar(i).Item("INNERTEXT")
-                        FnRtnColValue = StrOutPut
+                        FnRtnColValue = ColnEntVar(i).Item("INNERTEXT")
                         Exit For
                     End If
                 Next
@@ -238,40 +236,40 @@ Partial Public Class UL_FDInstCreation_View
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrRtnErrMsg)
             Xnode = XDoc.SelectSingleNode("ERRMSG")
-            Dim StrBtnTyp As String, StrDefEvent As String, StrDefFocus As String, StrChBxText As String
+            Dim StrBtnTyp As String, StrDefFocus As String, StrDefEvent As String, StrChBxText As String
 
             If Xnode.SelectNodes("MSGBOXSET").Count > 0 Then
                 'Get Value Of Msgbox Setting
-                Call FnMsgBoxSettings(XDoc, StrBtnTyp, StrDefEvent, StrDefFocus)
+                Call FnMsgBoxSettings(XDoc, StrBtnTyp, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP" '"Success (Save/Authorize/Reject/Delete) Cases
                         StrBtnTyp = "ok"
-                        StrDefEvent = "ok"
                         StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E", "P"
                         Dim blnIS_BRExp As Boolean
                         blnIS_BRExp = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnIS_BRExp Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             StrBtnTyp = "yesno"
-                            StrDefEvent = "yes"
-                            StrDefFocus = "no"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
                             StrBtnTyp = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
                             StrChBxText = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnTyp = "yesno"
-                            StrDefEvent = "yes"
                             StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
                             StrBtnTyp = "ok"
-                            StrDefEvent = "ok"
                             StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
 
                 End Select
@@ -280,7 +278,7 @@ Partial Public Class UL_FDInstCreation_View
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 Call FnRetriveFromDs()
             Else
-                StrScript = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefEvent & "','" & StrDefFocus & "','" & StrChBxText & "');"
+                StrScript = "<SCRIPT language='javascript'>" & "FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrChBxText & "');"
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
 
                     If Me.ViewState("ScrType") <> Nothing Then
@@ -373,12 +371,10 @@ Partial Public Class UL_FDInstCreation_View
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim strvalue() As String = New String(2) {}
             Dim StrUnqId As String
 
             StrUnqId = Session("UNQID")
-            strvalue = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
-            Return strvalue
+            Return objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -27,29 +27,29 @@ Partial Public Class UL_FDInstCreation_View
             If Not Request.QueryString("MID") = "" Then
                 HdnPageQryStrVal.Value = Request.QueryString("MID") & "|"
             Else
-                HdnPageQryStrVal.Value = FnRetPageHdnVal(temp, 1) & "|"
+                HdnPageQryStrVal.Value = FnRetPageHdnVal(temp, EnumHdnVal.MID) & "|"
             End If
             If Not Request.QueryString("SCR") = "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("SCR") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, 2) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, EnumHdnVal.SCRID) & "|"
             End If
             If Not Request.QueryString("MPT") = "" Then
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("MPT") & "|"
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, 3) & "|"
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, EnumHdnVal.MPT) & "|"
             End If
             'Appending the Startupscript "Tag" variable
             If Not Request.QueryString("ACR") = "" Then
                 ' The fourth part has no trailing separator, unlike the first three.
                 HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & Request.QueryString("ACR")
             Else
-                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, 4)
+                HdnPageQryStrVal.Value = HdnPageQryStrVal.Value & FnRetPageHdnVal(temp, EnumHdnVal.ACR)
             End If
             ' HdnStrTag is only overwritten when the fourth part is non-empty; otherwise it keeps
             ' its previous value.
-            If Not FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) = "" Then
-                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            If Not FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR) = "" Then
+                HdnStrTag.Value = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.ACR)
             End If
         Catch
             Throw
@@ -119,15 +119,15 @@ Partial Public Class UL_FDInstCreation_View
     End Function
     Private Function FnGetItAction()
         Try
-            Dim UserAction As String
-            UserAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, EnumHdnVal.SCRID)
             ' Both session entries are keyed by the SCR part, and both must exist. The operation
             ' tag is set before keys are restored so that the toolbar actions triggered there see
             ' it.
-            If Not Session(UserAction & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(UserAction & "CALLED") Is Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(UserAction & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(UserAction & "CALLED"))
+            If Not Session(StrScrId & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrId & "CALLED") Is Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch
@@ -141,7 +141,7 @@ Partial Public Class UL_FDInstCreation_View
     Private Function FnOMTaskGroupsProp(dsFlds As DataSet) As String
         Try
             Dim i As Integer
-            Dim blnReadOnly, strEIEnbl, strEIVisi, BlankRw As String
+            Dim strReadOnly, strEIEnbl, strEIVisi, strClearCtl As String
             Dim CtlID, hideRow, focusToCtrl As String
             Dim JSFnCall As String
             With dsFlds.Tables("TBLOMTASK")
@@ -151,13 +151,13 @@ Partial Public Class UL_FDInstCreation_View
                         CtlID = Trim(FnChkDBNull(.Item("CTLID"), "String"))
                         strEIEnbl = LCase(Trim(FnChkDBNull(.Item("ENABLE"), "String")))
                         strEIVisi = LCase(Trim(FnChkDBNull(.Item("VISIBLE"), "String")))
-                        blnReadOnly = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
+                        strReadOnly = LCase(Trim(FnChkDBNull(.Item("READONLY"), "String")))
                         hideRow = LCase(Trim(FnChkDBNull(.Item("ROWHIDE"), "String")))
-                        BlankRw = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
+                        strClearCtl = LCase(Trim(FnChkDBNull(.Item("CLEARCTL"), "String")))
                         focusToCtrl = Trim(FnChkDBNull(.Item("FOCUSTOCTRL"), "String"))
                         If CtlID <> "" Then
 
-                            JSFnCall += "FnTaskGroupsProp('" + CtlID + "','" + strEIEnbl + "','" + strEIVisi + "','" + blnReadOnly + "','" + hideRow + "','" + BlankRw + "')" & vbCrLf
+                            JSFnCall += "FnTaskGroupsProp('" + CtlID + "','" + strEIEnbl + "','" + strEIVisi + "','" + strReadOnly + "','" + hideRow + "','" + strClearCtl + "')" & vbCrLf
 
                             'Setting focus to Control in seriality
                             If focusToCtrl <> "" Then
@@ -304,7 +304,7 @@ Partial Public Class UL_FDInstCreation_View
             Throw
         End Try
     End Function
-    Function FnSetToChkLst(ByVal ChkLstCtrl As CheckBoxList, ByVal SelectedItems As String, ByVal HdnCtrl As HtmlInputHidden) 'Created_Modified
+    Function FnSetToChkLst(ByVal ChkLstCtrl As CheckBoxList, ByVal SelectedItems As String, ByVal HdnCtrl As HtmlInputHidden)
         Try
             Dim ArrVal() As String
             Dim intArryLen, IntLoop, j As Integer
@@ -328,7 +328,7 @@ Partial Public Class UL_FDInstCreation_View
             Throw
         End Try
     End Function
-    Private Function FnFillChkList(ByVal ctrlName As CheckBoxList, ByVal strPurpose As String, ByVal HdnCtrl As HtmlInputHidden) 'created
+    Private Function FnFillChkList(ByVal ctrlName As CheckBoxList, ByVal strPurpose As String, ByVal HdnCtrl As HtmlInputHidden)
         Try
             Dim dsMsgs As DataSet
             Dim IntLen As Integer
@@ -451,7 +451,7 @@ Partial Public Class UL_FDInstCreation_View
     ''' Returns the selected values joined by "|" in list order, or "" when none are selected. This
     ''' is the format FnSetToChkLst reads.
     ''' </summary>
-    Public Function FnGetFromChkLst(ByVal ChkLstCtrl As CheckBoxList) As String 'Created_Modified
+    Public Function FnGetFromChkLst(ByVal ChkLstCtrl As CheckBoxList) As String
         Try
             Dim i As Integer
             Dim SelItem As String = ""
@@ -481,11 +481,11 @@ Partial Public Class UL_FDInstCreation_View
             For IntLoop = 3 To ArrKeys.Length - 1
                 Select Case IntLoop
                     Case 3
-                        TXTBrID.Text = ArrKeys(3).ToString
+                        TXTBrID.Text = ArrKeys(3)
                     Case 4
-                        LBLPrdID.Text = ArrKeys(4).ToString
+                        LBLPrdID.Text = ArrKeys(4)
                     Case 5
-                        TXTAcctID.Text = ArrKeys(5).ToString
+                        TXTAcctID.Text = ArrKeys(5)
                 End Select
             Next
             If ArrKeys.Length > 2 Then

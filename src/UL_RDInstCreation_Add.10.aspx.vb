@@ -76,12 +76,12 @@ Partial Public Class UL_RDInstCreation_Add
             ' The declared array is replaced by the one the business layer returns. Element 1 goes
             ' to FuncGetXMLString with the same ColnEntVar and dsFlds that built the request.
             ' Element 0 is what the caller receives.
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -94,12 +94,12 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -116,12 +116,12 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -133,12 +133,12 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -150,12 +150,12 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -167,14 +167,14 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
+            Dim StrRtnVal(1) As String
             ' This is the same sequence as the fetch methods, except the request goes to
             ' FnDeleteFrmDB.
-            FnRtnVl = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            StrRtnVal = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally

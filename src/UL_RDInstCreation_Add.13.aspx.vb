@@ -456,10 +456,10 @@ Partial Public Class UL_RDInstCreation_Add
             ' The stamp is the date in Global_asax.DateFormat, two spaces, then the time of day as
             ' hh:mm:ss with any fraction of a second.
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            Dim FnString As String
-            FnString = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
+            Dim strXmlReq As String
+            strXmlReq = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim objResultString(1) As String
-            objResultString = objOMan.FnSetToDB(FnString, blnAllowOverride)
+            objResultString = objOMan.FnSetToDB(strXmlReq, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(objResultString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnExecuteValues = objResultString(0)
             ' This must follow FuncGetXMLString, because evTaskName is read from the refreshed
@@ -479,10 +479,10 @@ Partial Public Class UL_RDInstCreation_Add
         Try
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
-            Dim FnString As String
-            FnString = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
+            Dim strXmlReq As String
+            strXmlReq = objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)
             Dim objResultString(1) As String
-            objResultString = objOMan.FnSetToDB(FnString, blnAllowOverride)
+            objResultString = objOMan.FnSetToDB(strXmlReq, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(objResultString(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnPrintValues = objResultString(0)
             FnExecuteTask(False)
@@ -569,17 +569,17 @@ Partial Public Class UL_RDInstCreation_Add
             ' dsFlds, so it holds what the back end just returned. It is also kept in ViewState
             ' for later postbacks.
             ViewState("ScrTaskName") = CStr(FnRtnColValue("evTaskName"))
-            Dim REmsg As String
+            Dim strScriptBlock As String
             If ViewState("ScrTaskName") <> "" Then
-                REmsg = "<SCRIPT language='javascript'>" _
+                strScriptBlock = "<SCRIPT language='javascript'>" _
                 & FnSplitTaskGrp(CStr(ViewState("ScrTaskName")), "FnExecuteTasks") _
                         & "</SCRIPT>"
                 ' A startup script is registered only once per key in each response. Separate keys
                 ' for the IsFromPB and normal cases let both scripts reach the same page.
                 If IsFromPB = False Then
-                    RegisterStartupScript("ExecuteTask", REmsg)
+                    RegisterStartupScript("ExecuteTask", strScriptBlock)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", REmsg)
+                    RegisterStartupScript("DefaultExecuteTask", strScriptBlock)
                 End If
 
                 FnSplitTaskGrp(CStr(ViewState("ScrTaskName")), "")

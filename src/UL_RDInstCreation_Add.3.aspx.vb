@@ -282,18 +282,18 @@ Partial Public Class UL_RDInstCreation_Add
 
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
-        Dim StrScript, AXN As String
+        Dim StrScript, StrPageName As String
         Try
-            AXN = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' The parent action and CALLED keys are prefixed with slot 2 of HdnPageQryStrVal.
                 ' They are cleared after the first render, so the Up/Parent restore can read them
                 ' only once.
-                If Not (Session((AXN) & "PrntTlBarAXN") Is Nothing) Then
-                    Session.Remove((AXN) & "PrntTlBarAXN")
+                If Not (Session((StrPageName) & "PrntTlBarAXN") Is Nothing) Then
+                    Session.Remove((StrPageName) & "PrntTlBarAXN")
                 End If
-                If Not (Session((AXN) & "CALLED") Is Nothing) Then
-                    Session.Remove((AXN) & "CALLED")
+                If Not (Session((StrPageName) & "CALLED") Is Nothing) Then
+                    Session.Remove((StrPageName) & "CALLED")
                 End If
             End If
 

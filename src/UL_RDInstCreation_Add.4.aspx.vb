@@ -53,7 +53,7 @@ Partial Class UL_RDInstCreation_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         'Event Handler to process the ErrorMessage actions
         Dim blnAllowOverride As Boolean
-        Dim strPhyTB, strLogTB As String
+        Dim strErrMsgVal, strLogTB As String
         Dim strArr() As String
 
 
@@ -61,12 +61,12 @@ Partial Class UL_RDInstCreation_Add
         Try
             blnAllowOverride = False
 
-            strPhyTB = HdnErrMsgvalue.Value
+            strErrMsgVal = HdnErrMsgvalue.Value
 
             ' "Y" answered to a BRExceptions message means the user chose to override. The
             ' previous toolbar action is run again, and the hidden value is cleared so a later
             ' postback does not repeat it.
-            If strPhyTB = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
+            If strErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 ' Me.blnAllowOverride sets the page field, not the local declared above. The local
                 ' is only set in the Process branch below, so this path never triggers
                 ' ProcCancelAction.
@@ -115,7 +115,7 @@ Partial Class UL_RDInstCreation_Add
                             ' An "N" answer to a Process message on Commit cancels the action.
                             ' Otherwise, a page with child pages keeps its operation tag and falls
                             ' back to action "M".
-                            If strPhyTB = "N" Then 'Privilege Exception Message occured
+                            If strErrMsgVal = "N" Then 'Privilege Exception Message occured
                                 blnAllowOverride = True
                             ElseIf blnHasChildPage = True Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
@@ -266,19 +266,19 @@ Partial Class UL_RDInstCreation_Add
 
             Dim StrArrOpFlds() As String = FnSplit(HDNCommon.Value, "|")
             Dim Jval As Integer
-            Dim StrExlArg As String = "FnOpenWindow("
+            Dim StrOpenWinCall As String = "FnOpenWindow("
             ' Each part of HDNCommon becomes one quoted, JavaScript-encoded argument. For example,
             ' "P1|Acct" gives FnOpenWindow('P1','Acct').
             For Jval = 0 To StrArrOpFlds.Length - 1
                 If Jval <> StrArrOpFlds.Length - 1 Then
-                    StrExlArg = StrExlArg & "'" & HttpUtility.JavaScriptStringEncode(StrArrOpFlds(Jval)) & "',"
+                    StrOpenWinCall = StrOpenWinCall & "'" & HttpUtility.JavaScriptStringEncode(StrArrOpFlds(Jval)) & "',"
                 Else
-                    StrExlArg = StrExlArg & "'" & HttpUtility.JavaScriptStringEncode(StrArrOpFlds(Jval)) & "')"
+                    StrOpenWinCall = StrOpenWinCall & "'" & HttpUtility.JavaScriptStringEncode(StrArrOpFlds(Jval)) & "')"
                 End If
             Next
             ' Cleared so a later postback does not reopen the child page.
             HDNCommon.Value = ""
-            strscript = "<SCRIPT language='javascript'>" & StrExlArg & "</SCRIPT>"
+            strscript = "<SCRIPT language='javascript'>" & StrOpenWinCall & "</SCRIPT>"
             RegisterStartupScript("OpenChildPage", strscript)
         Catch ex As Exception
             ExceptionManager.Publish(ex)

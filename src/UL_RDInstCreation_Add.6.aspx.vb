@@ -177,12 +177,12 @@ Partial Public Class UL_RDInstCreation_Add
     '-----------------------------------------------------------
     Private Sub ProcMainPgOpenAction()
         Try
-            Dim PgMnuId, PgScrName, PgMode, PgAccRight As String
+            Dim PgMnuId, PgScrName, PgMnuPath, PgAccRight As String
             ' Fields 1 to 4 of the hidden query-string value are forwarded as MID, SCR, MPT and
             ' ACR.
             PgMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             PgScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            PgMode = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            PgMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             PgAccRight = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim retval As Object
             retval = FnRetValues()
@@ -202,9 +202,9 @@ Partial Public Class UL_RDInstCreation_Add
                 ' Passing False to Redirect lets the page finish its lifecycle instead of aborting
                 ' the thread, so code after this call still runs. The CHILD flag is appended only
                 ' for child pages.
-                Response.Redirect(StrOpenPageName & "?ACR=" & PgAccRight & "&MID=" & PgMnuId & "&SCR=" & PgScrName & "&MPT=" & PgMode & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & PgAccRight & "&MID=" & PgMnuId & "&SCR=" & PgScrName & "&MPT=" & PgMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & PgAccRight & "&MID=" & PgMnuId & "&SCR=" & PgScrName & "&MPT=" & PgMode & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & PgAccRight & "&MID=" & PgMnuId & "&SCR=" & PgScrName & "&MPT=" & PgMnuPath & "&SCRTYP=" & StrScrType, False)
             End If
 
 
@@ -338,7 +338,7 @@ Partial Public Class UL_RDInstCreation_Add
     'To implement assign captions code
     '-----------------------------------------------------------
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim lenPnl As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim intCnt As Integer
         Dim xmlCaptionNodes As XmlNodeList
         Dim xmlCtlNode As XmlNode
@@ -346,7 +346,7 @@ Partial Public Class UL_RDInstCreation_Add
 
         Try
             For intCnt = 0 To DView.Count - 1
-                strXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt).Item("Name"), (lenPnl.Length + 2)) & "']/PageCtlName"
+                strXpath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCnt).Item("Name"), (strPrefix.Length + 2)) & "']/PageCtlName"
                 xmlCtlNode = xmlDoc.SelectSingleNode(strXpath)
                 ' Controls with no matching node are skipped, and only the first PageCtlCaption
                 ' under a match is overwritten.

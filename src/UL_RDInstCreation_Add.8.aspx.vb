@@ -139,16 +139,16 @@ Partial Public Class UL_RDInstCreation_Add
     End Function
     Public Function FnChangeColValues(ByVal ItemName As String, ByVal ItemValue As String, Optional ByVal Append As Boolean = False)
         Try
-            Dim inttot As Integer = UBound(ColnEntVar) : Dim DrRow As Integer : Dim StrPrevValue
+            Dim inttot As Integer = UBound(ColnEntVar) : Dim intCnt As Integer : Dim StrPrevValue
 
-            For DrRow = 0 To inttot
-                If ColnEntVar(DrRow)("NAME") = ItemName Then
-                    StrPrevValue = ColnEntVar(DrRow)("INNERTEXT")
-                    ColnEntVar(DrRow).Remove("INNERTEXT")
+            For intCnt = 0 To inttot
+                If ColnEntVar(intCnt)("NAME") = ItemName Then
+                    StrPrevValue = ColnEntVar(intCnt)("INNERTEXT")
+                    ColnEntVar(intCnt).Remove("INNERTEXT")
                     If Append = True Then
-                        ColnEntVar(DrRow).Add(StrPrevValue + ItemValue, "INNERTEXT")
+                        ColnEntVar(intCnt).Add(StrPrevValue + ItemValue, "INNERTEXT")
                     Else
-                        ColnEntVar(DrRow).Add(ItemValue, "INNERTEXT")
+                        ColnEntVar(intCnt).Add(ItemValue, "INNERTEXT")
                     End If
                 End If
             Next
@@ -158,12 +158,12 @@ Partial Public Class UL_RDInstCreation_Add
     End Function
     Public Function FnRtnColValue(ByVal ItemName As String) As String
         Try
-            Dim inttot As Integer : Dim DrRow As Integer : FnRtnColValue = ""
+            Dim inttot As Integer : Dim intCnt As Integer : FnRtnColValue = ""
             If Not IsNothing(ColnEntVar) Then
                 inttot = UBound(ColnEntVar)
-                For DrRow = 0 To inttot
-                    If ColnEntVar(DrRow)("NAME") = ItemName Then
-                        FnRtnColValue = ColnEntVar(DrRow)("INNERTEXT")
+                For intCnt = 0 To inttot
+                    If ColnEntVar(intCnt)("NAME") = ItemName Then
+                        FnRtnColValue = ColnEntVar(intCnt)("INNERTEXT")
                         Exit Function
                     End If
                 Next
@@ -174,14 +174,14 @@ Partial Public Class UL_RDInstCreation_Add
     End Function
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Try
-            Dim child As Integer
+            Dim intMsgCnt As Integer
             Dim objXML As New XmlDocument
             objXML.XmlResolver = Nothing
             Dim objNode As XmlNode
             objXML.LoadXml(StrXML)
             objNode = objXML.SelectSingleNode("ERRMSG")
-            child = objNode.SelectNodes(MsgType).Count
-            If child > 0 Then FnIsMsgTypeExist = True
+            intMsgCnt = objNode.SelectNodes(MsgType).Count
+            If intMsgCnt > 0 Then FnIsMsgTypeExist = True
         Catch Exp As Exception
             Throw
         End Try
@@ -274,8 +274,8 @@ Partial Public Class UL_RDInstCreation_Add
             Dim objxmldoc As New xmldocument
             objxmldoc.XmlResolver = Nothing
             objxmldoc.LoadXml(XMLStr)
-            Dim rt As XmlElement = CType(objxmldoc.GetElementsByTagName(TagName).Item(0), XmlElement)
-            rt.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
+            Dim xmlElem As XmlElement = CType(objxmldoc.GetElementsByTagName(TagName).Item(0), XmlElement)
+            xmlElem.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") + value
             Return (objxmldoc.InnerXml)
         Catch Exp As Exception
             Throw
@@ -286,9 +286,9 @@ Partial Public Class UL_RDInstCreation_Add
             Dim objxmldoc As New xmldocument
             objxmldoc.XmlResolver = Nothing
             objxmldoc.LoadXml(Str)
-            Dim rt As XmlNodeList
-            rt = objxmldoc.GetElementsByTagName(TagName)
-            If rt.Count > 0 Then Return rt(0).InnerXml Else Return ""
+            Dim xmlNodLst As XmlNodeList
+            xmlNodLst = objxmldoc.GetElementsByTagName(TagName)
+            If xmlNodLst.Count > 0 Then Return xmlNodLst(0).InnerXml Else Return ""
         Catch Exp As Exception
             Throw
         End Try
@@ -309,8 +309,8 @@ Partial Public Class UL_RDInstCreation_Add
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
             Dim ArrID(2) As String
-            Dim UsrId As String = Session("UNQID")
-            ArrID = objUIFunctions.FnGetUnAuthorizedId(UsrId, ScrId, KeyFields)
+            Dim StrUnqId As String = Session("UNQID")
+            ArrID = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
             FnGetUnAuthorizedId = ArrID
         Catch Exp As Exception
             Throw

@@ -458,7 +458,7 @@ Partial Public Class UL_RDInstCreation_Add
         Try
             HdnCtrl.Value = SelectedItems
             Dim SelectedItmArr() As String = Split(SelectedItems, "|")
-            Dim member As Integer
+            Dim intCnt As Integer
             Dim intI As Integer
             Dim intDlListCount As Integer, intLstCount As Integer
             ' Earlier checks are cleared first, so items not listed end up unchecked. Values must
@@ -468,9 +468,9 @@ Partial Public Class UL_RDInstCreation_Add
             intDlListCount = SelectedItmArr.Length - 1
             intLstCount = ChkLstCtrl.Items.Count - 1
             ' "C1|C3" checks the items whose values are C1 and C3.
-            For member = 0 To intDlListCount
+            For intCnt = 0 To intDlListCount
                 For intI = 0 To intLstCount
-                    If SelectedItmArr(member) = ChkLstCtrl.Items(intI).Value Then
+                    If SelectedItmArr(intCnt) = ChkLstCtrl.Items(intI).Value Then
                         ChkLstCtrl.Items(intI).Selected = True
                         Exit For
                     End If
@@ -653,18 +653,18 @@ Partial Public Class UL_RDInstCreation_Add
 #Region "Fn_GetFromChkLst"
     Public Function FnGetFromChkLst(ByVal ChkLstCtrl As CheckBoxList) As String
         Try
-            Dim member As Integer
+            Dim intCnt As Integer
             Dim strVal As String
             strVal = ""
             ' Selected values are joined with "|" in list order, the format FnSetToChkLst reads
             ' back. For example, items A, B, C with A and C checked give "A|C"; nothing checked
             ' gives "".
-            For member = 0 To ChkLstCtrl.Items.Count - 1
-                If ChkLstCtrl.Items(member).Selected Then
+            For intCnt = 0 To ChkLstCtrl.Items.Count - 1
+                If ChkLstCtrl.Items(intCnt).Selected Then
                     If Trim(strVal) = "" Then
-                        strVal = ChkLstCtrl.Items(member).Value
+                        strVal = ChkLstCtrl.Items(intCnt).Value
                     Else
-                        strVal = Trim(strVal) & "|" & ChkLstCtrl.Items(member).Value
+                        strVal = Trim(strVal) & "|" & ChkLstCtrl.Items(intCnt).Value
                     End If
                 End If
             Next

@@ -496,17 +496,17 @@ Partial Public Class UL_RDInstCreation_View
     ''' </summary>
     Private Function FnSplitTaskGrp(ByVal Value As String, ByVal FnName As String) As String
         Try
-            Dim strstr As String
+            Dim strScript As String
             ' Split always yields at least one element, so a value without "|" is a single task.
             ' "A||B" yields an empty middle task that is still passed on.
             Dim arrTask() As String = Split(Value, "|")
             Dim Len As Integer = arrTask.Length - 1
             For i As Integer = 0 To Len
                 ' With a non-empty FnName nothing runs here and only the script text is returned.
-                ' With an empty FnName strstr is never set, so the return is Nothing.
-                If FnName <> "" Then strstr = strstr & FnName & "('" & arrTask(i) & "');" Else FnExeCuteServerTasks(arrTask(i))
+                ' With an empty FnName strScript is never set, so the return is Nothing.
+                If FnName <> "" Then strScript = strScript & FnName & "('" & arrTask(i) & "');" Else FnExeCuteServerTasks(arrTask(i))
             Next
-            Return strstr
+            Return strScript
         Catch
             Throw
         End Try

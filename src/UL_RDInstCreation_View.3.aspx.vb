@@ -64,8 +64,8 @@ Partial Public Class UL_RDInstCreation_View
             ' Rights are checked on every request, not just the first. Element 0 of the result is
             ' "-1" when access is allowed; any other value stops the page, and element 1 holds the
             ' message to show.
-            Dim StrMnuItmNme() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
-            If StrMnuItmNme(0) <> "-1" Then
+            Dim StrMnuVld() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            If StrMnuVld(0) <> "-1" Then
                 ' The first denial shows the message and sets this flag; a later pass that finds
                 ' the flag set returns to the parent instead of showing the message again.
                 If Me.ViewState.Item("IsFromPostBack") = "True" Then
@@ -73,7 +73,7 @@ Partial Public Class UL_RDInstCreation_View
                     Exit Sub
                 Else
                     Me.ViewState.Item("IsFromPostBack") = "True"
-                    StrRtnErrMsg = StrMnuItmNme(1)
+                    StrRtnErrMsg = StrMnuVld(1)
                     FnShowMsgPage("PB", False)
                     Exit Sub
                 End If
@@ -375,16 +375,16 @@ Partial Public Class UL_RDInstCreation_View
 #Region "Hidden Error Message Button Server Click"
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
-        Dim StrOperationTag As String
-        Dim StrMsgCaption As String() = Nothing
+        Dim StrErrMsgVal As String
+        Dim StrEventArr As String() = Nothing
 
         Try
-            StrOperationTag = HdnErrMsgvalue.Value
+            StrErrMsgVal = HdnErrMsgvalue.Value
 
             ' "Y" means the user confirmed the message. The previous toolbar action is run again
             ' with override allowed, and the hidden value is cleared so a later postback does not
             ' confirm again.
-            If StrOperationTag = "Y" Then
+            If StrErrMsgVal = "Y" Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", Me.ViewState.Item("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim(), True)
@@ -410,18 +410,18 @@ Partial Public Class UL_RDInstCreation_View
                     ' For example, "True#btnHidden" splits into "True" and "btnHidden", so the
                     ' flag becomes "True" and focus moves to btnHidden. A value with more than one
                     ' "#" is left unchanged.
-                    StrMsgCaption = Me.ViewState.Item("IsFromEvent").Split("#")
+                    StrEventArr = Me.ViewState.Item("IsFromEvent").Split("#")
 
-                    Select Case StrMsgCaption.Length
+                    Select Case StrEventArr.Length
                         Case 0
                             Me.ViewState.Item("IsFromEvent") = "False"
 
                         Case 1
-                            Me.ViewState.Item("IsFromEvent") = StrMsgCaption(0)
+                            Me.ViewState.Item("IsFromEvent") = StrEventArr(0)
 
                         Case 2
-                            Me.ViewState.Item("IsFromEvent") = StrMsgCaption(0)
-                            SetFocus(StrMsgCaption(1))
+                            Me.ViewState.Item("IsFromEvent") = StrEventArr(0)
+                            SetFocus(StrEventArr(1))
 
                     End Select
                 End If

@@ -312,7 +312,7 @@ Partial Public Class UL_RDInstCreation_View
     Private Sub ProcBtnUp()
         Try
             Dim dsMnuDtl As New DataSet
-            Dim StrLink, StrFinalLnk, StrCommand, StrFnOpenType, strFnName As String
+            Dim StrLink, StrFinalLnk, StrCommand, StrMnuType, StrPageHidVal As String
 
             dsMnuDtl = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
@@ -320,7 +320,7 @@ Partial Public Class UL_RDInstCreation_View
                 Dim DrMnu As DataRow
                 DrMnu = dsMnuDtl.Tables(0).Rows(0)
 
-                strFnName = HdnPageQryStrVal.Value
+                StrPageHidVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(DrMnu.Item("MId"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("ScrId"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("MenuPath"), "String").Trim + "|"
@@ -328,13 +328,13 @@ Partial Public Class UL_RDInstCreation_View
 
                 StrLink = FnChkDBNull(DrMnu.Item("link"), "String").Trim
 
-                StrFnOpenType = FnChkDBNull(DrMnu.Item("MnuType"), "String").Trim
-                If StrFnOpenType = "M" Then
+                StrMnuType = FnChkDBNull(DrMnu.Item("MnuType"), "String").Trim
+                If StrMnuType = "M" Then
                     StrFinalLnk = StrLink
                 Else
                     StrFinalLnk = StrLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strFnName
+                HdnPageQryStrVal.Value = StrPageHidVal
                 DrMnu = Nothing
 
                 StrCommand = "<SCRIPT language='javascript'>FnLinkUp('" & StrFinalLnk & "')</SCRIPT>"
@@ -348,7 +348,7 @@ Partial Public Class UL_RDInstCreation_View
     Private Sub ProcBtnClose()
         Try
             Dim dsMnuDtl As New DataSet
-            Dim StrLink, StrFinalLnk, StrCommand, StrFnOpenType, strFnName As String
+            Dim StrLink, StrFinalLnk, StrCommand, StrMnuType, StrPageHidVal As String
 
             dsMnuDtl = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
@@ -356,7 +356,7 @@ Partial Public Class UL_RDInstCreation_View
                 Dim DrMnu As DataRow
                 DrMnu = dsMnuDtl.Tables(0).Rows(0)
 
-                strFnName = HdnPageQryStrVal.Value
+                StrPageHidVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(DrMnu.Item("MId"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("ScrId"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(DrMnu.Item("MenuPath"), "String").Trim + "|"
@@ -364,13 +364,13 @@ Partial Public Class UL_RDInstCreation_View
 
                 StrLink = FnChkDBNull(DrMnu.Item("link"), "String").Trim
 
-                StrFnOpenType = FnChkDBNull(DrMnu.Item("MnuType"), "String").Trim
-                If StrFnOpenType = "M" Then
+                StrMnuType = FnChkDBNull(DrMnu.Item("MnuType"), "String").Trim
+                If StrMnuType = "M" Then
                     StrFinalLnk = StrLink
                 Else
                     StrFinalLnk = StrLink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
-                HdnPageQryStrVal.Value = strFnName
+                HdnPageQryStrVal.Value = StrPageHidVal
                 DrMnu = Nothing
 
                 StrCommand = "<SCRIPT language='javascript'>FnLinkUp('" & StrFinalLnk & "')</SCRIPT>"

@@ -546,7 +546,7 @@ Partial Public Class UL_RDInstCreation_View
             Dim strMenuID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim strPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim strAction As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim strAccRight As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Dim ObjRetVal
             ObjRetVal = FnRetValues()
 
@@ -566,9 +566,9 @@ Partial Public Class UL_RDInstCreation_View
             If IsChildPage Then
                 ' The False argument stops the response from ending here. The rest of this request
                 ' still runs, so the ViewState and session values set above still apply.
-                Response.Redirect(StrOpenPageName & "?ACR=" & strAction & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strPath & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strAccRight & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strPath & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & strAction & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strPath, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strAccRight & "&MID=" & strMenuID & "&SCR=" & strScrID & "&MPT=" & strPath, False)
             End If
         Catch
             Throw
@@ -720,10 +720,10 @@ Partial Public Class UL_RDInstCreation_View
             Dim xmlNodeList As XmlNodeList
             Dim xmlNode As XmlNode
             Dim StrXSLNodePath As String
-            Dim pfxLen As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For i As Integer = 0 To DView.Count - 1
-                StrXSLNodePath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), pfxLen.Length + 2) & "']/PageCtlName"
+                StrXSLNodePath = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(i).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 xmlNode = xmlDoc.SelectSingleNode(StrXSLNodePath)
 
                 ' A view row with no matching control node is skipped, and only the first

@@ -101,8 +101,8 @@ Partial Public Class UL_RDInstCreation_View
         Try
             ' All four values are read by position from the pipe-separated HdnPageQryStrVal, the
             ' same field FnGetIt rebuilds, and all four go into the redirect query string.
-            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            Dim strScrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim strMnuPth As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim strAcsRts As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
@@ -120,7 +120,7 @@ Partial Public Class UL_RDInstCreation_View
                     ' Session.Add replaces an existing value, so the latest toolbar action wins.
                     ' The key is field 2 of HdnPageQryStrVal plus "CALLED", the same form FnGetIt
                     ' writes under ScreenId.
-                    Session.Add(strScrAcr & "CALLED", "G")
+                    Session.Add(strScrId & "CALLED", "G")
                     ' The tag is changed before AsgnEntColintoStorage, so the stored columns
                     ' already carry the new mode.
                     FnChangeColValues("evOprtnTag", "G")
@@ -135,11 +135,11 @@ Partial Public Class UL_RDInstCreation_View
                     If IsChildPage Then
                         ' Redirect with False does not end the response, so the method still runs
                         ' on to its end after this call.
-                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strScrId + "&SCR=" + strScrAcr + "&MPT=" + strMnuPth + "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMnuPth + "&CHILD=YES", False)
 
                     Else
 
-                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strScrId + "&SCR=" + strScrAcr + "&MPT=" + strMnuPth, False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMnuPth, False)
                     End If
 
 
@@ -167,7 +167,7 @@ Partial Public Class UL_RDInstCreation_View
                 If Not blnFrmShowMsg Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "History")
                 ' Same flow as the draft branch, with "H" as both the marker and the tag.
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strScrAcr & "CALLED", "H")
+                    Session.Add(strScrId & "CALLED", "H")
                     FnChangeColValues("evOprtnTag", "H")
                     '--- Store Entire Columns of the given Screen into Storage Collection 
 
@@ -179,10 +179,10 @@ Partial Public Class UL_RDInstCreation_View
 
                     If IsChildPage Then
 
-                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strScrId + "&SCR=" + strScrAcr + "&MPT=" + strMnuPth + "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMnuPth + "&CHILD=YES", False)
                     Else
 
-                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strScrId + "&SCR=" + strScrAcr + "&MPT=" + strMnuPth, False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMnuPth, False)
                     End If
 
                 Else
@@ -207,7 +207,7 @@ Partial Public Class UL_RDInstCreation_View
                 If Not blnFrmShowMsg Then objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "GetUnauthorised")
                 ' Same flow as the draft branch, with "U" as both the marker and the tag.
                 If FnRtnColValue("evOprtnTag") = "V" Then
-                    Session.Add(strScrAcr & "CALLED", "U")
+                    Session.Add(strScrId & "CALLED", "U")
                     FnChangeColValues("evOprtnTag", "U")
 
                     '--- Store Entire Columns of the given Screen into Storage Collection 
@@ -218,10 +218,10 @@ Partial Public Class UL_RDInstCreation_View
                     AsgnDsfldsintoSession()
 
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strScrId + "&SCR=" + strScrAcr + "&MPT=" + strMnuPth + "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMnuPth + "&CHILD=YES", False)
                     Else
 
-                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strScrId + "&SCR=" + strScrAcr + "&MPT=" + strMnuPth, False)
+                        Response.Redirect(StrAddPageName + "?ACR=" + strAcsRts + "&MID=" + strMnuId + "&SCR=" + strScrId + "&MPT=" + strMnuPth, False)
                     End If
                 Else
                     '--- Initialize evOprtnTag to U, That is, The Screen has to behave in Unauthorised Mode 

@@ -138,16 +138,16 @@ Partial Public Class UL_RDInstCreation_View
     End Function
 
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
-        Dim objMemStream As XmlDocument
+        Dim objXmlDoc As XmlDocument
         Dim oNodesList As XmlNodeList
         Dim objElement As XmlElement
         Try
-            objMemStream = New XmlDocument
-            objMemStream.XmlResolver = Nothing
-            objMemStream.LoadXml(XMLStr)
-            objElement = objMemStream.GetElementsByTagName(TagName).Item(0)
+            objXmlDoc = New XmlDocument
+            objXmlDoc.XmlResolver = Nothing
+            objXmlDoc.LoadXml(XMLStr)
+            objElement = objXmlDoc.GetElementsByTagName(TagName).Item(0)
             objElement.InnerXml = FnGetTagValue(XMLStr, "MSGVALUE") & value
-            FnSetTagValue = objMemStream.InnerXml
+            FnSetTagValue = objXmlDoc.InnerXml
         Catch ex As Exception
             Throw
         End Try
@@ -374,10 +374,10 @@ Partial Public Class UL_RDInstCreation_View
     Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Dim XNode As XmlNode
         Dim xNodeList As XmlNodeList
-        Dim blnsetCaptya As Boolean
+        Dim blnAssigned As Boolean
         Dim StrPath As String
         Try
-            blnsetCaptya = False
+            blnAssigned = False
             If Not (ResValue = Nothing) Then
                 StrPath = "DETAIL/Table[PageCtlName='" & StrName & "']/PageCtlName"
                 XNode = xmlDoc.SelectSingleNode(StrPath)
@@ -385,11 +385,11 @@ Partial Public Class UL_RDInstCreation_View
                     xNodeList = XNode.ParentNode.SelectNodes("PageCtlCaption")
                     If xNodeList.Count > 0 Then
                         xNodeList.Item(0).InnerText = ResValue
-                        blnsetCaptya = True
+                        blnAssigned = True
                     End If
                 End If
             End If
-            If blnsetCaptya = True Then
+            If blnAssigned = True Then
                 FnAsgnCaptn = ResValue
             Else
                 FnAsgnCaptn = strCaptn

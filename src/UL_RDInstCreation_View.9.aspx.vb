@@ -184,9 +184,9 @@ Partial Public Class UL_RDInstCreation_View
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
 
         Try
-            Dim ArySession(), StrFrmLoadFlg As String
+            Dim ArySession(), StrOprnTag As String
             Dim intI, intCnt As Integer
-            ' The layout matches what ProcAsgnKeyFldValToSes writes: 0 screen count, 1 "E", 2
+            ' The layout matches what ProcAsgnKeyFldValToSes writes: 0 screen ID, 1 "E", 2
             ' parent toolbar action, 3 BrID, 4 PrdID, 5 AcctID.
             ArySession = Split(KeyWords, StrSeperator)
             intCnt = ArySession.Length - 1
@@ -203,8 +203,8 @@ Partial Public Class UL_RDInstCreation_View
                 End Select
             Next
             If ArySession.Length > 2 Then
-                StrFrmLoadFlg = ArySession(2)
-                Select Case StrFrmLoadFlg
+                StrOprnTag = ArySession(2)
+                Select Case StrOprnTag
                     ' "C" is kept in ToolTxt, but the toolbar is set up as for "M".
                     Case "C"
                         ToolTxt.Value = ArySession(2) 'FnUnAuth manipulation 
@@ -422,19 +422,19 @@ Partial Public Class UL_RDInstCreation_View
 
     Public Function ProcAsgnKeyFldValToSes()
         Try
-            Dim strScrCount As String
+            Dim strScrID As String
             ' The value at position 2 of the hidden query-string field prefixes the session key,
             ' so each screen keeps its own entry.
-            strScrCount = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' The append order fixes the indexes that ProcRetKeyFldValFrmSes reads. Any reordering
             ' must be matched there. For example, the result is
-            ' count<sep>E<sep>action<sep>BrID<sep>PrdID<sep>AcctID.
-            Session(strScrCount & "CALLED") = strScrCount & StrSeperator
-            Session(strScrCount & "CALLED") += "E" & StrSeperator
-            Session(strScrCount & "CALLED") += Session(strScrCount & "PrntTlBarAXN") + StrSeperator
-            Session(strScrCount & "CALLED") += TXTBrID.Text.ToString() & StrSeperator 'BasicScreenFaults(090216): Changing variable name from BRNCODE to BrID
-            Session(strScrCount & "CALLED") += LBLPrdID.Text.ToString & StrSeperator
-            Session(strScrCount & "CALLED") += TXTAcctID.Text.ToString()
+            ' screenID<sep>E<sep>action<sep>BrID<sep>PrdID<sep>AcctID.
+            Session(strScrID & "CALLED") = strScrID & StrSeperator
+            Session(strScrID & "CALLED") += "E" & StrSeperator
+            Session(strScrID & "CALLED") += Session(strScrID & "PrntTlBarAXN") + StrSeperator
+            Session(strScrID & "CALLED") += TXTBrID.Text.ToString() & StrSeperator 'BasicScreenFaults(090216): Changing variable name from BRNCODE to BrID
+            Session(strScrID & "CALLED") += LBLPrdID.Text.ToString & StrSeperator
+            Session(strScrID & "CALLED") += TXTAcctID.Text.ToString()
 
         Catch ex As Exception
             Throw

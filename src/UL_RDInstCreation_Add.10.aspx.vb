@@ -16,12 +16,12 @@ Partial Public Class UL_RDInstCreation_Add
 
     Public Function FnAsgnSessionVar()
         Try
-            Session("BrID") = TXTBrID.Text.ToString
-            Session("PrdID") = LBLPrdID.Text.ToString
-            Session("AcctID") = TXTAcctID.Text.ToString
+            Session("BrID") = TXTBrID.Text
+            Session("PrdID") = LBLPrdID.Text
+            Session("AcctID") = TXTAcctID.Text
             ' SelectedItem is Nothing when the list has no items. The resulting exception is
             ' rethrown, and the session values already set above stay in place.
-            Session("AccType") = CBOAccType.SelectedItem.Value.ToString
+            Session("AccType") = CBOAccType.SelectedItem.Value
 
             ' A temporary operation tag in ViewState takes precedence over evOprtnTag. Either way
             ' only its first character is kept, and "G" is stored as "N". For example, "GEN"
@@ -193,9 +193,9 @@ Partial Public Class UL_RDInstCreation_Add
             Session(StrPgUnqKey & "CALLED") = StrPgUnqKey & StrSeperator
             Session(StrPgUnqKey & "CALLED") += "E" & StrSeperator
             Session(StrPgUnqKey & "CALLED") += Session(StrPgUnqKey & "PrntTlBarAXN") + StrSeperator
-            Session(StrPgUnqKey & "CALLED") += TXTBrID.Text.ToString & StrSeperator
-            Session(StrPgUnqKey & "CALLED") += LBLPrdID.Text.ToString & StrSeperator
-            Session(StrPgUnqKey & "CALLED") += TXTAcctID.Text.ToString
+            Session(StrPgUnqKey & "CALLED") += TXTBrID.Text & StrSeperator
+            Session(StrPgUnqKey & "CALLED") += LBLPrdID.Text & StrSeperator
+            Session(StrPgUnqKey & "CALLED") += TXTAcctID.Text
         Catch
             Throw
         End Try

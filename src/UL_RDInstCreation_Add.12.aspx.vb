@@ -28,12 +28,12 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
       End If
       drDEP_tDepAcctMst = dsFlds.Tables("DEP_tDepAcctMst").Rows(0)
       DTXTBrID.Text = FnChkDBNull(drDEP_tDepAcctMst("DBrID"), "String")
-      CType(TXTBrID, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("BrID"), "String")
+      TXTBrID.Text = FnChkDBNull(drDEP_tDepAcctMst("BrID"), "String")
       DLBLPrdID.Text = FnChkDBNull(drDEP_tDepAcctMst("DPrdID"), "String")
       LBLPrdID.Text = FnChkDBNull(drDEP_tDepAcctMst("PrdID"), "String")
       DTXTAcctID.Text = FnChkDBNull(drDEP_tDepAcctMst("DAcctID"), "String")
-      CType(TXTAcctID, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("AcctID"), "String")
-      CType(TXTAltID, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("AltID"), "String")
+      TXTAcctID.Text = FnChkDBNull(drDEP_tDepAcctMst("AcctID"), "String")
+      TXTAltID.Text = FnChkDBNull(drDEP_tDepAcctMst("AltID"), "String")
       ' Clearing first means only the item found below ends up selected. Without it, an item
       ' selected from the earlier state could stay selected alongside it.
       CBOAccType.ClearSelection()
@@ -42,34 +42,34 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
       ' rethrows. Every FindByValue call in this method works the same way.
       CBOAccType.Items.FindByValue(FnChkDBNull(drDEP_tDepAcctMst("AccType"), "String")).Selected = True
       DTXTAcctBrID.Text = FnChkDBNull(drDEP_tDepAcctMst("DAcctBrID"), "String")
-      CType(TXTAcctBrID, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("AcctBrID"), "String")
-      CType(TXTCusID, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("CusID"), "String")
+      TXTAcctBrID.Text = FnChkDBNull(drDEP_tDepAcctMst("AcctBrID"), "String")
+      TXTCusID.Text = FnChkDBNull(drDEP_tDepAcctMst("CusID"), "String")
       LBLApplntLName.Text = FnChkDBNull(drDEP_tDepAcctMst("ApplntLName"), "String")
       FnSetBlnValue(CHKAcctLvlAddr, FnChkDBNull(drDEP_tDepAcctMst("AcctLvlAddr"), "String"))
       CBOSplAcctType.ClearSelection()
       CBOSplAcctType.Items.FindByValue(FnChkDBNull(drDEP_tDepAcctMst("SplAcctType"), "String")).Selected = True
-      CType(TTNNoofAllowPersn, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("NoofAllowPersn"), "Double")
+      TTNNoofAllowPersn.Text = FnChkDBNull(drDEP_tDepAcctMst("NoofAllowPersn"), "Double")
       ' Remarks is stored in encoded form and is decoded before it is shown.
       MULRemarks.Text = objEncoder.Decode(FnChkDBNull(drDEP_tDepAcctMst("Remarks"), "String"))
       TTDDepDt.Text = FnChkDBNull(drDEP_tDepAcctMst("DepDt"), "String")
       TTDDepEffDt.Text = FnChkDBNull(drDEP_tDepAcctMst("DepEffDt"), "String")
       CBOAcctCyID.ClearSelection()
       CBOAcctCyID.Items.FindByValue(FnChkDBNull(drDEP_tDepAcctMst("AcctCyID"), "String")).Selected = True
-      CType(TTNInstallAmt, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("InstallAmt"), "Double")
-      CType(TTNPerdMnth, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("PerdMnth"), "Double")
+      TTNInstallAmt.Text = FnChkDBNull(drDEP_tDepAcctMst("InstallAmt"), "Double")
+      TTNPerdMnth.Text = FnChkDBNull(drDEP_tDepAcctMst("PerdMnth"), "Double")
       LBLDepAmt.Text = FnChkDBNull(drDEP_tDepAcctMst("DepAmt"), "String")
-      CType(TXTDDCNo, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("DDCNo"), "String")
-      CType(TXTAreaCd, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("AreaCd"), "String")
+      TXTDDCNo.Text = FnChkDBNull(drDEP_tDepAcctMst("DDCNo"), "String")
+      TXTAreaCd.Text = FnChkDBNull(drDEP_tDepAcctMst("AreaCd"), "String")
       CBOPrdSplRateID.ClearSelection()
       CBOPrdSplRateID.Items.FindByValue(FnChkDBNull(drDEP_tDepAcctMst("PrdSplRateID"), "String")).Selected = True
       CBOIntDev.ClearSelection()
       CBOIntDev.Items.FindByValue(FnChkDBNull(drDEP_tDepAcctMst("IntDev"), "String")).Selected = True
-      CType(TTNIntDevPerc, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("IntDevPerc"), "Double")
+      TTNIntDevPerc.Text = FnChkDBNull(drDEP_tDepAcctMst("IntDevPerc"), "Double")
       LBLMatDt.Text = FnChkDBNull(drDEP_tDepAcctMst("MatDt"), "String")
       LBLMatAmt.Text = FnChkDBNull(drDEP_tDepAcctMst("MatAmt"), "String")
-      CType(TXTIFSC, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("IFSCCode"), "String")
-      CType(TXTBankName, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("BankName"), "String")
-      CType(TXTBrName, TextBox).Text = FnChkDBNull(drDEP_tDepAcctMst("BrName"), "String")
+      TXTIFSC.Text = FnChkDBNull(drDEP_tDepAcctMst("IFSCCode"), "String")
+      TXTBankName.Text = FnChkDBNull(drDEP_tDepAcctMst("BankName"), "String")
+      TXTBrName.Text = FnChkDBNull(drDEP_tDepAcctMst("BrName"), "String")
       ' This only drops the local reference. The row stays in its table and in dsFlds.
       drDEP_tDepAcctMst = Nothing
 
@@ -122,9 +122,9 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
       End If
       drDEP_tAcctGuardLnk = dsFlds.Tables("DEP_tAcctGuardLnk").Rows(0)
       DTXTGuardBrID.Text = FnChkDBNull(drDEP_tAcctGuardLnk("DGuardBrID"), "String")
-      CType(TXTGuardBrID, TextBox).Text = FnChkDBNull(drDEP_tAcctGuardLnk("GuardBrID"), "String")
-      CType(TXTGuardID_DEP_tAcctGuardLnk, TextBox).Text = FnChkDBNull(drDEP_tAcctGuardLnk("GuardID_DEP_tAcctGuardLnk"), "String")
-      CType(TXTGuardnReln, TextBox).Text = FnChkDBNull(drDEP_tAcctGuardLnk("GuardnReln"), "String")
+      TXTGuardBrID.Text = FnChkDBNull(drDEP_tAcctGuardLnk("GuardBrID"), "String")
+      TXTGuardID_DEP_tAcctGuardLnk.Text = FnChkDBNull(drDEP_tAcctGuardLnk("GuardID_DEP_tAcctGuardLnk"), "String")
+      TXTGuardnReln.Text = FnChkDBNull(drDEP_tAcctGuardLnk("GuardnReln"), "String")
       drDEP_tAcctGuardLnk = Nothing
 
       Dim drDEP_tApplntNomneeDetl As DataRow
@@ -134,12 +134,12 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
       End If
       drDEP_tApplntNomneeDetl = dsFlds.Tables("DEP_tApplntNomneeDetl").Rows(0)
       DTXTNomin_BrID.Text = FnChkDBNull(drDEP_tApplntNomneeDetl("DNomin_BrID"), "String")
-      CType(TXTNomin_BrID, TextBox).Text = FnChkDBNull(drDEP_tApplntNomneeDetl("Nomin_BrID"), "String")
-      CType(TXTNominID, TextBox).Text = FnChkDBNull(drDEP_tApplntNomneeDetl("NominID"), "String")
+      TXTNomin_BrID.Text = FnChkDBNull(drDEP_tApplntNomneeDetl("Nomin_BrID"), "String")
+      TXTNominID.Text = FnChkDBNull(drDEP_tApplntNomneeDetl("NominID"), "String")
       CBOTitle_DEP_tApplntNomneeDetl.ClearSelection()
       CBOTitle_DEP_tApplntNomneeDetl.Items.FindByValue(FnChkDBNull(drDEP_tApplntNomneeDetl("Title_DEP_tApplntNomneeDetl"), "String")).Selected = True
-      CType(TXTInitial_DEP_tApplntNomneeDetl, TextBox).Text = FnChkDBNull(drDEP_tApplntNomneeDetl("Initial_DEP_tApplntNomneeDetl"), "String")
-      CType(TXTApplnLName, TextBox).Text = FnChkDBNull(drDEP_tApplntNomneeDetl("ApplnLName"), "String")
+      TXTInitial_DEP_tApplntNomneeDetl.Text = FnChkDBNull(drDEP_tApplntNomneeDetl("Initial_DEP_tApplntNomneeDetl"), "String")
+      TXTApplnLName.Text = FnChkDBNull(drDEP_tApplntNomneeDetl("ApplnLName"), "String")
       FnSetBlnValue(CHKIsMinor, FnChkDBNull(drDEP_tApplntNomneeDetl("IsMinor"), "String"))
       TTDDOB_DEP_tApplntNomneeDetl.Text = FnChkDBNull(drDEP_tApplntNomneeDetl("DOB_DEP_tApplntNomneeDetl"), "String")
       drDEP_tApplntNomneeDetl = Nothing
@@ -150,7 +150,7 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
         dsFlds.Tables("DEP_tAcctNominLnk").Rows.Add(drDEP_tAcctNominLnk)
       End If
       drDEP_tAcctNominLnk = dsFlds.Tables("DEP_tAcctNominLnk").Rows(0)
-      CType(TXTNominReln, TextBox).Text = FnChkDBNull(drDEP_tAcctNominLnk("NominReln"), "String")
+      TXTNominReln.Text = FnChkDBNull(drDEP_tAcctNominLnk("NominReln"), "String")
       drDEP_tAcctNominLnk = Nothing
 
       Dim drDEP_tNominGuardnLnk As DataRow
@@ -160,9 +160,9 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
       End If
       drDEP_tNominGuardnLnk = dsFlds.Tables("DEP_tNominGuardnLnk").Rows(0)
       DTXTGuardBr_ID.Text = FnChkDBNull(drDEP_tNominGuardnLnk("DGuardBr_ID"), "String")
-      CType(TXTGuardBr_ID, TextBox).Text = FnChkDBNull(drDEP_tNominGuardnLnk("GuardBr_ID"), "String")
-      CType(TXTGuardID_DEP_tNominGuardnLnk, TextBox).Text = FnChkDBNull(drDEP_tNominGuardnLnk("GuardID_DEP_tNominGuardnLnk"), "String")
-      CType(TXTRelnID, TextBox).Text = FnChkDBNull(drDEP_tNominGuardnLnk("RelnID"), "String")
+      TXTGuardBr_ID.Text = FnChkDBNull(drDEP_tNominGuardnLnk("GuardBr_ID"), "String")
+      TXTGuardID_DEP_tNominGuardnLnk.Text = FnChkDBNull(drDEP_tNominGuardnLnk("GuardID_DEP_tNominGuardnLnk"), "String")
+      TXTRelnID.Text = FnChkDBNull(drDEP_tNominGuardnLnk("RelnID"), "String")
       drDEP_tNominGuardnLnk = Nothing
 
       Dim drDep_tAcctCharges As DataRow
@@ -220,15 +220,15 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
   ''' </summary>
   Public Function FnClearCtls()
     Try
-      CType(TXTAltID, TextBox).Text = ""
+      TXTAltID.Text = ""
       CBOAccType.ClearSelection()
-      CType(TXTCusID, TextBox).Text = ""
+      TXTCusID.Text = ""
       LBLApplntLName.Text = ""
       LBLDOB_CUS_tCusMst.Text = ""
       FnSetBlnValue(CHKAcctLvlAddr, False)
       LBLPanNo.Text = ""
       CBOSplAcctType.ClearSelection()
-      CType(TTNNoofAllowPersn, TextBox).Text = ""
+      TTNNoofAllowPersn.Text = ""
       MULRemarks.Text = objEncoder.Decode("")
       HDNApplicantAdd.Value = ""
       HDNNomAddr.Value = ""
@@ -244,32 +244,32 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
       HDNScrMVal.Value = ""
       HDNMatReq.Value = ""
       HDNIsDDCNo.Value = ""
-      CType(TXTGuardID_DEP_tAcctGuardLnk, TextBox).Text = ""
+      TXTGuardID_DEP_tAcctGuardLnk.Text = ""
       LBLMemLName.Text = ""
-      CType(TXTGuardnReln, TextBox).Text = ""
+      TXTGuardnReln.Text = ""
       GRDNominDtls.ClearGrid()
       FnSetBlnValue(CHKIfExists, False)
-      CType(TXTNominID, TextBox).Text = ""
+      TXTNominID.Text = ""
       CBOTitle_DEP_tApplntNomneeDetl.ClearSelection()
-      CType(TXTInitial_DEP_tApplntNomneeDetl, TextBox).Text = ""
-      CType(TXTApplnLName, TextBox).Text = ""
-      CType(TXTNominReln, TextBox).Text = ""
+      TXTInitial_DEP_tApplntNomneeDetl.Text = ""
+      TXTApplnLName.Text = ""
+      TXTNominReln.Text = ""
       FnSetBlnValue(CHKIsMinor, False)
       TTDDOB_DEP_tApplntNomneeDetl.Text = ""
-      CType(TXTGuardID_DEP_tNominGuardnLnk, TextBox).Text = ""
-      CType(TXTRelnID, TextBox).Text = ""
-      CType(TTNInstallAmt, TextBox).Text = ""
-      CType(TTNPerdMnth, TextBox).Text = ""
+      TXTGuardID_DEP_tNominGuardnLnk.Text = ""
+      TXTRelnID.Text = ""
+      TTNInstallAmt.Text = ""
+      TTNPerdMnth.Text = ""
       LBLDepAmt.Text = ""
-      CType(TXTDDCNo, TextBox).Text = ""
-      CType(TXTAreaCd, TextBox).Text = ""
-      CType(TXTIFSC, TextBox).Text = ""
-      CType(TXTBankName, TextBox).Text = ""
-      CType(TXTBrName, TextBox).Text = ""
+      TXTDDCNo.Text = ""
+      TXTAreaCd.Text = ""
+      TXTIFSC.Text = ""
+      TXTBankName.Text = ""
+      TXTBrName.Text = ""
       CBOPrdSplRateID.ClearSelection()
       CKLChargeID.ClearSelection()
       CBOIntDev.ClearSelection()
-      CType(TTNIntDevPerc, TextBox).Text = ""
+      TTNIntDevPerc.Text = ""
       LBLMatDt.Text = ""
       LBLMatAmt.Text = ""
       HDN_HDU_PK_ID.Value = ""
@@ -294,7 +294,7 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
   Public Function FnClearKeyCtls()
     Try
       DTXTAcctID.Text = ""
-      CType(TXTAcctID, TextBox).Text = ""
+      TXTAcctID.Text = ""
     Catch ex As Exception
       Throw
     End Try
@@ -307,11 +307,11 @@ Partial Public Class UL_RDInstCreation_Add : Inherits System.Web.UI.Page
   Public Function FnFocusToFirstCtl()
     Try
       If IsChildPage Then
-        If CType(TXTAltID, WebControl).Enabled Then
+        If TXTAltID.Enabled Then
           SetFocus("TXTAltID")
         End If
       Else
-        If CType(TXTAltID, WebControl).Enabled Then
+        If TXTAltID.Enabled Then
           SetFocus("TXTAltID")
         End If
       End If

@@ -544,9 +544,9 @@ Partial Public Class UL_RDInstCreation_Add
                 If FnName <> "" Then
                     ' The result starts as Nothing, and & treats that as an empty string. The
                     ' first task therefore needs no special case.
-                    FnSplitTaskGrp = FnSplitTaskGrp & FnName & "('" & CStr(arrLine(i)) & "');"
+                    FnSplitTaskGrp = FnSplitTaskGrp & FnName & "('" & arrLine(i) & "');"
                 Else
-                    FnExeCuteServerTasks(CStr(arrLine(i)))
+                    FnExeCuteServerTasks(arrLine(i))
                 End If
             Next
             Exit Function
@@ -568,7 +568,7 @@ Partial Public Class UL_RDInstCreation_Add
             ' The task list is read from evTaskName after the reply XML has been loaded into
             ' dsFlds, so it holds what the back end just returned. It is also kept in ViewState
             ' for later postbacks.
-            ViewState("ScrTaskName") = CStr(FnRtnColValue("evTaskName"))
+            ViewState("ScrTaskName") = FnRtnColValue("evTaskName")
             Dim strScriptBlock As String
             If ViewState("ScrTaskName") <> "" Then
                 strScriptBlock = "<SCRIPT language='javascript'>" _

@@ -169,11 +169,11 @@ Partial Public Class UL_RDInstCreation_Add
                 FnFillcombo(Me.CBOIntDev, "IntDv")
 
                 ' Changes in these fields post back to the server.
-                CType(TXTCusID, System.Web.UI.WebControls.TextBox).AutoPostBack = True
+                TXTCusID.AutoPostBack = True
 
-                CType(TXTNominID, System.Web.UI.WebControls.TextBox).AutoPostBack = True
+                TXTNominID.AutoPostBack = True
                 CHKAcctLvlAddr.AutoPostBack = True
-                CType(TXTGuardID_DEP_tAcctGuardLnk, System.Web.UI.WebControls.TextBox).AutoPostBack = True
+                TXTGuardID_DEP_tAcctGuardLnk.AutoPostBack = True
 
                 '--------*****************This op tag is written to disable the values in Add mode according to perticular opearation(assgned in storage ,Not in session)*****************----------
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then

@@ -308,10 +308,8 @@ Partial Public Class UL_RDInstCreation_Add
     End Function
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim ArrID(2) As String
             Dim StrUnqId As String = Session("UNQID")
-            ArrID = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
-            FnGetUnAuthorizedId = ArrID
+            FnGetUnAuthorizedId = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
         Catch Exp As Exception
             Throw
         End Try

@@ -364,10 +364,8 @@ Partial Public Class UL_RDInstCreation_Add
 #Region "FnSplit"
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
         Try
-            Dim strLstStr() As String
             ' An empty Value gives a one-element array holding "", never an empty array.
-            strLstStr = Split(Value, Splitter)
-            Return strLstStr
+            Return Split(Value, Splitter)
         Catch
             Throw
         End Try
@@ -697,11 +695,11 @@ Partial Public Class UL_RDInstCreation_Add
             For intLoopCnt = 3 To intLoopCntLim
                 Select Case intLoopCnt
                     Case 3
-                        Me.TXTBrID.Text = strKeyValsArr(3).ToString
+                        Me.TXTBrID.Text = strKeyValsArr(3)
                     Case 4
-                        Me.LBLPrdID.Text = strKeyValsArr(4).ToString
+                        Me.LBLPrdID.Text = strKeyValsArr(4)
                     Case 5
-                        Me.TXTAcctID.Text = strKeyValsArr(5).ToString
+                        Me.TXTAcctID.Text = strKeyValsArr(5)
                 End Select
             Next
 

@@ -80,9 +80,9 @@ Partial Public Class UL_RDInstCreation_View
         Dim strScript As String
         Try
             Session("Img_Purpose") = "A"
-            Session("Img_BrID") = DirectCast(TXTBrID, System.Web.UI.WebControls.TextBox).Text
+            Session("Img_BrID") = TXTBrID.Text
             Session("Img_PrdID") = LBLPrdID.Text
-            Session("Img_AcctID") = DirectCast(TXTAcctID, System.Web.UI.WebControls.TextBox).Text
+            Session("Img_AcctID") = TXTAcctID.Text
             Session("Img_CusID") = VLBCusID.Text
             strScript = "<script language='javascript'>var objAdd=new Object();objAdd=window.open(""/Includes/UL_ImageDetl_Add.aspx"",'Image','height=450,fullscreen=no,width=550,status=yes,toolbar=no,menubar=no,left=50,top=25,resizable=no,location=no');</script>"
             RegisterStartupScript("Image", strScript)

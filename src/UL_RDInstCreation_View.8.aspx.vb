@@ -187,12 +187,10 @@ Partial Public Class UL_RDInstCreation_View
     End Function
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
-        Dim arrUnAuth(2) As String
         Dim UnqId As String
         Try
             UnqId = Session("UNQID")
-            arrUnAuth = objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
-            Return arrUnAuth
+            Return objUIFunctions.FnGetUnAuthorizedId(UnqId, ScrId, KeyFields)
         Catch ex As Exception
             Throw
         End Try
@@ -424,11 +422,9 @@ Partial Public Class UL_RDInstCreation_View
     End Function
 
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
-        Dim StrArr() As String
 
         Try
-            StrArr = Split(Value, Splitter)
-            Return StrArr
+            Return Split(Value, Splitter)
         Catch ex As Exception
             Throw
         End Try

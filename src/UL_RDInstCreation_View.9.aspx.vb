@@ -195,11 +195,11 @@ Partial Public Class UL_RDInstCreation_View
             For intI = 3 To intCnt  'BasicScreenFaults(090217): Index of the Session variable: Starts from 3.
                 Select Case intI
                     Case 3   'BasicScreenFaults(090217): Index of Session variable: Starts from 3.
-                        TXTBrID.Text = ArySession(3).ToString
+                        TXTBrID.Text = ArySession(3)
                     Case 4
-                        LBLPrdID.Text = ArySession(4).ToString
+                        LBLPrdID.Text = ArySession(4)
                     Case 5
-                        TXTAcctID.Text = ArySession(5).ToString
+                        TXTAcctID.Text = ArySession(5)
                 End Select
             Next
             If ArySession.Length > 2 Then
@@ -232,10 +232,10 @@ Partial Public Class UL_RDInstCreation_View
     Public Function FnAsgnSessionVar()
         Try
             ' These session keys are the hand-off of the account key to another page.
-            Session.Item("BrID") = TXTBrID.Text.ToString
-            Session.Item("PrdID") = LBLPrdID.Text.ToString
-            Session.Item("AcctID") = TXTAcctID.Text.ToString
-            Session.Item("AccType") = CBOAccType.SelectedItem.Value.ToString
+            Session.Item("BrID") = TXTBrID.Text
+            Session.Item("PrdID") = LBLPrdID.Text
+            Session.Item("AcctID") = TXTAcctID.Text
+            Session.Item("AccType") = CBOAccType.SelectedItem.Value
             ' The tag in ViewState OprtnTagTemp takes precedence over evOprtnTag. Only its first
             ' character is passed on, and a leading "G" is sent as "N".
             If ViewState("OprtnTagTemp") <> Nothing Then
@@ -432,9 +432,9 @@ Partial Public Class UL_RDInstCreation_View
             Session(strScrID & "CALLED") = strScrID & StrSeperator
             Session(strScrID & "CALLED") += "E" & StrSeperator
             Session(strScrID & "CALLED") += Session(strScrID & "PrntTlBarAXN") + StrSeperator
-            Session(strScrID & "CALLED") += TXTBrID.Text.ToString() & StrSeperator 'BasicScreenFaults(090216): Changing variable name from BRNCODE to BrID
-            Session(strScrID & "CALLED") += LBLPrdID.Text.ToString & StrSeperator
-            Session(strScrID & "CALLED") += TXTAcctID.Text.ToString()
+            Session(strScrID & "CALLED") += TXTBrID.Text & StrSeperator 'BasicScreenFaults(090216): Changing variable name from BRNCODE to BrID
+            Session(strScrID & "CALLED") += LBLPrdID.Text & StrSeperator
+            Session(strScrID & "CALLED") += TXTAcctID.Text
 
         Catch ex As Exception
             Throw

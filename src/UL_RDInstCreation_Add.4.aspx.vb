@@ -8,7 +8,6 @@ Imports System.Web.UI.HtmlControls
 Imports WELNONOFRW.FRW.TTErrorHandler
 Imports OM_DEPOSITS
 
-'Added for Version 2.0
 Imports DAL_DEPOSITS
 
 Partial Class UL_RDInstCreation_Add
@@ -255,14 +254,12 @@ Partial Class UL_RDInstCreation_Add
             Session("PrntIDs") = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "|" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ProcAsgnKeyFldValToSes()
 
-            'Adding for Version 2.0
             FnAssignToDataset()
             ' The dataset, session values, entity collection and field dataset are all put into
             ' storage here so the child page sees the current unsaved values.
             FnAsgnSessionVar()
             AsgnEntColintoStorage()
             AsgnDsfldsintoSession()
-            'Ended for Version 2.0
 
             Dim StrArrOpFlds() As String = FnSplit(HDNCommon.Value, "|")
             Dim Jval As Integer

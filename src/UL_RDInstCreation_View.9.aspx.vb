@@ -52,7 +52,6 @@ Partial Public Class UL_RDInstCreation_View
         End Try
     End Function
 
-    'BasicScreenFaults(20090205) :2
     Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
         Try
             Dim TempDs As DataSet
@@ -76,7 +75,7 @@ Partial Public Class UL_RDInstCreation_View
         End Try
     End Function
 
-    'BasicScreenFaults(090217): Writting a common Function to fill a Dropdownlist from Database.
+    'Writting a common Function to fill a Dropdownlist from Database.
     Private Function FnFillcombo(ByVal ctrlName As WebControls.DropDownList, _
                                ByVal strPurpose As String)
         Try
@@ -86,7 +85,7 @@ Partial Public Class UL_RDInstCreation_View
             Dim Row As DataRow
             Dim intV As Integer
             Dim intRCnt As Integer
-            Dim strfullvalue As String = "<Select>" 'Changed for Demonstration on 30/06/09
+            Dim strfullvalue As String = "<Select>"
             strselvalue = ""
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             dsListItem = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
@@ -192,9 +191,9 @@ Partial Public Class UL_RDInstCreation_View
             intCnt = ArySession.Length - 1
             ' Only the fields present are copied. A shorter string leaves the remaining text boxes
             ' unchanged.
-            For intI = 3 To intCnt  'BasicScreenFaults(090217): Index of the Session variable: Starts from 3.
+            For intI = 3 To intCnt  'Index of the Session variable: Starts from 3.
                 Select Case intI
-                    Case 3   'BasicScreenFaults(090217): Index of Session variable: Starts from 3.
+                    Case 3   'Index of Session variable: Starts from 3.
                         TXTBrID.Text = ArySession(3)
                     Case 4
                         LBLPrdID.Text = ArySession(4)
@@ -432,7 +431,7 @@ Partial Public Class UL_RDInstCreation_View
             Session(strScrID & "CALLED") = strScrID & StrSeperator
             Session(strScrID & "CALLED") += "E" & StrSeperator
             Session(strScrID & "CALLED") += Session(strScrID & "PrntTlBarAXN") + StrSeperator
-            Session(strScrID & "CALLED") += TXTBrID.Text & StrSeperator 'BasicScreenFaults(090216): Changing variable name from BRNCODE to BrID
+            Session(strScrID & "CALLED") += TXTBrID.Text & StrSeperator
             Session(strScrID & "CALLED") += LBLPrdID.Text & StrSeperator
             Session(strScrID & "CALLED") += TXTAcctID.Text
 

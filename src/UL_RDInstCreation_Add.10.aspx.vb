@@ -16,12 +16,12 @@ Partial Public Class UL_RDInstCreation_Add
 
     Public Function FnAsgnSessionVar()
         Try
-            Session("BrID") = TXTBrID.Text.ToString
-            Session("PrdID") = LBLPrdID.Text.ToString
-            Session("AcctID") = TXTAcctID.Text.ToString
+            Session("BrID") = TXTBrID.Text
+            Session("PrdID") = LBLPrdID.Text
+            Session("AcctID") = TXTAcctID.Text
             ' SelectedItem is Nothing when the list has no items. The resulting exception is
             ' rethrown, and the session values already set above stay in place.
-            Session("AccType") = CBOAccType.SelectedItem.Value.ToString
+            Session("AccType") = CBOAccType.SelectedItem.Value
 
             ' A temporary operation tag in ViewState takes precedence over evOprtnTag. Either way
             ' only its first character is kept, and "G" is stored as "N". For example, "GEN"
@@ -76,12 +76,12 @@ Partial Public Class UL_RDInstCreation_Add
             ' The declared array is replaced by the one the business layer returns. Element 1 goes
             ' to FuncGetXMLString with the same ColnEntVar and dsFlds that built the request.
             ' Element 0 is what the caller receives.
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -94,12 +94,12 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -116,12 +116,12 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -133,12 +133,12 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -150,12 +150,12 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
-            FnRtnVl = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            Dim StrRtnVal(1) As String
+            StrRtnVal = objOMan.FnFetchFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -167,14 +167,14 @@ Partial Public Class UL_RDInstCreation_Add
             FnAssignToDataset()
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
 
-            Dim FnRtnVl(1) As String
+            Dim StrRtnVal(1) As String
             ' This is the same sequence as the fetch methods, except the request goes to
             ' FnDeleteFrmDB.
-            FnRtnVl = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
-            objXmlMsg.FuncGetXMLString(FnRtnVl(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
+            StrRtnVal = objOMan.FnDeleteFrmDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
+            objXmlMsg.FuncGetXMLString(StrRtnVal(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
 
 
-            Return FnRtnVl(0)
+            Return StrRtnVal(0)
         Catch
             Throw
         Finally
@@ -193,9 +193,9 @@ Partial Public Class UL_RDInstCreation_Add
             Session(StrPgUnqKey & "CALLED") = StrPgUnqKey & StrSeperator
             Session(StrPgUnqKey & "CALLED") += "E" & StrSeperator
             Session(StrPgUnqKey & "CALLED") += Session(StrPgUnqKey & "PrntTlBarAXN") + StrSeperator
-            Session(StrPgUnqKey & "CALLED") += TXTBrID.Text.ToString & StrSeperator
-            Session(StrPgUnqKey & "CALLED") += LBLPrdID.Text.ToString & StrSeperator
-            Session(StrPgUnqKey & "CALLED") += TXTAcctID.Text.ToString
+            Session(StrPgUnqKey & "CALLED") += TXTBrID.Text & StrSeperator
+            Session(StrPgUnqKey & "CALLED") += LBLPrdID.Text & StrSeperator
+            Session(StrPgUnqKey & "CALLED") += TXTAcctID.Text
         Catch
             Throw
         End Try

@@ -8,7 +8,6 @@ Imports System.Web.UI.HtmlControls
 Imports WELNONOFRW.FRW.TTErrorHandler
 Imports OM_DEPOSITS
 
-'Added for Version 2.0
 Imports DAL_DEPOSITS
 
 Partial Class UL_RDInstCreation_Add
@@ -53,7 +52,7 @@ Partial Class UL_RDInstCreation_Add
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         'Event Handler to process the ErrorMessage actions
         Dim blnAllowOverride As Boolean
-        Dim strPhyTB, strLogTB As String
+        Dim strErrMsgVal, strLogTB As String
         Dim strArr() As String
 
 
@@ -61,12 +60,12 @@ Partial Class UL_RDInstCreation_Add
         Try
             blnAllowOverride = False
 
-            strPhyTB = HdnErrMsgvalue.Value
+            strErrMsgVal = HdnErrMsgvalue.Value
 
             ' "Y" answered to a BRExceptions message means the user chose to override. The
             ' previous toolbar action is run again, and the hidden value is cleared so a later
             ' postback does not repeat it.
-            If strPhyTB = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
+            If strErrMsgVal = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) = True Then
                 ' Me.blnAllowOverride sets the page field, not the local declared above. The local
                 ' is only set in the Process branch below, so this path never triggers
                 ' ProcCancelAction.
@@ -115,7 +114,7 @@ Partial Class UL_RDInstCreation_Add
                             ' An "N" answer to a Process message on Commit cancels the action.
                             ' Otherwise, a page with child pages keeps its operation tag and falls
                             ' back to action "M".
-                            If strPhyTB = "N" Then 'Privilege Exception Message occured
+                            If strErrMsgVal = "N" Then 'Privilege Exception Message occured
                                 blnAllowOverride = True
                             ElseIf blnHasChildPage = True Then
                                 ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
@@ -255,30 +254,28 @@ Partial Class UL_RDInstCreation_Add
             Session("PrntIDs") = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "|" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ProcAsgnKeyFldValToSes()
 
-            'Adding for Version 2.0
             FnAssignToDataset()
             ' The dataset, session values, entity collection and field dataset are all put into
             ' storage here so the child page sees the current unsaved values.
             FnAsgnSessionVar()
             AsgnEntColintoStorage()
             AsgnDsfldsintoSession()
-            'Ended for Version 2.0
 
             Dim StrArrOpFlds() As String = FnSplit(HDNCommon.Value, "|")
             Dim Jval As Integer
-            Dim StrExlArg As String = "FnOpenWindow("
+            Dim StrOpenWinCall As String = "FnOpenWindow("
             ' Each part of HDNCommon becomes one quoted, JavaScript-encoded argument. For example,
             ' "P1|Acct" gives FnOpenWindow('P1','Acct').
             For Jval = 0 To StrArrOpFlds.Length - 1
                 If Jval <> StrArrOpFlds.Length - 1 Then
-                    StrExlArg = StrExlArg & "'" & HttpUtility.JavaScriptStringEncode(StrArrOpFlds(Jval)) & "',"
+                    StrOpenWinCall = StrOpenWinCall & "'" & HttpUtility.JavaScriptStringEncode(StrArrOpFlds(Jval)) & "',"
                 Else
-                    StrExlArg = StrExlArg & "'" & HttpUtility.JavaScriptStringEncode(StrArrOpFlds(Jval)) & "')"
+                    StrOpenWinCall = StrOpenWinCall & "'" & HttpUtility.JavaScriptStringEncode(StrArrOpFlds(Jval)) & "')"
                 End If
             Next
             ' Cleared so a later postback does not reopen the child page.
             HDNCommon.Value = ""
-            strscript = "<SCRIPT language='javascript'>" & StrExlArg & "</SCRIPT>"
+            strscript = "<SCRIPT language='javascript'>" & StrOpenWinCall & "</SCRIPT>"
             RegisterStartupScript("OpenChildPage", strscript)
         Catch ex As Exception
             ExceptionManager.Publish(ex)

@@ -364,10 +364,8 @@ Partial Public Class UL_RDInstCreation_Add
 #Region "FnSplit"
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
         Try
-            Dim strLstStr() As String
             ' An empty Value gives a one-element array holding "", never an empty array.
-            strLstStr = Split(Value, Splitter)
-            Return strLstStr
+            Return Split(Value, Splitter)
         Catch
             Throw
         End Try
@@ -458,7 +456,7 @@ Partial Public Class UL_RDInstCreation_Add
         Try
             HdnCtrl.Value = SelectedItems
             Dim SelectedItmArr() As String = Split(SelectedItems, "|")
-            Dim member As Integer
+            Dim intCnt As Integer
             Dim intI As Integer
             Dim intDlListCount As Integer, intLstCount As Integer
             ' Earlier checks are cleared first, so items not listed end up unchecked. Values must
@@ -468,9 +466,9 @@ Partial Public Class UL_RDInstCreation_Add
             intDlListCount = SelectedItmArr.Length - 1
             intLstCount = ChkLstCtrl.Items.Count - 1
             ' "C1|C3" checks the items whose values are C1 and C3.
-            For member = 0 To intDlListCount
+            For intCnt = 0 To intDlListCount
                 For intI = 0 To intLstCount
-                    If SelectedItmArr(member) = ChkLstCtrl.Items(intI).Value Then
+                    If SelectedItmArr(intCnt) = ChkLstCtrl.Items(intI).Value Then
                         ChkLstCtrl.Items(intI).Selected = True
                         Exit For
                     End If
@@ -653,18 +651,18 @@ Partial Public Class UL_RDInstCreation_Add
 #Region "Fn_GetFromChkLst"
     Public Function FnGetFromChkLst(ByVal ChkLstCtrl As CheckBoxList) As String
         Try
-            Dim member As Integer
+            Dim intCnt As Integer
             Dim strVal As String
             strVal = ""
             ' Selected values are joined with "|" in list order, the format FnSetToChkLst reads
             ' back. For example, items A, B, C with A and C checked give "A|C"; nothing checked
             ' gives "".
-            For member = 0 To ChkLstCtrl.Items.Count - 1
-                If ChkLstCtrl.Items(member).Selected Then
+            For intCnt = 0 To ChkLstCtrl.Items.Count - 1
+                If ChkLstCtrl.Items(intCnt).Selected Then
                     If Trim(strVal) = "" Then
-                        strVal = ChkLstCtrl.Items(member).Value
+                        strVal = ChkLstCtrl.Items(intCnt).Value
                     Else
-                        strVal = Trim(strVal) & "|" & ChkLstCtrl.Items(member).Value
+                        strVal = Trim(strVal) & "|" & ChkLstCtrl.Items(intCnt).Value
                     End If
                 End If
             Next
@@ -697,11 +695,11 @@ Partial Public Class UL_RDInstCreation_Add
             For intLoopCnt = 3 To intLoopCntLim
                 Select Case intLoopCnt
                     Case 3
-                        Me.TXTBrID.Text = strKeyValsArr(3).ToString
+                        Me.TXTBrID.Text = strKeyValsArr(3)
                     Case 4
-                        Me.LBLPrdID.Text = strKeyValsArr(4).ToString
+                        Me.LBLPrdID.Text = strKeyValsArr(4)
                     Case 5
-                        Me.TXTAcctID.Text = strKeyValsArr(5).ToString
+                        Me.TXTAcctID.Text = strKeyValsArr(5)
                 End Select
             Next
 

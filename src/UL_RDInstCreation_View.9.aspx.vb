@@ -52,7 +52,6 @@ Partial Public Class UL_RDInstCreation_View
         End Try
     End Function
 
-    'BasicScreenFaults(20090205) :2
     Private Function FnChangeAttribute(ByVal HdnCtlName As String) As String
         Try
             Dim TempDs As DataSet
@@ -76,7 +75,7 @@ Partial Public Class UL_RDInstCreation_View
         End Try
     End Function
 
-    'BasicScreenFaults(090217): Writting a common Function to fill a Dropdownlist from Database.
+    'Writting a common Function to fill a Dropdownlist from Database.
     Private Function FnFillcombo(ByVal ctrlName As WebControls.DropDownList, _
                                ByVal strPurpose As String)
         Try
@@ -86,7 +85,7 @@ Partial Public Class UL_RDInstCreation_View
             Dim Row As DataRow
             Dim intV As Integer
             Dim intRCnt As Integer
-            Dim strfullvalue As String = "<Select>" 'Changed for Demonstration on 30/06/09
+            Dim strfullvalue As String = "<Select>"
             strselvalue = ""
             FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             dsListItem = objTdll.FnXMLToDS(objOMan.FnRtnListItem(strPurpose, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)), "")
@@ -184,27 +183,27 @@ Partial Public Class UL_RDInstCreation_View
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
 
         Try
-            Dim ArySession(), StrFrmLoadFlg As String
+            Dim ArySession(), StrOprnTag As String
             Dim intI, intCnt As Integer
-            ' The layout matches what ProcAsgnKeyFldValToSes writes: 0 screen count, 1 "E", 2
+            ' The layout matches what ProcAsgnKeyFldValToSes writes: 0 screen ID, 1 "E", 2
             ' parent toolbar action, 3 BrID, 4 PrdID, 5 AcctID.
             ArySession = Split(KeyWords, StrSeperator)
             intCnt = ArySession.Length - 1
             ' Only the fields present are copied. A shorter string leaves the remaining text boxes
             ' unchanged.
-            For intI = 3 To intCnt  'BasicScreenFaults(090217): Index of the Session variable: Starts from 3.
+            For intI = 3 To intCnt  'Index of the Session variable: Starts from 3.
                 Select Case intI
-                    Case 3   'BasicScreenFaults(090217): Index of Session variable: Starts from 3.
-                        TXTBrID.Text = ArySession(3).ToString
+                    Case 3   'Index of Session variable: Starts from 3.
+                        TXTBrID.Text = ArySession(3)
                     Case 4
-                        LBLPrdID.Text = ArySession(4).ToString
+                        LBLPrdID.Text = ArySession(4)
                     Case 5
-                        TXTAcctID.Text = ArySession(5).ToString
+                        TXTAcctID.Text = ArySession(5)
                 End Select
             Next
             If ArySession.Length > 2 Then
-                StrFrmLoadFlg = ArySession(2)
-                Select Case StrFrmLoadFlg
+                StrOprnTag = ArySession(2)
+                Select Case StrOprnTag
                     ' "C" is kept in ToolTxt, but the toolbar is set up as for "M".
                     Case "C"
                         ToolTxt.Value = ArySession(2) 'FnUnAuth manipulation 
@@ -232,10 +231,10 @@ Partial Public Class UL_RDInstCreation_View
     Public Function FnAsgnSessionVar()
         Try
             ' These session keys are the hand-off of the account key to another page.
-            Session.Item("BrID") = TXTBrID.Text.ToString
-            Session.Item("PrdID") = LBLPrdID.Text.ToString
-            Session.Item("AcctID") = TXTAcctID.Text.ToString
-            Session.Item("AccType") = CBOAccType.SelectedItem.Value.ToString
+            Session.Item("BrID") = TXTBrID.Text
+            Session.Item("PrdID") = LBLPrdID.Text
+            Session.Item("AcctID") = TXTAcctID.Text
+            Session.Item("AccType") = CBOAccType.SelectedItem.Value
             ' The tag in ViewState OprtnTagTemp takes precedence over evOprtnTag. Only its first
             ' character is passed on, and a leading "G" is sent as "N".
             If ViewState("OprtnTagTemp") <> Nothing Then
@@ -422,19 +421,19 @@ Partial Public Class UL_RDInstCreation_View
 
     Public Function ProcAsgnKeyFldValToSes()
         Try
-            Dim strScrCount As String
+            Dim strScrID As String
             ' The value at position 2 of the hidden query-string field prefixes the session key,
             ' so each screen keeps its own entry.
-            strScrCount = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' The append order fixes the indexes that ProcRetKeyFldValFrmSes reads. Any reordering
             ' must be matched there. For example, the result is
-            ' count<sep>E<sep>action<sep>BrID<sep>PrdID<sep>AcctID.
-            Session(strScrCount & "CALLED") = strScrCount & StrSeperator
-            Session(strScrCount & "CALLED") += "E" & StrSeperator
-            Session(strScrCount & "CALLED") += Session(strScrCount & "PrntTlBarAXN") + StrSeperator
-            Session(strScrCount & "CALLED") += TXTBrID.Text.ToString() & StrSeperator 'BasicScreenFaults(090216): Changing variable name from BRNCODE to BrID
-            Session(strScrCount & "CALLED") += LBLPrdID.Text.ToString & StrSeperator
-            Session(strScrCount & "CALLED") += TXTAcctID.Text.ToString()
+            ' screenID<sep>E<sep>action<sep>BrID<sep>PrdID<sep>AcctID.
+            Session(strScrID & "CALLED") = strScrID & StrSeperator
+            Session(strScrID & "CALLED") += "E" & StrSeperator
+            Session(strScrID & "CALLED") += Session(strScrID & "PrntTlBarAXN") + StrSeperator
+            Session(strScrID & "CALLED") += TXTBrID.Text & StrSeperator
+            Session(strScrID & "CALLED") += LBLPrdID.Text & StrSeperator
+            Session(strScrID & "CALLED") += TXTAcctID.Text
 
         Catch ex As Exception
             Throw

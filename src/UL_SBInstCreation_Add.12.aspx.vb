@@ -268,15 +268,15 @@ Partial Public Class UL_SBInstCreation_Add
     Public Function FnClearDataset()
         Try
             Dim drowPKey As DataRow
-            Dim Franch As DataRow
-            Dim HrchID As DataRow
+            Dim rowCusMst As DataRow
+            Dim rowTblCntrl As DataRow
             Dim drowOMTask As DataRow
             Dim rowTblCntrlDef As DataRow
-            Dim rowGTINwiseInstrument As DataRow
-            Dim rowDPD As DataRow
-            Dim rowIntxn As DataRow
-            Dim rowDocsRefDet As DataRow
-            Dim rowPrivBnk As DataRow
+            Dim rowAcctCharges As DataRow
+            Dim rowAcctNominLnk As DataRow
+            Dim rowNominGuardnLnk As DataRow
+            Dim rowAcctGuardLnk As DataRow
+            Dim rowNomneeDetl As DataRow
 
             If (Me.dsFlds.Tables("DEP_tDepAcctMst").Rows.Count <= 0) Then
 
@@ -319,8 +319,8 @@ Partial Public Class UL_SBInstCreation_Add
             End With
             If (Me.dsFlds.Tables("CUS_tCusMst").Rows.Count <= 0) Then
 
-                Franch = Me.dsFlds.Tables("CUS_tCusMst").NewRow
-                Me.dsFlds.Tables("CUS_tCusMst").Rows.Add(Franch)
+                rowCusMst = Me.dsFlds.Tables("CUS_tCusMst").NewRow
+                Me.dsFlds.Tables("CUS_tCusMst").Rows.Add(rowCusMst)
             End If
             With dsFlds.Tables("CUS_tCusMst").Rows(0)
                 .Item("DOB_CUS_tCusMst") = ""
@@ -330,8 +330,8 @@ Partial Public Class UL_SBInstCreation_Add
 
             If (Me.dsFlds.Tables("TBLCONTROL").Rows.Count <= 0) Then
 
-                HrchID = Me.dsFlds.Tables("TBLCONTROL").NewRow
-                Me.dsFlds.Tables("TBLCONTROL").Rows.Add(HrchID)
+                rowTblCntrl = Me.dsFlds.Tables("TBLCONTROL").NewRow
+                Me.dsFlds.Tables("TBLCONTROL").Rows.Add(rowTblCntrl)
             End If
             With dsFlds.Tables("TBLCONTROL").Rows(0)
                 .Item("ApplnAddr") = ""
@@ -360,8 +360,8 @@ Partial Public Class UL_SBInstCreation_Add
 
             If (Me.dsFlds.Tables("DEP_tAcctGuardLnk").Rows.Count <= 0) Then
 
-                rowDocsRefDet = Me.dsFlds.Tables("DEP_tAcctGuardLnk").NewRow
-                Me.dsFlds.Tables("DEP_tAcctGuardLnk").Rows.Add(rowDocsRefDet)
+                rowAcctGuardLnk = Me.dsFlds.Tables("DEP_tAcctGuardLnk").NewRow
+                Me.dsFlds.Tables("DEP_tAcctGuardLnk").Rows.Add(rowAcctGuardLnk)
             End If
             With dsFlds.Tables("DEP_tAcctGuardLnk").Rows(0)
                 .Item("DGuardBrID") = ""
@@ -372,8 +372,8 @@ Partial Public Class UL_SBInstCreation_Add
 
             If (Me.dsFlds.Tables("DEP_tApplntNomneeDetl").Rows.Count <= 0) Then
 
-                rowPrivBnk = Me.dsFlds.Tables("DEP_tApplntNomneeDetl").NewRow
-                Me.dsFlds.Tables("DEP_tApplntNomneeDetl").Rows.Add(rowPrivBnk)
+                rowNomneeDetl = Me.dsFlds.Tables("DEP_tApplntNomneeDetl").NewRow
+                Me.dsFlds.Tables("DEP_tApplntNomneeDetl").Rows.Add(rowNomneeDetl)
             End If
             With dsFlds.Tables("DEP_tApplntNomneeDetl").Rows(0)
 
@@ -391,8 +391,8 @@ Partial Public Class UL_SBInstCreation_Add
 
             If (Me.dsFlds.Tables("DEP_tAcctNominLnk").Rows.Count <= 0) Then
 
-                rowDPD = Me.dsFlds.Tables("DEP_tAcctNominLnk").NewRow
-                Me.dsFlds.Tables("DEP_tAcctNominLnk").Rows.Add(rowDPD)
+                rowAcctNominLnk = Me.dsFlds.Tables("DEP_tAcctNominLnk").NewRow
+                Me.dsFlds.Tables("DEP_tAcctNominLnk").Rows.Add(rowAcctNominLnk)
             End If
             With dsFlds.Tables("DEP_tAcctNominLnk").Rows(0)
 
@@ -402,8 +402,8 @@ Partial Public Class UL_SBInstCreation_Add
 
             If (Me.dsFlds.Tables("DEP_tNominGuardnLnk").Rows.Count <= 0) Then
 
-                rowIntxn = Me.dsFlds.Tables("DEP_tNominGuardnLnk").NewRow
-                Me.dsFlds.Tables("DEP_tNominGuardnLnk").Rows.Add(rowIntxn)
+                rowNominGuardnLnk = Me.dsFlds.Tables("DEP_tNominGuardnLnk").NewRow
+                Me.dsFlds.Tables("DEP_tNominGuardnLnk").Rows.Add(rowNominGuardnLnk)
             End If
             With dsFlds.Tables("DEP_tNominGuardnLnk").Rows(0)
                 .Item("DGuardBr_ID") = ""
@@ -416,8 +416,8 @@ Partial Public Class UL_SBInstCreation_Add
 
             If (Me.dsFlds.Tables("Dep_tAcctCharges").Rows.Count <= 0) Then
 
-                rowGTINwiseInstrument = Me.dsFlds.Tables("Dep_tAcctCharges").NewRow
-                Me.dsFlds.Tables("Dep_tAcctCharges").Rows.Add(rowGTINwiseInstrument)
+                rowAcctCharges = Me.dsFlds.Tables("Dep_tAcctCharges").NewRow
+                Me.dsFlds.Tables("Dep_tAcctCharges").Rows.Add(rowAcctCharges)
             End If
             With dsFlds.Tables("Dep_tAcctCharges").Rows(0)
 
@@ -603,7 +603,7 @@ Partial Public Class UL_SBInstCreation_Add
     End Function
 
     Public Function FnExecuteTask(Optional ByVal IsFromPB As Boolean = False) As String
-        Dim strPostFix As String
+        Dim strTaskScript As String
         Try
             ' The task name is read from the dataset as the business layer returned it. Every
             ' caller therefore runs this only after the reply has been loaded back into dsFlds.
@@ -614,15 +614,15 @@ Partial Public Class UL_SBInstCreation_Add
             If ViewState("ScrTaskName") <> "" Then
                 ' Each pipe-separated task becomes its own client call. For example, "A|B" gives
                 ' "FnExecuteTasks('A');FnExecuteTasks('B');".
-                strPostFix = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
+                strTaskScript = "<SCRIPT language='javascript'>" & FnSplitTaskGrp(ViewState("ScrTaskName"), "FnExecuteTasks") & "</SCRIPT>"
                 If Not IsFromPB Then
                     ' A startup script is registered once per key in a request. The separate
                     ' "DefaultExecuteTask" key lets a call with IsFromPB True register its script
                     ' even after an "ExecuteTask" script was registered in the same request, and
                     ' the reverse.
-                    RegisterStartupScript("ExecuteTask", strPostFix)
+                    RegisterStartupScript("ExecuteTask", strTaskScript)
                 Else
-                    RegisterStartupScript("DefaultExecuteTask", strPostFix)
+                    RegisterStartupScript("DefaultExecuteTask", strTaskScript)
                 End If
 
                 ' The same task list is then also run on the server, one task at a time. The

@@ -198,8 +198,8 @@ Partial Class UL_SBInstCreation_Add
             ' Parts 1 to 4 of the hidden query value map to MID, SCR, MPT and ACR in the redirect.
             Dim strCurrMenuID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim strCurrScreenID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim strCurrMainPgID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim strAccreditions As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim strCurrMenuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim strAccessRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             blnRetVal = FnRetValues()
             If blnRetVal <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
@@ -215,9 +215,9 @@ Partial Class UL_SBInstCreation_Add
             If IsChildPage Then
                 ' Passing False lets the rest of the page lifecycle run instead of aborting the
                 ' thread. Only child pages get CHILD=YES.
-                Response.Redirect(StrOpenPageName & "?ACR=" & strAccreditions & "&MID=" & strCurrMenuID & "&SCR=" & strCurrScreenID & "&MPT=" & strCurrMainPgID & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strAccessRights & "&MID=" & strCurrMenuID & "&SCR=" & strCurrScreenID & "&MPT=" & strCurrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & strAccreditions & "&MID=" & strCurrMenuID & "&SCR=" & strCurrScreenID & "&MPT=" & strCurrMainPgID & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & strAccessRights & "&MID=" & strCurrMenuID & "&SCR=" & strCurrScreenID & "&MPT=" & strCurrMenuPath & "&SCRTYP=" & StrScrType, False)
             End If
         Catch
             Throw

@@ -34,14 +34,14 @@ Partial Class UL_SBInstCreation_Add
             ' printing finishes.
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
 
-            Dim EventName, BlockName, ModuleID, UniqueID As String
-            ' The hidden field holds positions 1 to 4: module, block, event and unique id. They
+            Dim StrMenuPath, StrScreenID, StrMenuID, StrAccessRights As String
+            ' The hidden field holds positions 1 to 4: menu id, screen id, menu path and access rights. They
             ' are rebuilt into the ACR, MID, SCR and MPT query values on every redirect, so their
             ' order must match what the entry page parses.
-            ModuleID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
-            BlockName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            EventName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            UniqueID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            StrScreenID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            StrMenuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            StrAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
             Select Case Action
                 Case "F"
@@ -54,11 +54,11 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     ' In view mode the action is not run here. The requested letter is saved in
-                    ' session under BlockName & "CALLED", the tag is switched, and entry columns
+                    ' session under StrScreenID & "CALLED", the tag is switched, and entry columns
                     ' and dataset fields are stored before redirecting to the entry page. The
                     ' entry page reads those values back.
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "F")
+                        Session.Add(StrScreenID & "CALLED", "F")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
@@ -67,9 +67,9 @@ Partial Class UL_SBInstCreation_Add
                             ' ended. Execution continues past the Select, and the storage and
                             ' session assignment at the end runs again after the redirect is
                             ' issued.
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft and Confirm are the only actions that pass True as the third
@@ -95,14 +95,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "D")
+                        Session.Add(StrScreenID & "CALLED", "D")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -116,14 +116,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "N")
+                        Session.Add(StrScreenID & "CALLED", "N")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -142,14 +142,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "M")
+                        Session.Add(StrScreenID & "CALLED", "M")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -166,12 +166,12 @@ Partial Class UL_SBInstCreation_Add
                     ' a non-child page it redirects and exits. On a child page it falls through to
                     ' ProcBtnUp below and never sets the tag to Z or calls ProcCancelAction.
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "Z")
+                        Session.Add(StrScreenID & "CALLED", "Z")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -196,14 +196,14 @@ Partial Class UL_SBInstCreation_Add
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "Confirm")
                     End If
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "C")
+                        Session.Add(StrScreenID & "CALLED", "C")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -217,14 +217,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "A")
+                        Session.Add(StrScreenID & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -238,14 +238,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "R")
+                        Session.Add(StrScreenID & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -259,14 +259,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "L")
+                        Session.Add(StrScreenID & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear leaves the operation tag unchanged on the non-view path, so the
@@ -295,14 +295,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "H")
+                        Session.Add(StrScreenID & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -317,14 +317,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "G")
+                        Session.Add(StrScreenID & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -338,14 +338,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "U")
+                        Session.Add(StrScreenID & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -359,14 +359,14 @@ Partial Class UL_SBInstCreation_Add
                     End If
 
                     If FnRtnColValue("evOprtnTag") = "V" Then
-                        Session.Add(BlockName & "CALLED", "E")
+                        Session.Add(StrScreenID & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & UniqueID & "&MID=" & ModuleID & "&SCR=" & BlockName & "&MPT=" & EventName & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuID & "&SCR=" & StrScreenID & "&MPT=" & StrMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -15,7 +15,7 @@ Partial Public Class UL_SBInstCreation_Add
 
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim StrQryStr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMenuID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim StrParentScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             Dim StrMpt As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim StrAcr As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
@@ -39,9 +39,9 @@ Partial Public Class UL_SBInstCreation_Add
                     If IsChildPage Then
                         ' Redirect passes False, so execution continues to the end of the request
                         ' and nothing after it is skipped.
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrQryStr & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuID & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrQryStr & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuID & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     ' The tag is changed before storage so the saved field collection carries the
@@ -61,9 +61,9 @@ Partial Public Class UL_SBInstCreation_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrQryStr & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuID & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrQryStr & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuID & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H", False)
@@ -81,9 +81,9 @@ Partial Public Class UL_SBInstCreation_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrQryStr & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuID & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrQryStr & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & StrAcr & "&MID=" & StrMenuID & "&SCR=" & StrParentScrId & "&MPT=" & StrMpt & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U", False)
@@ -99,7 +99,7 @@ Partial Public Class UL_SBInstCreation_Add
 
     Private Function FnGetIt()
         Try
-            Dim StrMnuIdVal As String
+            Dim StrSavedQryStr As String
             Dim StrTxtGetItMat As String = Request.Form("txtGetIt").ToUpper
             Dim objCln As New Collection
             objCln = objUIFunctions.FnGetItCommon(StrTxtGetItMat, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
@@ -114,7 +114,7 @@ Partial Public Class UL_SBInstCreation_Add
                     ' The hidden value is rewritten with the target screen's parameters only while
                     ' this request is built. It is put back after the redirect or script is
                     ' registered, so this page keeps its own menu and screen.
-                    StrMnuIdVal = HdnPageQryStrVal.Value
+                    StrSavedQryStr = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = objCln.Item("MnuId") + "|"
                     HdnPageQryStrVal.Value += objCln.Item("ScreenId") + "|"
                     HdnPageQryStrVal.Value += objCln.Item("MenuPath") + "|"
@@ -141,7 +141,7 @@ Partial Public Class UL_SBInstCreation_Add
                     Else
                         Response.Redirect(objCln.Item("PageType"), False)
                     End If
-                    HdnPageQryStrVal.Value = StrMnuIdVal
+                    HdnPageQryStrVal.Value = StrSavedQryStr
                 End If
             End If
         Catch
@@ -392,9 +392,9 @@ Partial Public Class UL_SBInstCreation_Add
         Dim StrResult(2) As String
         Try
             'Getting The Ids 
-            Dim StrLgNm As String = Session("UNQID")
+            Dim StrUnqId As String = Session("UNQID")
             ' The key fields are looked up against the session's unique login id.
-            StrResult = objUIFunctions.FnGetUnAuthorizedId(StrLgNm, ScrId, KeyFields)
+            StrResult = objUIFunctions.FnGetUnAuthorizedId(StrUnqId, ScrId, KeyFields)
             FnGetUnAuthorizedId = StrResult
         Catch
             Throw

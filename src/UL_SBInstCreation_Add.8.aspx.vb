@@ -186,7 +186,7 @@ Partial Public Class UL_SBInstCreation_Add
     Private Function FnOMTaskGroupsProp(ByVal dsFlds As DataSet) As String
         Try
             Dim iRw As Integer
-            Dim Retqrystr As String
+            Dim StrTaskScript As String
             ' Each row with a CTLID becomes one script line. Example: CTLID "TXTAcctID" with
             ' ENABLE "N" gives FnTaskGroupsProp('TXTAcctID','n','','','','').
             For iRw = 0 To dsFlds.Tables("TBLOMTASK").Rows.Count() - 1
@@ -205,7 +205,7 @@ Partial Public Class UL_SBInstCreation_Add
 
 
                 If Not (CtrlName = "") Then
-                    Retqrystr = Retqrystr & "FnTaskGroupsProp('" & CtrlName & "','" & TaskEnable & "','" & TaskVisible & "','" & TaskReadonly & "','" & TaskRowHide & "','" & StrClearCtls & "')" & vbCrLf
+                    StrTaskScript = StrTaskScript & "FnTaskGroupsProp('" & CtrlName & "','" & TaskEnable & "','" & TaskVisible & "','" & TaskReadonly & "','" & TaskRowHide & "','" & StrClearCtls & "')" & vbCrLf
                     If Not (FocusToCtrl = "") Then
                         ' When several rows name a focus control, the last one wins.
                         ViewState("FocusToCtrl") = FocusToCtrl
@@ -215,7 +215,7 @@ Partial Public Class UL_SBInstCreation_Add
             Next
             ' With no usable rows this returns Nothing, which the caller's <> "" test treats as
             ' empty.
-            Return Retqrystr
+            Return StrTaskScript
         Catch
             Throw
         End Try
@@ -564,7 +564,7 @@ Partial Public Class UL_SBInstCreation_Add
 
     Public Function ProcRetKeyFldValFrmSes(ByVal KeyWords As String)
         Dim arrSplit() As String
-        Dim SplMsg As String
+        Dim StrAction As String
         Dim ArrCnt As Integer
         Dim J As Integer
         Const CONSBrID As Integer = 3
@@ -587,8 +587,8 @@ Partial Public Class UL_SBInstCreation_Add
                 End Select
             Next
             If arrSplit.Length > 2 Then
-                SplMsg = arrSplit(2)
-                Select Case SplMsg
+                StrAction = arrSplit(2)
+                Select Case StrAction
                     ' "C" runs the "M" toolbar action, but ToolTxt keeps "C".
                     Case "C"
                         ToolTxt.Value = arrSplit(2)

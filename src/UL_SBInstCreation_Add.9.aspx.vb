@@ -177,24 +177,24 @@ Partial Public Class UL_SBInstCreation_Add
     End Function
     ''' <summary>
     ''' Builds the key string that tells the called page where it came from. It is stored under
-    ''' the key field name plus "CALLED".
+    ''' the screen id plus "CALLED".
     ''' </summary>
     Public Function ProcAsgnKeyFldValToSes()
         Try
-            Dim StrTmpKeyFldName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            ' The parts, in order, are: key field name, "E", parent toolbar action, branch,
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            ' The parts, in order, are: screen id, "E", parent toolbar action, branch,
             ' product and account, each followed by StrSeperator except the last. For example,
-            ' with "~" as the separator and key "X", the result is "X~E~N~001~SB~123".
-            Session(StrTmpKeyFldName & "CALLED") = StrTmpKeyFldName & StrSeperator 'save the calling code
-            Session(StrTmpKeyFldName & "CALLED") += "E" & StrSeperator 'save the type of call ie whether called from event or value initialization
+            ' with "~" as the separator and screen id "X", the result is "X~E~N~001~SB~123".
+            Session(StrScrId & "CALLED") = StrScrId & StrSeperator 'save the calling code
+            Session(StrScrId & "CALLED") += "E" & StrSeperator 'save the type of call ie whether called from event or value initialization
             ' If no PrntTlBarAXN entry exists, Nothing concatenates as an empty string, and
             ' this part is left blank.
-            Session(StrTmpKeyFldName & "CALLED") += Session(StrTmpKeyFldName & "PrntTlBarAXN") + StrSeperator
-            Session(StrTmpKeyFldName & "CALLED") += (CType(TXTBrID, TextBox).Text).ToString() & StrSeperator
-            Session(StrTmpKeyFldName & "CALLED") += LBLPrdID.Text.ToString() & StrSeperator
+            Session(StrScrId & "CALLED") += Session(StrScrId & "PrntTlBarAXN") + StrSeperator
+            Session(StrScrId & "CALLED") += (CType(TXTBrID, TextBox).Text).ToString() & StrSeperator
+            Session(StrScrId & "CALLED") += LBLPrdID.Text.ToString() & StrSeperator
             ' The account ID is the last part, with no trailing separator. A reader splitting
             ' on StrSeperator should expect six parts.
-            Session(StrTmpKeyFldName & "CALLED") += CType(TXTAcctID, TextBox).Text.ToString()
+            Session(StrScrId & "CALLED") += CType(TXTAcctID, TextBox).Text.ToString()
         Catch
             Throw
         End Try

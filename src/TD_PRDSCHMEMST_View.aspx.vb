@@ -12,8 +12,8 @@ Partial Public Class UL_SBInstCreation_View
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Dim strScript As String
-            Dim StrSpFeaturesParam() As String
-            Dim StrLoadCMSG As String
+            Dim StrRtnVal() As String
+            Dim strLogin As String
             Dim objDom As System.Xml.XmlDocument
             ' Session.Timeout is in minutes and setTimeout takes milliseconds. For example, 20
             ' minutes gives 20 * 60 * 1000 = 1,200,000.
@@ -22,8 +22,8 @@ Partial Public Class UL_SBInstCreation_View
 
             'If Session is Expired
             If Session("evUsrId") = "" Then
-                StrLoadCMSG = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
-                Page.RegisterStartupScript("Login", StrLoadCMSG)
+                strLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
+                Page.RegisterStartupScript("Login", strLogin)
                 Exit Sub
             End If
 
@@ -41,11 +41,11 @@ Partial Public Class UL_SBInstCreation_View
             ' first argument.
             Session("UNQID") = Session.SessionID
 
-            StrSpFeaturesParam = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' FuncisMnuValid returns "-1" in the first element when the menu is allowed; any other
             ' value denies it, and the second element then holds the message to show. Exit Sub
             ' also skips the session storage at the end of Page_Load.
-            If StrSpFeaturesParam(0) <> "-1" Then
+            If StrRtnVal(0) <> "-1" Then
                 ' The first denial shows the message and sets IsFromPostBack. The next postback on
                 ' a denied page goes straight up to the parent. btnHdnErrMsg_ServerClick resets
                 ' the flag to "False".
@@ -53,7 +53,7 @@ Partial Public Class UL_SBInstCreation_View
                     ProcBtnUp()
                 Else
                     Me.ViewState("IsFromPostBack") = "True"
-                    StrRtnErrMsg = StrSpFeaturesParam(1)
+                    StrRtnErrMsg = StrRtnVal(1)
                     FnShowMsgPage("PB", False)
                 End If
                 Exit Sub
@@ -153,14 +153,14 @@ Partial Public Class UL_SBInstCreation_View
                     ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
                         Session.Remove("BtnTriggered")
                         Session.Remove("PrntIDs")
-                        Dim StrCancelState As String
-                        StrCancelState = CStr(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN"))
+                        Dim StrToolBarVal As String
+                        StrToolBarVal = CStr(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN"))
                         ' Without a saved parent toolbar action there is nothing to restore. The
                         ' Exit Sub also skips AsgnEntColintoStorage and AsgnDsfldsintoSession.
-                        If StrCancelState = "" Then
+                        If StrToolBarVal = "" Then
                             Exit Sub
                         End If
-                        FnChangeColValues("evOprtnTag", StrCancelState, False)
+                        FnChangeColValues("evOprtnTag", StrToolBarVal, False)
                         GetEntColFrmStorage()
                         GetDsfldsFrmSession()
                         ' Session("Dsflds") is only a hand-over slot for the parent's saved

@@ -133,15 +133,15 @@ Partial Public Class UL_SBInstCreation_View
     End Function
     Private Function FnGetItAction()
         Try
-            Dim StrCalled As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim StrScrID As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             ' Both session entries are keyed by the screen code from slot 2, and both must exist
             ' before anything is restored.
-            If Not Session(StrCalled & "PrntTlBarAXN") Is Nothing Then
-                If Not Session(StrCalled & "CALLED") Is Nothing Then
+            If Not Session(StrScrID & "PrntTlBarAXN") Is Nothing Then
+                If Not Session(StrScrID & "CALLED") Is Nothing Then
                     ' The operation tag is set before the key fields are restored. Restoring them
                     ' runs toolbar actions, which may depend on that tag.
-                    FnChangeColValues("evOprtnTag", Session(StrCalled & "PrntTlBarAXN"), False)
-                    ProcRetKeyFldValFrmSes(Session(StrCalled & "CALLED"))
+                    FnChangeColValues("evOprtnTag", Session(StrScrID & "PrntTlBarAXN"), False)
+                    ProcRetKeyFldValFrmSes(Session(StrScrID & "CALLED"))
                 End If
             End If
         Catch
@@ -211,9 +211,9 @@ Partial Public Class UL_SBInstCreation_View
             Dim StrLookCmd As String
             Dim ctlNodes As XmlNodeList
             Dim ctlNode As XmlNode
-            Dim DsChk As Boolean
+            Dim blnAssigned As Boolean
             Dim StrPurSCrId As String
-            DsChk = False
+            blnAssigned = False
             ' An empty string also equals Nothing here, so an empty resource value keeps the
             ' original caption.
             If Not ResValue = Nothing Then
@@ -225,11 +225,11 @@ Partial Public Class UL_SBInstCreation_View
                     ctlNodes = ctlNode.ParentNode.SelectNodes("PageCtlCaption")
                     If ctlNodes.Count > 0 Then
                         ctlNodes.Item(0).InnerText = ResValue
-                        DsChk = True
+                        blnAssigned = True
                     End If
                 End If
             End If
-            If DsChk Then
+            If blnAssigned Then
                 Return ResValue
             Else
                 Return strCaptn
@@ -507,7 +507,7 @@ Partial Public Class UL_SBInstCreation_View
         Dim Cnt As Integer
         Dim Parts As Integer
         Dim StrParts() As String
-        Dim StrCalled As String
+        Dim StrAction As String
         Try
             StrParts = Split(KeyWords, StrSeperator)
             Parts = StrParts.Length - 1
@@ -525,11 +525,11 @@ Partial Public Class UL_SBInstCreation_View
                 End Select
             Next
             If StrParts.Length > 2 Then
-                StrCalled = StrParts(2)
+                StrAction = StrParts(2)
                 ' Slot 2 is the toolbar mode. "C" is shown as "C", but the toolbar actions run in
                 ' "M" mode. An empty mode falls back to "Z", and any other mode is used as it
                 ' stands.
-                Select Case StrCalled
+                Select Case StrAction
                     Case "C"
                         ToolTxt.Value = StrParts(2)
                         FnToolbarActions("M", True)

@@ -147,14 +147,14 @@ Partial Public Class UL_SBInstCreation_View
     ''' </summary>
     Function ProcAsgnKeyFldValToSes()
         Try
-            Dim pkTV As String
-            pkTV = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Session(pkTV + "CALLED") = pkTV + StrSeperator
-            Session(pkTV + "CALLED") += "E" + StrSeperator
-            Session(pkTV + "CALLED") += Session(pkTV + "PrntTlBarAXN") + StrSeperator
-            Session(pkTV + "CALLED") += TXTBrID.Text.ToString + StrSeperator
-            Session(pkTV + "CALLED") += LBLPrdID.Text.ToString + StrSeperator
-            Session(pkTV + "CALLED") += TXTAcctID.Text.ToString
+            Dim StrScrId As String
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Session(StrScrId + "CALLED") = StrScrId + StrSeperator
+            Session(StrScrId + "CALLED") += "E" + StrSeperator
+            Session(StrScrId + "CALLED") += Session(StrScrId + "PrntTlBarAXN") + StrSeperator
+            Session(StrScrId + "CALLED") += TXTBrID.Text.ToString + StrSeperator
+            Session(StrScrId + "CALLED") += LBLPrdID.Text.ToString + StrSeperator
+            Session(StrScrId + "CALLED") += TXTAcctID.Text.ToString
         Catch
             Throw
         End Try
@@ -564,18 +564,18 @@ Partial Public Class UL_SBInstCreation_View
         Try
             Dim i As Integer
             Dim strTaskName As String
-            Dim GB() As String = Split(Value, "|")
-            Dim Ubnd As Integer = GB.Length - 1
+            Dim ArrTasks() As String = Split(Value, "|")
+            Dim Ubnd As Integer = ArrTasks.Length - 1
             For i = 0 To Ubnd
                 If FnName <> "" Then
                     ' strTaskName starts as Nothing, and + with a String treats it as empty. For
                     ' example, "A|B" with FnName "FnExecuteTasks" gives
                     ' "FnExecuteTasks('A');FnExecuteTasks('B');".
-                    strTaskName = strTaskName + FnName + "('" + GB(i) + "');"
+                    strTaskName = strTaskName + FnName + "('" + ArrTasks(i) + "');"
                 Else
                     ' With an empty FnName, every part is handed to the server task handler, and
                     ' the return value is Nothing.
-                    Call FnExeCuteServerTasks(GB(i))
+                    Call FnExeCuteServerTasks(ArrTasks(i))
                 End If
             Next
             Return strTaskName

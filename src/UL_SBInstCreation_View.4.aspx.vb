@@ -54,7 +54,7 @@ Partial Public Class UL_SBInstCreation_View
         Dim StrParentSc As String
         Dim iCnta, iCntb As Integer
         Dim strLinkProp As String
-        Dim ArrBnFacProp() As String
+        Dim StrArray() As String
         Try
             Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN") = Me.ToolTxt.Value.Trim()
             Session("PrntIDs") = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "|" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
@@ -64,14 +64,14 @@ Partial Public Class UL_SBInstCreation_View
             AsgnEntColintoStorage()
             AsgnDsfldsintoSession()
 
-            ArrBnFacProp = FnSplit(Me.HDNCommon.Value, "|")
+            StrArray = FnSplit(Me.HDNCommon.Value, "|")
             strLinkProp = "FnOpenWindow("
-            iCnta = ArrBnFacProp.Length - 1
+            iCnta = StrArray.Length - 1
             For iCntb = 0 To iCnta
-                If iCntb <> ArrBnFacProp.Length - 1 Then
-                    strLinkProp = strLinkProp & "'" & System.Web.HttpUtility.JavaScriptStringEncode(ArrBnFacProp(iCntb)) & "',"
+                If iCntb <> StrArray.Length - 1 Then
+                    strLinkProp = strLinkProp & "'" & System.Web.HttpUtility.JavaScriptStringEncode(StrArray(iCntb)) & "',"
                 Else
-                    strLinkProp = strLinkProp & "'" & System.Web.HttpUtility.JavaScriptStringEncode(ArrBnFacProp(iCntb)) & "')"
+                    strLinkProp = strLinkProp & "'" & System.Web.HttpUtility.JavaScriptStringEncode(StrArray(iCntb)) & "')"
                 End If
             Next
             Me.HDNCommon.Value = ""
@@ -102,8 +102,8 @@ Partial Public Class UL_SBInstCreation_View
                 HDNparam.Value = FnChangeAttribute(HDNparam.Value)
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    Dim SetTimeOut As String = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("BTNintparam", SetTimeOut)
+                    Dim StrScript As String = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("BTNintparam", StrScript)
                 End If
             End If
 
@@ -130,8 +130,8 @@ Partial Public Class UL_SBInstCreation_View
                 FnRetriveFromDs()
                 FnAssgnSessValFrmOM()
                 If FnRtnColValue("evOMSplValue") <> "" Then
-                    Dim SetTimeOut As String = FnRtnColValue("evOMSplValue")
-                    RegisterStartupScript("BTNRateofInt", SetTimeOut)
+                    Dim StrScript As String = FnRtnColValue("evOMSplValue")
+                    RegisterStartupScript("BTNRateofInt", StrScript)
                 End If
             End If
 

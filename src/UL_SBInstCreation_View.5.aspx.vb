@@ -610,7 +610,7 @@ EventExit:
     End Sub
 
     ''' <summary>
-    ''' Reads menu id, screen id, menu path and action id from parts 1 to 4 of the hidden page
+    ''' Reads menu id, screen id, menu path and access rights from parts 1 to 4 of the hidden page
     ''' value, then opens StrOpenPageName with them. CHILD=YES is added only when this is a child
     ''' page.
     ''' </summary>
@@ -623,7 +623,7 @@ EventExit:
             Dim StrMenuId As String
             Dim StrScreenId As String
             Dim StrMnuPath As String
-            Dim StrActionId As String
+            Dim StrAccessRights As String
 
             Dim Retval As Object
 
@@ -631,7 +631,7 @@ EventExit:
             StrMenuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             StrScreenId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             StrMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            StrActionId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            StrAccessRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Retval = FnRetValues()
             If Retval <> "-1" Then
                 FnShowMsgPage(ToolTxt.Value.Trim, False)
@@ -648,9 +648,9 @@ EventExit:
             ' opened page reads them. Passing False to Redirect lets the request finish normally
             ' instead of aborting the thread, so code after this still runs.
             If IsChildPage = True Then
-                Response.Redirect(StrOpenPageName & "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
             Else
-                Response.Redirect(StrOpenPageName & "?ACR=" & StrActionId & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
+                Response.Redirect(StrOpenPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
             End If
             'End Main Check 1 END Saving the Key/NonKey Values To Dataset
             '****************************************************************
@@ -738,14 +738,14 @@ EventExit:
     End Sub
     Private Sub ProcRegStartOMTask(ByVal strTaskGroup As String, Optional ByVal IsFromPB As Boolean = False)
         Try
-            Dim strleftXML As String
-            strleftXML = "<SCRIPT language='javascript'>" & strTaskGroup & "</SCRIPT>"
+            Dim strJs As String
+            strJs = "<SCRIPT language='javascript'>" & strTaskGroup & "</SCRIPT>"
             ' Two separate keys let a task script and a default task script both be emitted in one
             ' request. strTaskGroup is written out as script text as it is.
             If Not IsFromPB Then
-                RegisterStartupScript("OMTask", strleftXML)
+                RegisterStartupScript("OMTask", strJs)
             Else
-                RegisterStartupScript("DefaultOMTask", strleftXML)
+                RegisterStartupScript("DefaultOMTask", strJs)
             End If
         Catch
             Throw
@@ -818,23 +818,23 @@ EventExit:
             Dim dsmenu As New DataSet
             Dim relation As DataRelation
             Dim strXML As String
-            Dim StrScrid As String
+            Dim StrCurrMenuID As String
             Dim xmlDoc As New System.Xml.XmlDocument
             Dim TmpGetTbCnt As Integer
             Dim CurIdx As Integer
 
             ' A MID in the query string takes precedence over part 1 of the hidden page value.
             If Request.QueryString("MID") <> "" Then
-                StrScrid = Request.QueryString("MID")
+                StrCurrMenuID = Request.QueryString("MID")
             Else
-                StrScrid = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrCurrMenuID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
             ' The first argument joins the user id, the screen id, today's date in
             ' Global_asax.DateFormat, two spaces and the time of day, so each call passes a
             ' different value.
             dsmenu = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + _
-                                                 FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrScrid, Session("evJobRole"))
+                                                 FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrCurrMenuID, Session("evJobRole"))
 
             dsmenu.DataSetName = "menubars"
             If dsmenu.Tables.Count > 0 Then
@@ -900,14 +900,14 @@ EventExit:
 
     Private Sub ProcGenerateRpt(ByVal StrReportPath As String)
         Try
-            Dim strURL As String
+            Dim strReportJs As String
             ' Backslashes are doubled so the path survives inside the JavaScript string.
             ' C:\Rpt\a.aspx is written as C:\\Rpt\\a.aspx and read back by the browser as
             ' C:\Rpt\a.aspx.
             StrReportPath = StrReportPath.Replace("\", "\\")
-            strURL = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
+            strReportJs = "<script language='javascript'>window.open('" & StrReportPath & "','OpenReport','width=450,height=400,menubar=yes,resizable=yes,status=no,location=no,titlebar=no,scrollbars=yes,modal=yes')</script>"
             ' Only one report-opening script can be registered per request under this key.
-            RegisterStartupScript("OpenReport", strURL)
+            RegisterStartupScript("OpenReport", strReportJs)
         Catch
             Throw
         End Try

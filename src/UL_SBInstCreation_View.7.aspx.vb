@@ -15,13 +15,13 @@ Partial Public Class UL_SBInstCreation_View
             ' the Select runs.
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
 
-            Dim evCIFId, evScrCd, evMdlprcd, evACR, evCalledFrm As String
-            ' The hidden query-string value is read by position: 1 is the module code, 2 the
-            ' screen code, 3 the CIF id and 4 the ACR. These feed the MID, SCR, MPT and ACR
+            Dim evMnuPath, evScrCd, evMnuId, evACR, evCalledFrm As String
+            ' The hidden query-string value is read by position: 1 is the menu id, 2 the
+            ' screen code, 3 the menu path and 4 the ACR. These feed the MID, SCR, MPT and ACR
             ' parameters of every redirect below.
-            evMdlprcd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            evMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             evScrCd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            evCIFId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            evMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             evACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             evCalledFrm = Action
             Select Case evCalledFrm
@@ -45,9 +45,9 @@ Partial Public Class UL_SBInstCreation_View
                             ' Redirect is called with endResponse False, so execution continues.
                             ' The storage calls at the end of the method then run a second time
                             ' before the response ends.
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft passes True as the third argument; most other actions pass False.
@@ -74,9 +74,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -93,9 +93,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -112,9 +112,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -133,7 +133,7 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                             ' Leaving here skips the final storage calls; the state was already
                             ' stored just above.
                             Exit Function
@@ -161,9 +161,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Confirm passes True as the third argument, like Draft.
@@ -184,9 +184,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -205,9 +205,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -226,9 +226,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Outside view mode, Clear runs without changing the operation tag, so the
@@ -258,9 +258,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -279,9 +279,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -300,9 +300,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -321,9 +321,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

@@ -96,7 +96,7 @@ Partial Class UL_SBInstCreation_View
             Session("BtnTriggered") = "btnGetIt"
 
             If ColGetItDetails.Item("HasValues") = -1 Then 'Valid record entered in gettxtIt box
-                Dim ScrAcrBack As String = HdnPageQryStrVal.Value
+                Dim StrSavedQryStr As String = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = ColGetItDetails.Item("MnuId") + "|"
                 HdnPageQryStrVal.Value += ColGetItDetails.Item("ScreenId") + "|"
                 HdnPageQryStrVal.Value += ColGetItDetails.Item("MenuPath") + "|"
@@ -119,7 +119,7 @@ Partial Class UL_SBInstCreation_View
                 Else
                     Response.Redirect(ColGetItDetails.Item("PageType"), False)
                 End If
-                HdnPageQryStrVal.Value = ScrAcrBack
+                HdnPageQryStrVal.Value = StrSavedQryStr
             End If
 
         Catch

@@ -41,7 +41,7 @@ Partial Public Class UL_SBInstCreation_View
             ' first argument.
             Session("UNQID") = Session.SessionID
 
-            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' FuncisMnuValid returns "-1" in the first element when the menu is allowed; any other
             ' value denies it, and the second element then holds the message to show. Exit Sub
             ' also skips the session storage at the end of Page_Load.
@@ -72,7 +72,7 @@ Partial Public Class UL_SBInstCreation_View
             ProcRefreshSessions()
             ' An operation tag starting with "V" always loads the child menu. Other operations
             ' load it only when DoLdCMenu is "Y".
-            If CStr(Left(FnRtnColValue("evOprtnTag"), 1)) <> "V" Then
+            If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
                 If Me.ViewState("DoLdCMenu") = "Y" Then
                     ProcChildMenu(ToolTxt.Value.Trim)
                 End If
@@ -87,7 +87,7 @@ Partial Public Class UL_SBInstCreation_View
                 'Init the Dataset with the Fields to be utilised for the Particular screen
                 'This is to be Changed depending on the Screen that has to be used
                 'The DsFlds dataset is collection of data tables with its fields having default values, property type(editable or not) and data set description
-                If CStr(Left(FnRtnColValue("evOprtnTag"), 1)) <> "V" Then
+                If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
                     FnInitDataset()
                     procInitEntVar()
                 Else
@@ -127,7 +127,7 @@ Partial Public Class UL_SBInstCreation_View
                 Me.ViewState("StrDetXmlSchema") = StrDetXmlSchema
 
                 'Inserting the AUDIT TRIAL for screen load
-                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat)), "PageLoad")
+                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
 
                 ' The option lists are filled before ProcViewPgOpenAction loads the stored record
                 ' in view mode.
@@ -141,7 +141,7 @@ Partial Public Class UL_SBInstCreation_View
                 FnFillcombo(CBOIntDev, "IntDv")
 
                 'Loading of Values from Database into Screen using DataSet
-                If CStr(Left(FnRtnColValue("evOprtnTag"), 1)) = "V" Then
+                If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If
                 ' BtnTriggered is set by BtnParent (or BtnUp from a child) before the parent page
@@ -176,7 +176,7 @@ Partial Public Class UL_SBInstCreation_View
                         FnRetriveFromDs()
                     End If
                 End If
-                If CStr(Left(FnRtnColValue("evOprtnTag"), 1)) <> "V" Then
+                If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
 
                     If IsChildPage = True Then
                         BtnParent.Visible = True
@@ -199,7 +199,7 @@ Partial Public Class UL_SBInstCreation_View
                     ' go up.
                     If objFromPageInitFuncs <> "-1" Then
                         Me.ViewState("IsFromPostBack") = "True"
-                        FnShowMsgPage(CStr(Left(FnRtnColValue("evOprtnTag"), 1)), False)
+                        FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub
                     End If
                     FnRetriveFromDs()
@@ -322,7 +322,7 @@ Partial Public Class UL_SBInstCreation_View
             If objFromFunctions <> "-1" Then
                 'If objFromFunctions is not "-1" then any errors encountered in FnUIEventRtnFuncs will be received in objFromFunctions from FnShowUIMsgPage
                 Me.ViewState("IsFromEvent") = "True#btnHidden"
-                FnShowMsgPage(CStr(ToolTxt.Value.Trim), False)
+                FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
                 Exit Sub
             End If

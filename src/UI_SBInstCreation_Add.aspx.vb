@@ -158,12 +158,12 @@ Partial Public Class UL_SBInstCreation_Add
                 Call FnFillcombo(CBOIntDev, "IntDv")
 
                 '--- Setting the auto Post Back property
-                CType(Me.TXTCusID, TextBox).AutoPostBack = True
+                Me.TXTCusID.AutoPostBack = True
                 ' These controls post back as soon as they change, so customer, nominee, guardian
                 ' and address details can be refreshed on the server.
-                CType(Me.TXTNominID, TextBox).AutoPostBack = True
+                Me.TXTNominID.AutoPostBack = True
                 Me.CHKAcctLvlAddr.AutoPostBack = True
-                CType(Me.TXTGuardID_DEP_tAcctGuardLnk, TextBox).AutoPostBack = True
+                Me.TXTGuardID_DEP_tAcctGuardLnk.AutoPostBack = True
 
                 If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     Call ProcViewPgOpenAction()

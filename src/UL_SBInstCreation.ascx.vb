@@ -264,8 +264,7 @@ Partial Public Class UL_SBInstCreation_View
     End Function
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
         Try
-            Dim StrArr As String() = Split(Value, Splitter)
-            Return StrArr
+            Return Split(Value, Splitter)
         Catch
             Throw
         End Try
@@ -517,11 +516,11 @@ Partial Public Class UL_SBInstCreation_View
             For Cnt = 3 To Parts
                 Select Case Cnt
                     Case 3
-                        CType(TXTBrID, TextBox).Text = StrParts(3).ToString
+                        TXTBrID.Text = StrParts(3)
                     Case 4
-                        LBLPrdID.Text = StrParts(4).ToString
+                        LBLPrdID.Text = StrParts(4)
                     Case 5
-                        CType(TXTAcctID, TextBox).Text = StrParts(5).ToString
+                        TXTAcctID.Text = StrParts(5)
                 End Select
             Next
             If StrParts.Length > 2 Then

@@ -197,12 +197,10 @@ Partial Public Class UL_SBInstCreation_Add
             ' The image page reads its inputs from these session keys, not from the query string.
             ' "A" is the purpose value used for this window.
             Session("Img_Purpose") = "A"
-            ' The cast requires TTtext to be a TextBox. If it is not, the catch sends the user to
-            ' the error page.
-            Session("Img_BrID") = CType(TXTBrID, TextBox).Text
+            Session("Img_BrID") = TXTBrID.Text
             Session("Img_PrdID") = LBLPrdID.Text
-            Session("Img_AcctID") = CType(TXTAcctID, TextBox).Text
-            Session("Img_CusID") = CType(TXTCusID, TextBox).Text
+            Session("Img_AcctID") = TXTAcctID.Text
+            Session("Img_CusID") = TXTCusID.Text
             Dim ScriptString As String = "<script language='javascript'>var objAdd=new Object();objAdd=window.open(""/Includes/UL_ImageDetl_Add.aspx"",'Image','height=450,fullscreen=no,width=550,status=yes,toolbar=no,menubar=no,left=50,top=25,resizable=no,location=no');</script>"
             RegisterStartupScript("Image", ScriptString)
         Catch ex As Exception
@@ -277,7 +275,7 @@ Partial Public Class UL_SBInstCreation_Add
 	End Sub
     Private Sub TXTCusID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXTCusID.TextChanged
         Try
-            CType(TXTCusID, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
+            TXTCusID.Attributes.Add("OnTextChanged", "fnOnProcessStart();")
             Dim varResult As Object
             ' Any result other than "-1" means a message must be shown first. The "True#TXTCusID"
             ' flag lets btnHdnErrMsg reset itself and restore focus here, and the exit skips the
@@ -306,7 +304,7 @@ Partial Public Class UL_SBInstCreation_Add
     End Sub
     Private Sub TXTNominID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXTNominID.TextChanged
         Try
-            CType(TXTNominID, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
+            TXTNominID.Attributes.Add("OnTextChanged", "fnOnProcessStart();")
             Dim varResult As Object
             ' Same flow as the customer field: a result other than "-1" shows a message and stops
             ' here.
@@ -357,7 +355,7 @@ Partial Public Class UL_SBInstCreation_Add
     End Sub
     Private Sub TXTGuardID_DEP_tAcctGuardLnk_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXTGuardID_DEP_tAcctGuardLnk.TextChanged
         Try
-            CType(TXTGuardID_DEP_tAcctGuardLnk, WebControl).Attributes.Add("OnTextChanged", "fnOnProcessStart();")
+            TXTGuardID_DEP_tAcctGuardLnk.Attributes.Add("OnTextChanged", "fnOnProcessStart();")
             Dim varResult As Object
             ' Same flow as the customer field, with the guardian field ID carried in the flag.
             varResult = FnUIEventRtnFuncs("TXTGuardID_DEP_tAcctGuardLnk", "TextChanged")

@@ -311,9 +311,7 @@ Partial Public Class UL_SBInstCreation_Add
 
     Private Function FnSplit(ByVal Value As String, ByVal Splitter As String) As String()
         Try
-            Dim arrSplit() As String
-            arrSplit = Split(Value, Splitter)
-            Return (arrSplit)
+            Return Split(Value, Splitter)
         Catch
             Throw
         End Try
@@ -579,11 +577,11 @@ Partial Public Class UL_SBInstCreation_Add
             For J = CONSBrID To ArrCnt
                 Select Case J
                     Case CONSBrID
-                        CType(TXTBrID, TextBox).Text = arrSplit(CONSBrID).ToString()
+                        TXTBrID.Text = arrSplit(CONSBrID)
                     Case ConsPrdID
-                        LBLPrdID.Text = arrSplit(ConsPrdID).ToString()
+                        LBLPrdID.Text = arrSplit(ConsPrdID)
                     Case ConsAcctID
-                        CType(TXTAcctID, TextBox).Text = arrSplit(ConsAcctID).ToString()
+                        TXTAcctID.Text = arrSplit(ConsAcctID)
                 End Select
             Next
             If arrSplit.Length > 2 Then

@@ -21,13 +21,13 @@ Partial Public Class UL_SBInstCreation_Add
     ''' </summary>
     Public Function FnAsgnSessionVar()
         Try
-            Session("BrID") = (CType(TXTBrID, TextBox).Text).ToString()
+            Session("BrID") = TXTBrID.Text
             ' SelectedItem is Nothing when the drop-down has no selection, so an account type
             ' must be selected before this runs.
-            Session("AccType") = (CBOAccType.SelectedItem.Value.ToString())
+            Session("AccType") = CBOAccType.SelectedItem.Value
 
-            Session("PrdID") = (LBLPrdID.Text).ToString()
-            Session("AcctID") = (CType(TXTAcctID, TextBox).Text).ToString()
+            Session("PrdID") = LBLPrdID.Text
+            Session("AcctID") = TXTAcctID.Text
             ' The checked charge IDs are stored as whatever FnGetFromChkLst returns for the
             ' list, not as separate session entries.
             Session("ChargeID") = FnGetFromChkLst(CKLChargeID)
@@ -190,11 +190,11 @@ Partial Public Class UL_SBInstCreation_Add
             ' If no PrntTlBarAXN entry exists, Nothing concatenates as an empty string, and
             ' this part is left blank.
             Session(StrScrId & "CALLED") += Session(StrScrId & "PrntTlBarAXN") + StrSeperator
-            Session(StrScrId & "CALLED") += (CType(TXTBrID, TextBox).Text).ToString() & StrSeperator
-            Session(StrScrId & "CALLED") += LBLPrdID.Text.ToString() & StrSeperator
+            Session(StrScrId & "CALLED") += TXTBrID.Text & StrSeperator
+            Session(StrScrId & "CALLED") += LBLPrdID.Text & StrSeperator
             ' The account ID is the last part, with no trailing separator. A reader splitting
             ' on StrSeperator should expect six parts.
-            Session(StrScrId & "CALLED") += CType(TXTAcctID, TextBox).Text.ToString()
+            Session(StrScrId & "CALLED") += TXTAcctID.Text
         Catch
             Throw
         End Try

@@ -15,7 +15,7 @@ Partial Public Class UL_SBInstCreation_View
             ' the Select runs.
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
 
-            Dim evMnuPath, evScrCd, evMnuId, evACR, evCalledFrm As String
+            Dim evMnuPath, evScrCd, evMnuId, evACR As String
             ' The hidden query-string value is read by position: 1 is the menu id, 2 the
             ' screen code, 3 the menu path and 4 the ACR. These feed the MID, SCR, MPT and ACR
             ' parameters of every redirect below.
@@ -23,8 +23,7 @@ Partial Public Class UL_SBInstCreation_View
             evScrCd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             evMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             evACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
-            evCalledFrm = Action
-            Select Case evCalledFrm
+            Select Case Action
 
                 Case "F" 'Save as Draft
                     If Not blnFrmShowMsg Then

@@ -322,11 +322,8 @@ Partial Class UL_SBInstCreation_View
 
     Private Function FnGetUnAuthorizedId(ByVal ScrId As String, ByVal KeyFields As String)
         Try
-            Dim strUniqueId() As String
-            ReDim strUniqueId(2)
             Dim strTempUniqueId As String = Session("UNQID")
-            strUniqueId = objUIFunctions.FnGetUnAuthorizedId(strTempUniqueId, ScrId, KeyFields)
-            Return strUniqueId
+            Return objUIFunctions.FnGetUnAuthorizedId(strTempUniqueId, ScrId, KeyFields)
         Catch
             Throw
         End Try

@@ -11,8 +11,6 @@ Partial Public Class UL_SBInstCreation_Add
 #End Region
 
 #Region "Variable Declaration"
-    'BEGIN Task#20883
-    'END Task#20883
 #End Region
 
 #Region "Controls"
@@ -131,12 +129,10 @@ Partial Public Class UL_SBInstCreation_Add
 	Private Sub Page_Unload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Unload
 		Try
             ActionTag = Nothing
-            'BEGIN Task#20883
             objErr = Nothing
             objTdll = Nothing
-            'END Task#20883
-            objUIFunctions = Nothing 	 ''#BS_SBS_TAX
-            StrSeperator = Nothing		 ''#BS_SBS_TAX
+            objUIFunctions = Nothing
+            StrSeperator = Nothing
             strlang = Nothing						'' Values to nothing
             dsXML = Nothing
 			StrErrMsg = Nothing

@@ -587,7 +587,6 @@ Partial Public Class UL_SBInstCreation_View
     Public Function FnExecuteTask(Optional ByVal IsFromPB As Boolean = False) As String
         Dim strScript As String
         Try
-            'Changes made as part of the fix for bug id 61764
             Me.ViewState.Item("ScrTaskName") = FnRtnColValue("evTaskName")
             ' Nothing is registered or run when evTaskName is empty. This also keeps
             ' FnSplitTaskGrp from getting an empty string, which Split would turn into one empty
@@ -619,7 +618,6 @@ Partial Public Class UL_SBInstCreation_View
     ''' </summary>
     Public Function FnXMLforCaption() As String
         Try
-            'Changes made as part of the fix for bug id 61764
             Return "<DETAIL>" & _
                          "  <Table>" & _
                          "    <PageCtlName>AcctBrID</PageCtlName>" & _

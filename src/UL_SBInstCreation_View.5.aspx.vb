@@ -617,7 +617,7 @@ EventExit:
     Private Sub ProcMainPgOpenAction()
 
         Try
-            ' Main Check 1 START Saving the Key/NonKey Values To Dataset
+            ' Saving the Key/NonKey Values To Dataset
             '*********************************************************
 
             Dim StrMenuId As String
@@ -652,8 +652,6 @@ EventExit:
             Else
                 Response.Redirect(StrOpenPageName & "?ACR=" & StrAccessRights & "&MID=" & StrMenuId & "&SCR=" & StrScreenId & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
             End If
-            'End Main Check 1 END Saving the Key/NonKey Values To Dataset
-            '****************************************************************
 EventExit:
         Catch
             Throw

@@ -170,13 +170,11 @@ Partial Public Class UL_SBInstCreation_View
                         ProcConfirmAction()
 
                     End If
-                    'End of Change VIHELP-31
 
                 Case "A" 'Approval
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Approval")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -191,13 +189,11 @@ Partial Public Class UL_SBInstCreation_View
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcApprovalAction()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "R" 'Reject
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Reject")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -212,13 +208,11 @@ Partial Public Class UL_SBInstCreation_View
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcRejectAction()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "L" ' Clear
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Clear")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -234,12 +228,10 @@ Partial Public Class UL_SBInstCreation_View
                         ' page stays in its current mode.
                         ProcClearAction()
                     End If
-                    'EvFwk 2.0 AA merge
                 Case "P" 'print
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Print")
                     End If
-                    'EvFwk 2.0 AA merge
                     FnChangeColValues("evOprtnTag", Action, False)
                     ProcPrintAction()
                     ' Puts back the tag captured at the start, so printing does not change the
@@ -250,7 +242,6 @@ Partial Public Class UL_SBInstCreation_View
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "History")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -265,13 +256,11 @@ Partial Public Class UL_SBInstCreation_View
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcGetHistoryAction()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "G" ' GetDraft
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetDraft")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -286,13 +275,11 @@ Partial Public Class UL_SBInstCreation_View
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcGetDraftAction()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "U" ' GetUnAuthorised
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetUnauthorised")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -307,13 +294,11 @@ Partial Public Class UL_SBInstCreation_View
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcGetUnauthorised()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "E" ' Execute
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Execute")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -331,7 +316,6 @@ Partial Public Class UL_SBInstCreation_View
                         ' the one the page had before.
                         FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                     End If
-                    'EvFwk 2.0 AA merge
             End Select
             ' Persists the entity columns and dataset fields after every path that does not exit
             ' early, including the redirect paths.

@@ -12,8 +12,8 @@ Partial Public Class UL_SBInstCreation_View
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Dim strScript As String
-            Dim StrSpFeaturesParam() As String
-            Dim StrLoadCMSG As String
+            Dim StrRtnVal() As String
+            Dim strLogin As String
             Dim objDom As System.Xml.XmlDocument
             ' Session.Timeout is in minutes and setTimeout takes milliseconds. For example, 20
             ' minutes gives 20 * 60 * 1000 = 1,200,000.
@@ -22,8 +22,8 @@ Partial Public Class UL_SBInstCreation_View
 
             'If Session is Expired
             If Session("evUsrId") = "" Then
-                StrLoadCMSG = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
-                Page.RegisterStartupScript("Login", StrLoadCMSG)
+                strLogin = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
+                Page.RegisterStartupScript("Login", strLogin)
                 Exit Sub
             End If
 
@@ -41,11 +41,11 @@ Partial Public Class UL_SBInstCreation_View
             ' first argument.
             Session("UNQID") = Session.SessionID
 
-            StrSpFeaturesParam = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString), Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            StrRtnVal = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
             ' FuncisMnuValid returns "-1" in the first element when the menu is allowed; any other
             ' value denies it, and the second element then holds the message to show. Exit Sub
             ' also skips the session storage at the end of Page_Load.
-            If StrSpFeaturesParam(0) <> "-1" Then
+            If StrRtnVal(0) <> "-1" Then
                 ' The first denial shows the message and sets IsFromPostBack. The next postback on
                 ' a denied page goes straight up to the parent. btnHdnErrMsg_ServerClick resets
                 ' the flag to "False".
@@ -53,7 +53,7 @@ Partial Public Class UL_SBInstCreation_View
                     ProcBtnUp()
                 Else
                     Me.ViewState("IsFromPostBack") = "True"
-                    StrRtnErrMsg = StrSpFeaturesParam(1)
+                    StrRtnErrMsg = StrRtnVal(1)
                     FnShowMsgPage("PB", False)
                 End If
                 Exit Sub
@@ -72,7 +72,7 @@ Partial Public Class UL_SBInstCreation_View
             ProcRefreshSessions()
             ' An operation tag starting with "V" always loads the child menu. Other operations
             ' load it only when DoLdCMenu is "Y".
-            If CStr(Left(FnRtnColValue("evOprtnTag"), 1)) <> "V" Then
+            If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
                 If Me.ViewState("DoLdCMenu") = "Y" Then
                     ProcChildMenu(ToolTxt.Value.Trim)
                 End If
@@ -87,7 +87,7 @@ Partial Public Class UL_SBInstCreation_View
                 'Init the Dataset with the Fields to be utilised for the Particular screen
                 'This is to be Changed depending on the Screen that has to be used
                 'The DsFlds dataset is collection of data tables with its fields having default values, property type(editable or not) and data set description
-                If CStr(Left(FnRtnColValue("evOprtnTag"), 1)) <> "V" Then
+                If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
                     FnInitDataset()
                     procInitEntVar()
                 Else
@@ -127,7 +127,7 @@ Partial Public Class UL_SBInstCreation_View
                 Me.ViewState("StrDetXmlSchema") = StrDetXmlSchema
 
                 'Inserting the AUDIT TRIAL for screen load
-                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Format(Now.Date, Global_asax.DateFormat)), "PageLoad")
+                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
 
                 ' The option lists are filled before ProcViewPgOpenAction loads the stored record
                 ' in view mode.
@@ -141,7 +141,7 @@ Partial Public Class UL_SBInstCreation_View
                 FnFillcombo(CBOIntDev, "IntDv")
 
                 'Loading of Values from Database into Screen using DataSet
-                If CStr(Left(FnRtnColValue("evOprtnTag"), 1)) = "V" Then
+                If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
                     ProcViewPgOpenAction()
                 End If
                 ' BtnTriggered is set by BtnParent (or BtnUp from a child) before the parent page
@@ -153,14 +153,14 @@ Partial Public Class UL_SBInstCreation_View
                     ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
                         Session.Remove("BtnTriggered")
                         Session.Remove("PrntIDs")
-                        Dim StrCancelState As String
-                        StrCancelState = CStr(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN"))
+                        Dim StrToolBarVal As String
+                        StrToolBarVal = CStr(Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + "PrntTlBarAXN"))
                         ' Without a saved parent toolbar action there is nothing to restore. The
                         ' Exit Sub also skips AsgnEntColintoStorage and AsgnDsfldsintoSession.
-                        If StrCancelState = "" Then
+                        If StrToolBarVal = "" Then
                             Exit Sub
                         End If
-                        FnChangeColValues("evOprtnTag", StrCancelState, False)
+                        FnChangeColValues("evOprtnTag", StrToolBarVal, False)
                         GetEntColFrmStorage()
                         GetDsfldsFrmSession()
                         ' Session("Dsflds") is only a hand-over slot for the parent's saved
@@ -176,7 +176,7 @@ Partial Public Class UL_SBInstCreation_View
                         FnRetriveFromDs()
                     End If
                 End If
-                If CStr(Left(FnRtnColValue("evOprtnTag"), 1)) <> "V" Then
+                If Left(FnRtnColValue("evOprtnTag"), 1) <> "V" Then
 
                     If IsChildPage = True Then
                         BtnParent.Visible = True
@@ -199,7 +199,7 @@ Partial Public Class UL_SBInstCreation_View
                     ' go up.
                     If objFromPageInitFuncs <> "-1" Then
                         Me.ViewState("IsFromPostBack") = "True"
-                        FnShowMsgPage(CStr(Left(FnRtnColValue("evOprtnTag"), 1)), False)
+                        FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False)
                         Exit Sub
                     End If
                     FnRetriveFromDs()
@@ -322,7 +322,7 @@ Partial Public Class UL_SBInstCreation_View
             If objFromFunctions <> "-1" Then
                 'If objFromFunctions is not "-1" then any errors encountered in FnUIEventRtnFuncs will be received in objFromFunctions from FnShowUIMsgPage
                 Me.ViewState("IsFromEvent") = "True#btnHidden"
-                FnShowMsgPage(CStr(ToolTxt.Value.Trim), False)
+                FnShowMsgPage(ToolTxt.Value.Trim, False)
                 FnGetOMTaskGroup(dsFlds)
                 Exit Sub
             End If

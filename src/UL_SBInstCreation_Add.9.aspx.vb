@@ -21,13 +21,13 @@ Partial Public Class UL_SBInstCreation_Add
     ''' </summary>
     Public Function FnAsgnSessionVar()
         Try
-            Session("BrID") = (CType(TXTBrID, TextBox).Text).ToString()
+            Session("BrID") = TXTBrID.Text
             ' SelectedItem is Nothing when the drop-down has no selection, so an account type
             ' must be selected before this runs.
-            Session("AccType") = (CBOAccType.SelectedItem.Value.ToString())
+            Session("AccType") = CBOAccType.SelectedItem.Value
 
-            Session("PrdID") = (LBLPrdID.Text).ToString()
-            Session("AcctID") = (CType(TXTAcctID, TextBox).Text).ToString()
+            Session("PrdID") = LBLPrdID.Text
+            Session("AcctID") = TXTAcctID.Text
             ' The checked charge IDs are stored as whatever FnGetFromChkLst returns for the
             ' list, not as separate session entries.
             Session("ChargeID") = FnGetFromChkLst(CKLChargeID)
@@ -177,24 +177,24 @@ Partial Public Class UL_SBInstCreation_Add
     End Function
     ''' <summary>
     ''' Builds the key string that tells the called page where it came from. It is stored under
-    ''' the key field name plus "CALLED".
+    ''' the screen id plus "CALLED".
     ''' </summary>
     Public Function ProcAsgnKeyFldValToSes()
         Try
-            Dim StrTmpKeyFldName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            ' The parts, in order, are: key field name, "E", parent toolbar action, branch,
+            Dim StrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            ' The parts, in order, are: screen id, "E", parent toolbar action, branch,
             ' product and account, each followed by StrSeperator except the last. For example,
-            ' with "~" as the separator and key "X", the result is "X~E~N~001~SB~123".
-            Session(StrTmpKeyFldName & "CALLED") = StrTmpKeyFldName & StrSeperator 'save the calling code
-            Session(StrTmpKeyFldName & "CALLED") += "E" & StrSeperator 'save the type of call ie whether called from event or value initialization
+            ' with "~" as the separator and screen id "X", the result is "X~E~N~001~SB~123".
+            Session(StrScrId & "CALLED") = StrScrId & StrSeperator 'save the calling code
+            Session(StrScrId & "CALLED") += "E" & StrSeperator 'save the type of call ie whether called from event or value initialization
             ' If no PrntTlBarAXN entry exists, Nothing concatenates as an empty string, and
             ' this part is left blank.
-            Session(StrTmpKeyFldName & "CALLED") += Session(StrTmpKeyFldName & "PrntTlBarAXN") + StrSeperator
-            Session(StrTmpKeyFldName & "CALLED") += (CType(TXTBrID, TextBox).Text).ToString() & StrSeperator
-            Session(StrTmpKeyFldName & "CALLED") += LBLPrdID.Text.ToString() & StrSeperator
+            Session(StrScrId & "CALLED") += Session(StrScrId & "PrntTlBarAXN") + StrSeperator
+            Session(StrScrId & "CALLED") += TXTBrID.Text & StrSeperator
+            Session(StrScrId & "CALLED") += LBLPrdID.Text & StrSeperator
             ' The account ID is the last part, with no trailing separator. A reader splitting
             ' on StrSeperator should expect six parts.
-            Session(StrTmpKeyFldName & "CALLED") += CType(TXTAcctID, TextBox).Text.ToString()
+            Session(StrScrId & "CALLED") += TXTAcctID.Text
         Catch
             Throw
         End Try

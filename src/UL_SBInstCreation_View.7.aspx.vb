@@ -15,16 +15,15 @@ Partial Public Class UL_SBInstCreation_View
             ' the Select runs.
             ViewState("PreTBAction") = Right(FnRtnColValue("evOprtnTag"), 1)
 
-            Dim evCIFId, evScrCd, evMdlprcd, evACR, evCalledFrm As String
-            ' The hidden query-string value is read by position: 1 is the module code, 2 the
-            ' screen code, 3 the CIF id and 4 the ACR. These feed the MID, SCR, MPT and ACR
+            Dim evMnuPath, evScrCd, evMnuId, evACR As String
+            ' The hidden query-string value is read by position: 1 is the menu id, 2 the
+            ' screen code, 3 the menu path and 4 the ACR. These feed the MID, SCR, MPT and ACR
             ' parameters of every redirect below.
-            evMdlprcd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            evMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             evScrCd = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            evCIFId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            evMnuPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             evACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
-            evCalledFrm = Action
-            Select Case evCalledFrm
+            Select Case Action
 
                 Case "F" 'Save as Draft
                     If Not blnFrmShowMsg Then
@@ -45,9 +44,9 @@ Partial Public Class UL_SBInstCreation_View
                             ' Redirect is called with endResponse False, so execution continues.
                             ' The storage calls at the end of the method then run a second time
                             ' before the response ends.
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Draft passes True as the third argument; most other actions pass False.
@@ -74,9 +73,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -93,9 +92,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -112,9 +111,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -133,7 +132,7 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                             ' Leaving here skips the final storage calls; the state was already
                             ' stored just above.
                             Exit Function
@@ -161,9 +160,9 @@ Partial Public Class UL_SBInstCreation_View
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Confirm passes True as the third argument, like Draft.
@@ -171,76 +170,68 @@ Partial Public Class UL_SBInstCreation_View
                         ProcConfirmAction()
 
                     End If
-                    'End of Change VIHELP-31
 
                 Case "A" 'Approval
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Approval")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "A")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcApprovalAction()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "R" 'Reject
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Reject")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "R")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcRejectAction()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "L" ' Clear
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Clear")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "L")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Outside view mode, Clear runs without changing the operation tag, so the
                         ' page stays in its current mode.
                         ProcClearAction()
                     End If
-                    'EvFwk 2.0 AA merge
                 Case "P" 'print
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Print")
                     End If
-                    'EvFwk 2.0 AA merge
                     FnChangeColValues("evOprtnTag", Action, False)
                     ProcPrintAction()
                     ' Puts back the tag captured at the start, so printing does not change the
@@ -251,79 +242,72 @@ Partial Public Class UL_SBInstCreation_View
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "History")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "H")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcGetHistoryAction()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "G" ' GetDraft
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetDraft")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "G")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcGetDraftAction()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "U" ' GetUnAuthorised
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "GetUnauthorised")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "U")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
                         ProcGetUnauthorised()
                     End If
-                    'EvFwk 2.0 AA merge
 
                 Case "E" ' Execute
                     If Not blnFrmShowMsg Then
                         objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now().Date, Global_asax.DateFormat), "Execute")
                     End If
-                    'EvFwk 2.0 AA merge
                     If FnRtnColValue("evOprtnTag") = "V" Then
                         Session.Add(evScrCd & "CALLED", "E")
                         FnChangeColValues("evOprtnTag", Action, False)
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMdlprcd & "&SCR=" & evScrCd & "&MPT=" & evCIFId & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & evACR & "&MID=" & evMnuId & "&SCR=" & evScrCd & "&MPT=" & evMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -332,7 +316,6 @@ Partial Public Class UL_SBInstCreation_View
                         ' the one the page had before.
                         FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                     End If
-                    'EvFwk 2.0 AA merge
             End Select
             ' Persists the entity columns and dataset fields after every path that does not exit
             ' early, including the redirect paths.

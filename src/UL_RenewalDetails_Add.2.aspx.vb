@@ -480,7 +480,7 @@ Partial Public Class UL_RenewalDetails_Add
     ''' PageCtlCaption under it. Names with no matching node are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView) 'To assign captions to XML fields
-        Dim ptStrScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+        Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
 
             Dim i As Integer
@@ -488,7 +488,7 @@ Partial Public Class UL_RenewalDetails_Add
             Dim seleNode As XmlNode
             Dim XMLPath As String
             For i = 0 To DView.Count - 1
-                XMLPath = "DETAIL/Table[PageCtlName='" & Mid(CStr(DView.Item(i)!Name), ptStrScrId.Length + 2) & "']/PageCtlName"
+                XMLPath = "DETAIL/Table[PageCtlName='" & Mid(CStr(DView.Item(i)!Name), StrMnuId.Length + 2) & "']/PageCtlName"
                 seleNode = xmlDoc.SelectSingleNode(XMLPath)
                 If Not IsNothing(seleNode) Then
                     seleNodeLst = seleNode.ParentNode.SelectNodes("PageCtlCaption")

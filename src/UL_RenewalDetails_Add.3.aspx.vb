@@ -32,10 +32,10 @@ Partial Class UL_RenewalDetails_Add
             ' Positions 1 to 4 of the hidden query-string value become the MID, SCR, MPT and ACR
             ' parameters of the reload URL. Position 1 is also the key written to every audit
             ' record below.
-            Dim RefCusId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+            Dim StrMnuId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim ScrName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            Dim MpgtyTyp As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            Dim AcrdCde As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            Dim StrMnuPath As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+            Dim StrAccRights As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
             Select Case Action
                 Case "F" 'Draft
 
@@ -62,9 +62,9 @@ Partial Class UL_RenewalDetails_Add
                             ' The second argument False lets the request carry on after Redirect.
                             ' The storage calls at the end of the function therefore run a second
                             ' time on this path.
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Only Draft and Confirm pass True as the third argument. Every other
@@ -100,9 +100,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -125,9 +125,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -150,9 +150,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -180,7 +180,7 @@ Partial Class UL_RenewalDetails_Add
                         AsgnDsfldsintoSession()
 
                         If Not IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                             Exit Function
                         End If
                     End If
@@ -213,9 +213,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnDsfldsintoSession()
 
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -240,9 +240,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -265,9 +265,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -292,9 +292,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
 
@@ -330,9 +330,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
 
                     Else
@@ -355,9 +355,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -378,9 +378,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)
@@ -404,9 +404,9 @@ Partial Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & AcrdCde & "&MID=" & RefCusId & "&SCR=" & ScrName & "&MPT=" & MpgtyTyp & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & StrAccRights & "&MID=" & StrMnuId & "&SCR=" & ScrName & "&MPT=" & StrMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, False)

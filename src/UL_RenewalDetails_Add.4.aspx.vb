@@ -23,7 +23,7 @@ Partial Public Class UL_RenewalDetails_Add
 #Region "Function for Toolbar"
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim strP4 As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
+            Dim strMnuId As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
             Dim strScrId As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
             Dim strMenuPath As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
             Dim strAccrgts As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
@@ -40,9 +40,9 @@ Partial Public Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strP4 & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strP4 & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "G")
@@ -62,9 +62,9 @@ Partial Public Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strP4 & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strP4 & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "H")
@@ -84,9 +84,9 @@ Partial Public Class UL_RenewalDetails_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strP4 & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strP4 & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccrgts & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strMenuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", "U")
@@ -227,42 +227,42 @@ Partial Public Class UL_RenewalDetails_Add
 
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
-            Dim StrDefFocus, strDefEvent, StrJSMsg, strAppAdd, strMsg As String
+            Dim StrDefFocus, StrBtnType, StrDefEvent, strAppAdd, strMsg As String
             Dim blnUsrMsg As Boolean
             Dim XMlDoc As New XmlDocument
             XMlDoc.XmlResolver = Nothing
             XMlDoc.LoadXml(Me.StrRtnErrMsg)
             Dim XEle As XmlNode = XMlDoc.SelectSingleNode("ERRMSG")
             If XEle.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XMlDoc, strDefEvent, StrDefFocus, StrJSMsg)
+                FnMsgBoxSettings(XMlDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        strDefEvent = "ok"
+                        StrBtnType = "ok"
                         StrDefFocus = "ok"
-                        StrJSMsg = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         blnUsrMsg = FnIsMsgTypeExist(StrRtnErrMsg, UCase("BRExceptions"))
                         If blnUsrMsg = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            strDefEvent = "yesno"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
-                            StrJSMsg = "no"
+                            StrDefEvent = "no"
                         Else
-                            strDefEvent = "ok"
+                            StrBtnType = "ok"
                             StrDefFocus = "ok"
-                            StrJSMsg = "ok"
+                            StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
                             strMsg = objTdll.FNReadResource("P039", strlang, "MSG")
-                            strDefEvent = "yesno"
+                            StrBtnType = "yesno"
                             StrDefFocus = "yes"
-                            StrJSMsg = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            strDefEvent = "ok"
+                            StrBtnType = "ok"
                             StrDefFocus = "ok"
-                            StrJSMsg = "ok"
+                            StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -270,7 +270,7 @@ Partial Public Class UL_RenewalDetails_Add
                 FnRetriveFromDs()
             Else
                 strAppAdd = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" +
-                HttpUtility.JavaScriptStringEncode(strDefEvent) + "', 'Alert',true,'" + HttpUtility.JavaScriptStringEncode(StrDefFocus) + "','" + HttpUtility.JavaScriptStringEncode(StrJSMsg) + "','" + HttpUtility.JavaScriptStringEncode(strMsg) + "');"
+                HttpUtility.JavaScriptStringEncode(StrBtnType) + "', 'Alert',true,'" + HttpUtility.JavaScriptStringEncode(StrDefFocus) + "','" + HttpUtility.JavaScriptStringEncode(StrDefEvent) + "','" + HttpUtility.JavaScriptStringEncode(strMsg) + "');"
                 Dim StrTmpScrType As String
                 If AfterTbAction = True And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then
                     If Not Me.ViewState("ScrType") = Nothing Then

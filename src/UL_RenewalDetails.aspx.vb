@@ -36,7 +36,7 @@ Partial Class UL_RenewalDetails_View
         Try
             Dim dsTopStatic As New DataSet
             Dim drwscrid As DataRow
-            Dim strLink, strMnuTyp, LnkWthQryStr, strscrid1, strOpnFunc As String
+            Dim strLink, strMnuTyp, LnkWthQryStr, strHdnVal, strOpnFunc As String
             dsTopStatic = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), Session("evJobRole"))
             If dsTopStatic.Tables.Count > 0 AndAlso dsTopStatic.Tables(0).Rows.Count > 0 Then
                 drwscrid = dsTopStatic.Tables(0).Rows(0)
@@ -44,7 +44,7 @@ Partial Class UL_RenewalDetails_View
                 ' by positions 1 to 4. It is saved here because the lines below overwrite it with
                 ' the target menu's values only so those positions can be read, and then put it
                 ' back.
-                strscrid1 = HdnPageQryStrVal.Value
+                strHdnVal = HdnPageQryStrVal.Value
                 HdnPageQryStrVal.Value = FnChkDBNull(drwscrid("MId"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drwscrid("ScrId"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drwscrid("MenuPath"), "String").Trim + "|"
@@ -61,7 +61,7 @@ Partial Class UL_RenewalDetails_View
                 End If
                 ' Puts the current screen's values back. Without this, the page would keep posting
                 ' the target menu's ids after the link is built.
-                HdnPageQryStrVal.Value = strscrid1
+                HdnPageQryStrVal.Value = strHdnVal
                 drwscrid = Nothing
                 ' JavaScriptStringEncode escapes quotes and backslashes so the link stays inside
                 ' the single-quoted script argument.
@@ -681,23 +681,23 @@ Partial Class UL_RenewalDetails_View
     Private Sub FnChangeToPreTBAction()
         Try
             Dim StrArrJs As String
-            Dim sHandleParentPage As String
+            Dim StrScrcode As String
             ' An empty string also compares equal to vbNullString, so a missing or empty ScrType
             ' falls back to the child page flag. That gives "Y" when there is a child page and "N"
             ' otherwise.
             If (Me.ViewState("ScrType") <> vbNullString) Then
-                sHandleParentPage = CType(Me.ViewState("ScrType"), String)
+                StrScrcode = CType(Me.ViewState("ScrType"), String)
             Else
                 If blnHasChildPage = True Then
-                    sHandleParentPage = "Y"
+                    StrScrcode = "Y"
                 Else
-                    sHandleParentPage = "N"
+                    StrScrcode = "N"
                 End If
             End If
-            HdnScrType.Value = Trim(sHandleParentPage)
+            HdnScrType.Value = Trim(StrScrcode)
             ' The same value goes into HdnScrType and into both toolbar calls, encoded for the
             ' quoted argument.
-            StrArrJs = "<SCRIPT language='javascript'>objTB.Build('" + System.Web.HttpUtility.JavaScriptStringEncode(Trim(sHandleParentPage)) + "');objTB.fnChangeTBBtn('" + System.Web.HttpUtility.JavaScriptStringEncode(Trim(sHandleParentPage)) + "');</SCRIPT>"
+            StrArrJs = "<SCRIPT language='javascript'>objTB.Build('" + System.Web.HttpUtility.JavaScriptStringEncode(Trim(StrScrcode)) + "');objTB.fnChangeTBBtn('" + System.Web.HttpUtility.JavaScriptStringEncode(Trim(StrScrcode)) + "');</SCRIPT>"
             RegisterStartupScript("ChangeToPreTBAction", StrArrJs)
         Catch
             Throw
@@ -760,11 +760,11 @@ Partial Class UL_RenewalDetails_View
         ' The ByRef parameter hides the dsFlds field, so this works on the dataset passed in,
         ' which must contain a TBLOMTASK table.
         Try
-            Dim LambdaIndex As Integer
+            Dim intTskCnt As Integer
             With dsFlds
                 ' Fields are blanked but rows are kept, so the row count and order stay the same.
-                For LambdaIndex = 0 To .Tables("TBLOMTASK").Rows.Count - 1
-                    With .Tables("TBLOMTASK").Rows(LambdaIndex)
+                For intTskCnt = 0 To .Tables("TBLOMTASK").Rows.Count - 1
+                    With .Tables("TBLOMTASK").Rows(intTskCnt)
                         .Item("CTLID") = ""
                         .Item("ENABLE") = ""
                         .Item("VISIBLE") = ""
@@ -794,17 +794,17 @@ Partial Class UL_RenewalDetails_View
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim strEtrCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
-            Dim lamPgCtlCaptions As XmlNodeList, lamPgCtlCaptn As XmlNode, lamPgCltCaptnNodeCount As Integer
+            Dim nodeList As XmlNodeList, node As XmlNode, intRow As Integer
             Dim strXPath As String
-            For lamPgCltCaptnNodeCount = 0 To DView.Count - 1
-                strXPath = "DETAIL/Table[PageCtlName='" + Mid(CType(DView(lamPgCltCaptnNodeCount).Item("Name"), String), (strEtrCtlPrefix.Length + 2)) + "']/PageCtlName"
-                lamPgCtlCaptn = xmlDoc.SelectSingleNode(strXPath)
+            For intRow = 0 To DView.Count - 1
+                strXPath = "DETAIL/Table[PageCtlName='" + Mid(CType(DView(intRow).Item("Name"), String), (strEtrCtlPrefix.Length + 2)) + "']/PageCtlName"
+                node = xmlDoc.SelectSingleNode(strXPath)
                 ' Names with no matching PageCtlName node are skipped, and only the first
                 ' PageCtlCaption under a match is replaced.
-                If Not IsNothing(lamPgCtlCaptn) Then
-                    lamPgCtlCaptions = lamPgCtlCaptn.ParentNode.SelectNodes("PageCtlCaption")
-                    If lamPgCtlCaptions.Count > 0 Then
-                        lamPgCtlCaptions.Item(0).InnerText = CType(DView(lamPgCltCaptnNodeCount).Item("Value"), String)
+                If Not IsNothing(node) Then
+                    nodeList = node.ParentNode.SelectNodes("PageCtlCaption")
+                    If nodeList.Count > 0 Then
+                        nodeList.Item(0).InnerText = CType(DView(intRow).Item("Value"), String)
                     End If
                 End If
             Next

@@ -78,8 +78,8 @@ Partial Public Class UL_RenewalDetails_View
         Try
             Dim strReqdTask() As String
             Dim blnIsCancel As Boolean = False
-            Dim strAllowOverRide As String = HdnErrMsgvalue.Value
-            If strAllowOverRide = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
+            Dim strHdnErrMsgvalue As String = HdnErrMsgvalue.Value
+            If strHdnErrMsgvalue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 Me.blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", CStr(Me.ViewState("PreTBAction")), False)
                 FnToolbarActions(Me.ToolTxt.Value.Trim, True)
@@ -112,7 +112,7 @@ Partial Public Class UL_RenewalDetails_View
                 If Me.ViewState("IsFromEvent") <> "True" Then
                     If ToolTxt.Value = "C" Then
                         If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
-                            If strAllowOverRide = "N" Then
+                            If strHdnErrMsgvalue = "N" Then
                                 blnIsCancel = True
                             ElseIf Me.blnHasChildPage = True Then
                                 Me.ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")

@@ -15,18 +15,18 @@ Partial Public Class UL_RenewalDetails_View
     Private Sub ProcChildMenu(ByVal StrToolTxt As String)
         Try
             Dim ds As New DataSet, rl As DataRelation, Ii As Integer
-            Dim StrPrId As String, StrMenuXML As String
+            Dim StrMnuId As String, StrMenuXML As String
             Dim MynodeNew As New XmlDocument
             Dim Ij As Integer
 
             'START CODE TO FETCH XML DOC BASED UPON PRODUCT CODE 
             If Request.QueryString("MID") <> "" Then
-                StrPrId = Request.QueryString("MID")
+                StrMnuId = Request.QueryString("MID")
             Else
-                StrPrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
             'STOP CODE TO FETCH XML DOC BASED UPON PRODUCT CODE 
-            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrPrId, Session("evJobRole"))
+            ds = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session("evUsrId"), StrMnuId, Session("evJobRole"))
 
             'ADD DATASET DATAMEMBER
             ds.DataSetName = "menubars"

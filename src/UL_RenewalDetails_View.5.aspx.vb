@@ -225,7 +225,7 @@ Partial Public Class UL_RenewalDetails_View
             Dim StrScpt As String
             Dim StrBtnSettings As String, StrDefFocusBtn As String, StrDefEventBtn As String
             Dim DisplayOption As String
-            Dim addinMsgLvel As String
+            Dim strMsg As String
 
             ' Converting Err Msg XML into Dom Document
             Dim XMLdoc As New XmlDocument
@@ -254,7 +254,7 @@ Partial Public Class UL_RenewalDetails_View
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
-                            addinMsgLvel = objTdll.FNReadResource("P039", strlang, "MSG")
+                            strMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnSettings = "yesno"
                             StrDefFocusBtn = "yes"
                             StrDefEventBtn = "yes"
@@ -271,7 +271,7 @@ Partial Public Class UL_RenewalDetails_View
             Else
                 StrScpt = "<SCRIPT language='javascript'>" _
                         + "FnDispMsg('" + System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrBtnSettings + "', " _
-                        + "'Alert',true,'" + StrDefFocusBtn + "','" + StrDefEventBtn + "','" & addinMsgLvel & "');"
+                        + "'Alert',true,'" + StrDefFocusBtn + "','" + StrDefEventBtn + "','" & strMsg & "');"
 
                 ' Check with the Action Done(Process, Validation), Fire the Appropriate After Events after the Error Msg Ok Action
                 If AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process")) Then

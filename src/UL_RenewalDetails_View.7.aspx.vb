@@ -139,10 +139,10 @@ Partial Public Class UL_RenewalDetails_View
 
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         Try
-            Dim StrPgHdnTag As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            Dim strScrId As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
-                Session.Remove(StrPgHdnTag & "PrntTlBarAXN")
-                Session.Remove(StrPgHdnTag & "CALLED")
+                Session.Remove(strScrId & "PrntTlBarAXN")
+                Session.Remove(strScrId & "CALLED")
             End If
             If Not IsStartupScriptRegistered("ExecuteTask") Then FnExecuteTask(True)
             If ViewState("OMTaskGroup") <> Nothing Then ProcRegStartOMTask(CStr(ViewState("OMTaskGroup")), False)

@@ -58,12 +58,12 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
     Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
         Try
-            Dim StrMultMsgType As String
-            Dim strPageName As String
+            Dim strHdnErrMsgvalue As String
+            Dim strScrId As String
             Dim arrErrmsgSplit() As String
-            Dim BlnAllowContinue As Boolean = False
-            StrMultMsgType = HdnErrMsgvalue.Value
-            If StrMultMsgType = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
+            Dim blnIsCancel As Boolean = False
+            strHdnErrMsgvalue = HdnErrMsgvalue.Value
+            If strHdnErrMsgvalue = "Y" And FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("BRExceptions")) Then
                 blnAllowOverride = True
                 FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
                 FnToolbarActions(ToolTxt.Value.Trim, True)
@@ -75,9 +75,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 ProcBtnUp() 
                 If IsChildPage Then Session("BtnTriggered") = "BtnUp"
                 ViewState("IsFromPostBack") = "False"
-                strPageName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-                Session(strPageName + "EntColl") = Nothing
-                Session(strPageName + "Dsflds") = Nothing
+                strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(strScrId + "EntColl") = Nothing
+                Session(strScrId + "Dsflds") = Nothing
                 Exit Sub
             End If
 
@@ -98,8 +98,8 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
                 If ToolTxt.Value = "C" Then
                     If FnIsMsgTypeExist(ViewState("StrRtnErrMsg"), UCase("Process")) Then
-                        If StrMultMsgType = "N" Then
-                            BlnAllowContinue = True
+                        If strHdnErrMsgvalue = "N" Then
+                            blnIsCancel = True
                         ElseIf blnHasChildPage Then
                             ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
                             ViewState("PreTBAction") = "M"
@@ -108,7 +108,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 End If
 
                 FnRetriveFromDs()
-                If BlnAllowContinue Then
+                If blnIsCancel Then
                     ViewState("PreTBAction") = "Z"
                     ProcCancelAction()
                 ElseIf StrScrType = "V" And ViewState("PreTBAction") = "V" Then
@@ -357,12 +357,12 @@ Partial Public Class UL_PDC_IssueScreen_Add
     End Sub
 
     Private Sub ProcBtnUp()
-        Dim ObjStng As String
+        Dim strLinkUp As String
         Dim dsUpDtl As New DataSet
         Dim drUpDtl As DataRow
         Dim ScrNme As String
         Dim LnkStng As String
-        Dim MngrSec As String
+        Dim strMnuType As String
         Dim ScrptStng As String
         Try
             dsUpDtl = ObjOmMgr.FnGetUpMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") +
@@ -377,19 +377,19 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 HdnPageQryStrVal.Value += FnChkDBNull(drUpDtl("MenuPath"), "String").Trim + "|"
                 HdnPageQryStrVal.Value += FnChkDBNull(drUpDtl("AccessRights"), "String").Trim
                 LnkStng = FnChkDBNull(drUpDtl("link"), "String").Trim
-                MngrSec = FnChkDBNull(drUpDtl("MnuType"), "String").Trim
+                strMnuType = FnChkDBNull(drUpDtl("MnuType"), "String").Trim
 
-                If MngrSec = "M" Then
-                    ObjStng = LnkStng
+                If strMnuType = "M" Then
+                    strLinkUp = LnkStng
                 Else
-                    ObjStng = LnkStng + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) +
+                    strLinkUp = LnkStng + "?ACR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) +
                         "&MID=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) +
                         "&SCR=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) +
                         "&MPT=" + FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = PrvPageQryStr
                 drUpDtl = Nothing
-                ScrptStng = "<SCRIPT language='javascript'>FnLinkUp('" + ObjStng + "')</SCRIPT>"
+                ScrptStng = "<SCRIPT language='javascript'>FnLinkUp('" + strLinkUp + "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", ScrptStng)
             End If
         Catch

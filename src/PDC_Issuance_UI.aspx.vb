@@ -47,10 +47,10 @@ Partial Public Class UL_PDC_IssueScreen_Add
             ' The hidden field holds the query values by position. The parts used here are 1 for
             ' MID, 2 for SCR, 3 for MPT and 4 for ACR, and the redirects rebuild the URL in that
             ' mapping.
-            Dim strEntCode As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
+            Dim strMnuId As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 1)
             Dim strPgeCode As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 2)
-            Dim strFrmMpg As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
-            Dim strFrmRef As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
+            Dim strMnuPath As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 3)
+            Dim strAccRights As String = FnRetPageHdnVal(Me.HdnPageQryStrVal.Value, 4)
             ' An action code not listed here writes no audit entry. It only reaches the storage
             ' calls after the Select.
             Select Case Action
@@ -72,9 +72,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         If IsChildPage Then
                             ' The child flag is carried forward only as CHILD=YES. For a non-child
                             ' page the parameter is left off, not sent as a value.
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Only Draft and Confirm pass True as the third argument when changing the
@@ -95,9 +95,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -111,9 +111,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -127,9 +127,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -146,7 +146,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If Not IsChildPage Then 'Consider Separate Page/ Foldered Page 
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                             ' Leaving here skips the storage calls at the end, but both were
                             ' already made just above.
                             Exit Function
@@ -170,9 +170,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action, True)
@@ -186,9 +186,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -202,9 +202,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -218,9 +218,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         ' Clear runs without changing the operation tag, so the screen keeps its
@@ -244,9 +244,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -260,9 +260,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -276,9 +276,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)
@@ -292,9 +292,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         AsgnEntColintoStorage()
                         AsgnDsfldsintoSession()
                         If IsChildPage Then
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                         Else
-                            Response.Redirect(StrAddPageName & "?ACR=" & strFrmRef & "&MID=" & strEntCode & "&SCR=" & strPgeCode & "&MPT=" & strFrmMpg & "&SCRTYP=" & StrScrType, False)
+                            Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strPgeCode & "&MPT=" & strMnuPath & "&SCRTYP=" & StrScrType, False)
                         End If
                     Else
                         FnChangeColValues("evOprtnTag", Action)

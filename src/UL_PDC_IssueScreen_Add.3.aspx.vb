@@ -232,21 +232,21 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
     Private Sub Page_PreRender(sender As System.Object, e As System.EventArgs) Handles Me.PreRender
         Dim strScript As String
-        Dim StrCALLED As String
+        Dim strScrId As String
         Try
 
             ' The second part of the hidden query-string value prefixes the session keys shared
             ' with the calling page.
-            StrCALLED = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' Page_Load reads PrntTlBarAXN before this runs; removing it here, on first load
                 ' only, keeps a parent action from being replayed on a later visit.
-                If Not Session(StrCALLED + "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(StrCALLED + "PrntTlBarAXN")
+                If Not Session(strScrId + "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId + "PrntTlBarAXN")
                 End If
 
-                If Not Session(StrCALLED + "CALLED") Is Nothing Then
-                    Session.Remove(StrCALLED + "CALLED")
+                If Not Session(strScrId + "CALLED") Is Nothing Then
+                    Session.Remove(strScrId + "CALLED")
                 End If
             End If
             'TO EXECUTE TASK,EVEN IF IN POSTBACK OR NOT

@@ -31,8 +31,8 @@ Partial Public Class UL_PDC_IssueScreen_Add
             Dim childMenuDetl As New Data.DataSet
             Dim intdSCount As Integer
             Dim intTableCount, intNoOfRows As Integer
-            Dim strForLoopType As String
-            Dim pStrMyID As String
+            Dim StrMenuXML As String
+            Dim StrMnuId As String
             Dim StrReplaceValue As String
             Dim ObjChildMnuDetl As OM_MainPage
             Dim Xmldoc As New XmlDocument()
@@ -42,9 +42,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
             If Not (Request.QueryString("MID") = "") Then
                 ' Request.QueryString returns Nothing for a missing key, and Nothing = "" is True
                 ' in VB, so a missing or empty MID both fall back to the first hidden-field value.
-                pStrMyID = Request.QueryString("MID")
+                StrMnuId = Request.QueryString("MID")
             Else
-                pStrMyID = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
+                StrMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
 
             'Get the child menu details mapped for the Roleid
@@ -52,7 +52,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             ' The first argument joins the user id, the second hidden-field value, today's date in
             ' the application date format, two spaces and the time of day, so it differs on every
             ' call.
-            childMenuDetl = ObjChildMnuDetl.FnGetChildMnuDetl(Session.Item("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session.Item("evUsrId"), pStrMyID, Session.Item("evJobRole"))
+            childMenuDetl = ObjChildMnuDetl.FnGetChildMnuDetl(Session.Item("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session.Item("evUsrId"), StrMnuId, Session.Item("evJobRole"))
             ' DataSetName becomes the root element of GetXml, so the menu document root is
             ' menubars.
             childMenuDetl.DataSetName = "menubars"
@@ -119,7 +119,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
             Next intdSCount
 
-            strForLoopType = childMenuDetl.GetXml
+            StrMenuXML = childMenuDetl.GetXml
 
             If childMenuDetl.Tables.Count > 1 Then
 
@@ -130,11 +130,11 @@ Partial Public Class UL_PDC_IssueScreen_Add
                     ' The fourth argument of Strings.Replace is the start position, not a count,
                     ' so every occurrence is replaced. The closing > keeps items1 from matching
                     ' items10.
-                    StrReplaceValue = Microsoft.VisualBasic.Strings.Replace(strForLoopType, "<items" & CStr(intdSCount) + ">", "<items" + ">", 1)
+                    StrReplaceValue = Microsoft.VisualBasic.Strings.Replace(StrMenuXML, "<items" & CStr(intdSCount) + ">", "<items" + ">", 1)
 
                     StrReplaceValue = Microsoft.VisualBasic.Strings.Replace(StrReplaceValue, "</items" & CStr(intdSCount) + ">", "</items" + ">", 1)
 
-                    strForLoopType = StrReplaceValue
+                    StrMenuXML = StrReplaceValue
 
                 Next intdSCount
 
@@ -143,7 +143,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             ' With no tables nothing is loaded, and Xml2 keeps its previous visibility.
             If childMenuDetl.Tables.Count > 0 Then
 
-                Xmldoc.LoadXml(strForLoopType)
+                Xmldoc.LoadXml(StrMenuXML)
 
                 Xml2.Document = Xmldoc
                 Xml2.Visible = True

@@ -35,7 +35,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
     '**************************************************************************************************
     Private Function FnGHUToolBarAction(ByVal Action As String, Optional ByVal blnFrmShowMsg As Boolean = False)
         Try
-            Dim strUnauthVal As String
+            Dim strAccRights As String
             Dim strMnuId As String
             Dim strScrId As String
             Dim strScrPath As String
@@ -45,7 +45,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             strMnuId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             strScrPath = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
-            strUnauthVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
+            strAccRights = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
 
             ' ToolTxt selects the action: "G" draft, "H" history, "U" unauthorised. Any other
@@ -68,9 +68,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         ' Redirect with False lets the request run on, so column storage and
                         ' session fields are saved first. CHILD=YES is added only for a child
                         ' page.
-                        Response.Redirect(StrAddPageName & "?ACR=" & strUnauthVal & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strUnauthVal & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "G")
@@ -86,9 +86,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strUnauthVal & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strUnauthVal & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "H")
@@ -104,9 +104,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
                     AsgnEntColintoStorage()
                     AsgnDsfldsintoSession()
                     If IsChildPage = True Then
-                        Response.Redirect(StrAddPageName & "?ACR=" & strUnauthVal & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType & "&CHILD=YES", False)
                     Else
-                        Response.Redirect(StrAddPageName & "?ACR=" & strUnauthVal & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
+                        Response.Redirect(StrAddPageName & "?ACR=" & strAccRights & "&MID=" & strMnuId & "&SCR=" & strScrId & "&MPT=" & strScrPath & "&SCRTYP=" & StrScrType, False)
                     End If
                 Else
                     FnChangeColValues("evOprtnTag", "U")
@@ -130,7 +130,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
     Private Function FnGetIt()
         Try
             Dim strGetIt As String
-            Dim strMnuId As String
+            Dim strHdnVal As String
             ' The typed code is passed on in upper case.
             strGetIt = CType(Request.Form("txtGetIt"), String).ToUpper
             Dim coll As New Collection
@@ -144,7 +144,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             End If
             ' -1 is the Visual Basic value of True.
             If coll("HasValues") = -1 Then
-                strMnuId = HdnPageQryStrVal.Value
+                strHdnVal = HdnPageQryStrVal.Value
                 ' The target screen's values go in the same MnuId|ScreenId|MenuPath|AccessRights
                 ' order that FnRetPageHdnVal reads by 1-based position.
                 HdnPageQryStrVal.Value = coll("MnuId") + "|"
@@ -175,7 +175,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 End If
                 ' Puts back this page's own menu, screen, path and rights string. Redirect with
                 ' False does not end the request, so this line runs on every branch.
-                HdnPageQryStrVal.Value = strMnuId
+                HdnPageQryStrVal.Value = strHdnVal
             End If
         Catch
             Throw
@@ -292,8 +292,8 @@ Partial Public Class UL_PDC_IssueScreen_Add
             ' only from ViewState or the child-page flag.
             Dim StrScrType As String
             Dim strBtnType As String
-            Dim strDefEvent As String
             Dim StrDefFocus As String
+            Dim strDefEvent As String
             Dim StrCallVdnCtl As String
             Dim blnChkMsgType As Boolean
 
@@ -304,13 +304,13 @@ Partial Public Class UL_PDC_IssueScreen_Add
             If rootZne.SelectNodes("MSGBOXSET").Count > 0 Then
                 ' Settings carried in the message XML take the place of the per-action defaults
                 ' below.
-                FnMsgBoxSettings(xdoc, strBtnType, strDefEvent, StrDefFocus)
+                FnMsgBoxSettings(xdoc, strBtnType, StrDefFocus, strDefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         strBtnType = "ok"
-                        strDefEvent = "ok"
                         StrDefFocus = "ok"
+                        strDefEvent = "ok"
                     Case "C", "A", "E"
                         ' Business-rule exceptions on these actions turn the dialog into a yes/no
                         ' prompt, with the P038 resource text added to the message.
@@ -319,18 +319,18 @@ Partial Public Class UL_PDC_IssueScreen_Add
                         If blnChkMsgType = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             strBtnType = "yesno"
-                            strDefEvent = "yes"
-                            StrDefFocus = "no"
+                            StrDefFocus = "yes"
+                            strDefEvent = "no"
                         Else
                             strBtnType = "ok"
-                            strDefEvent = "ok"
                             StrDefFocus = "ok"
+                            strDefEvent = "ok"
                         End If
 
                     Case "CN"
                         ' With a child page, the P039 resource text is passed to the dialog as the
                         ' control to call and the prompt becomes yes/no.
-                        If blnHasChildPage = True Then StrCallVdnCtl = objTdll.FNReadResource("P039", strlang, "MSG") : strBtnType = "yesno" : strDefEvent = "yes" : StrDefFocus = "yes" Else strBtnType = "ok" : strDefEvent = "ok" : StrDefFocus = "ok"
+                        If blnHasChildPage = True Then StrCallVdnCtl = objTdll.FNReadResource("P039", strlang, "MSG") : strBtnType = "yesno" : StrDefFocus = "yes" : strDefEvent = "yes" Else strBtnType = "ok" : StrDefFocus = "ok" : strDefEvent = "ok"
                 End Select
             End If
             ' An edit action with an empty message shows no dialog; the screen is reloaded from
@@ -340,7 +340,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             Else
                 ' Every value is JavaScript-string encoded so that quotes or line breaks in the
                 ' message cannot close the single-quoted literals.
-                StrMsgExecute = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(strBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(strDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(StrCallVdnCtl) & "');"
+                StrMsgExecute = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & HttpUtility.JavaScriptStringEncode(strBtnType) & "', 'Alert',true,'" & HttpUtility.JavaScriptStringEncode(StrDefFocus) & "','" & HttpUtility.JavaScriptStringEncode(strDefEvent) & "','" & HttpUtility.JavaScriptStringEncode(StrCallVdnCtl) & "');"
                 ' Process messages call the after-toolbar script only when AfterTbAction is True.
                 ' Otherwise validation messages are checked next.
                 blnChkMsgType = AfterTbAction And FnIsMsgTypeExist(StrRtnErrMsg, UCase("Process"))

@@ -127,18 +127,18 @@ Partial Class UL_PDC_IssueScreen_Add
     '---------------------------------------------------
     Private Function FnGetItAction()
         Try
-            Dim StrTempPageHdnVal As String
+            Dim StrScrId As String
             ' Session keys are prefixed with the SCR part of the hidden field, so each screen
             ' keeps its own toolbar action and called-key entries.
-            StrTempPageHdnVal = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
-            If Session(StrTempPageHdnVal & "PrntTlBarAXN") IsNot Nothing Then
+            StrScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If Session(StrScrId & "PrntTlBarAXN") IsNot Nothing Then
                 ' Runs only when both the parent toolbar action and the called key string exist.
                 ' The operation tag is set before the key fields are loaded, and the loader then
                 ' runs the toolbar action.
-                If Session(StrTempPageHdnVal & "CALLED") IsNot Nothing Then
-                    FnChangeColValues("evOprtnTag", Session(StrTempPageHdnVal & "PrntTlBarAXN"), False)
+                If Session(StrScrId & "CALLED") IsNot Nothing Then
+                    FnChangeColValues("evOprtnTag", Session(StrScrId & "PrntTlBarAXN"), False)
 
-                    ProcRetKeyFldValFrmSes(Session(StrTempPageHdnVal & "CALLED"))
+                    ProcRetKeyFldValFrmSes(Session(StrScrId & "CALLED"))
                 End If
             End If
         Catch

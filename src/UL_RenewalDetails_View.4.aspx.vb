@@ -36,10 +36,9 @@ Partial Public Class UL_RenewalDetails_View
             Dim strMPT = FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
             Dim strACR = FnRetPageHdnVal(HdnPageQryStrVal.Value, 4)
 
-            Dim strActn = Action
             ' An action with no matching Case changes nothing here; only the storage save after
             ' the Select Case runs for it.
-            Select Case strActn
+            Select Case Action
 
                 Case "F" 'Draft Action
 

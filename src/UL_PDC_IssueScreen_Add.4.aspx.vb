@@ -34,7 +34,6 @@ Partial Public Class UL_PDC_IssueScreen_Add
             Dim StrMenuXML As String
             Dim StrMnuId As String
             Dim StrReplaceValue As String
-            Dim ObjChildMnuDetl As OM_MainPage
             Dim Xmldoc As New XmlDocument()
 
 
@@ -48,11 +47,10 @@ Partial Public Class UL_PDC_IssueScreen_Add
             End If
 
             'Get the child menu details mapped for the Roleid
-            ObjChildMnuDetl = ObjOmMgr
             ' The first argument joins the user id, the second hidden-field value, today's date in
             ' the application date format, two spaces and the time of day, so it differs on every
             ' call.
-            childMenuDetl = ObjChildMnuDetl.FnGetChildMnuDetl(Session.Item("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session.Item("evUsrId"), StrMnuId, Session.Item("evJobRole"))
+            childMenuDetl = ObjOmMgr.FnGetChildMnuDetl(Session.Item("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString, StrToolTxt, Session.Item("evUsrId"), StrMnuId, Session.Item("evJobRole"))
             ' DataSetName becomes the root element of GetXml, so the menu document root is
             ' menubars.
             childMenuDetl.DataSetName = "menubars"

@@ -132,7 +132,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             Dim strGetIt As String
             Dim strHdnVal As String
             ' The typed code is passed on in upper case.
-            strGetIt = CType(Request.Form("txtGetIt"), String).ToUpper
+            strGetIt = Request.Form("txtGetIt").ToUpper
             Dim coll As New Collection
             coll = objUIFunctions.FnGetItCommon(strGetIt, FnRetPageHdnVal(HdnPageQryStrVal.Value, 2), Session("evUsrId"), Session("evJobRole"))
             ' With no match, focus goes back to the code box and nothing else changes.

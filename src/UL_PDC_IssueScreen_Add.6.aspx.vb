@@ -423,49 +423,49 @@ Partial Class UL_PDC_IssueScreen_Add
             For iLoop = 3 To intArrLen
                 Select Case iLoop
                     Case 3
-                        CType(TXTBrID, TextBox).Text = StrArr(3).ToString
+                        TXTBrID.Text = StrArr(3)
                     Case 4
-                        CType(TXTPrdID, TextBox).Text = StrArr(4).ToString
+                        TXTPrdID.Text = StrArr(4)
                     Case 5
-                        CType(TXTAcctID, TextBox).Text = StrArr(5).ToString
+                        TXTAcctID.Text = StrArr(5)
                     Case 6
-                        CType(TXTMemLName, TextBox).Text = StrArr(6).ToString
+                        TXTMemLName.Text = StrArr(6)
                     Case 7
-                        CType(TTNEMIAmt, TextBox).Text = StrArr(7).ToString
+                        TTNEMIAmt.Text = StrArr(7)
                     Case 8
-                        TTDLast_Date.Text = StrArr(8).ToString
+                        TTDLast_Date.Text = StrArr(8)
                     Case 9
-                        CType(TTNTotalPDCChequeAmount, TextBox).Text = StrArr(9).ToString
+                        TTNTotalPDCChequeAmount.Text = StrArr(9)
                     Case 10
-                        CType(TXTPDCReceiptRefNo, TextBox).Text = StrArr(10).ToString
+                        TXTPDCReceiptRefNo.Text = StrArr(10)
                     Case 11
-                        FnSetBlnValue(CHKMulti_Bank, StrArr(11).ToString)
+                        FnSetBlnValue(CHKMulti_Bank, StrArr(11))
                     Case 12
-                        CType(TXTNo_Bank, TextBox).Text = StrArr(12).ToString
+                        TXTNo_Bank.Text = StrArr(12)
                     Case 13
                     ' Position 13 fills no field here, but it still takes its place so that later
                     ' positions keep their indexes.
                     Case 14
-                        CType(TXTBankName, TextBox).Text = StrArr(14).ToString
+                        TXTBankName.Text = StrArr(14)
                     Case 15
-                        CType(TXTDraweeBranch, TextBox).Text = StrArr(15).ToString
+                        TXTDraweeBranch.Text = StrArr(15)
                     Case 16
                         CBOChequeType.Items.FindByValue("Local").Selected = True
 
                     Case 17
-                        CType(TTNFromChequeNo, TextBox).Text = StrArr(17).ToString
+                        TTNFromChequeNo.Text = StrArr(17)
                     Case 18
-                        CType(TTNToChequeNo, TextBox).Text = StrArr(18).ToString
+                        TTNToChequeNo.Text = StrArr(18)
                     Case 19
-                        CType(TTNAmount, TextBox).Text = StrArr(19).ToString
+                        TTNAmount.Text = StrArr(19)
                     Case 20
-                        CType(TTNTotalChequeAmount, TextBox).Text = StrArr(20).ToString
+                        TTNTotalChequeAmount.Text = StrArr(20)
                     Case 21
                         CBOChequeStatus.ClearSelection()
-                        CBOChequeStatus.Items.FindByValue(StrArr(21).ToString).Selected = True
+                        CBOChequeStatus.Items.FindByValue(StrArr(21)).Selected = True
 
                     Case 22
-                        TTDChequeDt.Text = StrArr(22).ToString
+                        TTDChequeDt.Text = StrArr(22)
                 End Select
             Next
 

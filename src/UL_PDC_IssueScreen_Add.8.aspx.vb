@@ -34,17 +34,17 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
 
             Me.DTXTBrID.Text = FnChkDBNull(drSAM_tPDC("DBrID"), "String")
-            CType(Me.TXTBrID, TextBox).Text = FnChkDBNull(drSAM_tPDC("BrID"), "String")
+            Me.TXTBrID.Text = FnChkDBNull(drSAM_tPDC("BrID"), "String")
             Me.DTXTPrdID.Text = FnChkDBNull(drSAM_tPDC("DPrdID"), "String")
-            CType(Me.TXTPrdID, TextBox).Text = FnChkDBNull(drSAM_tPDC("PrdID"), "String")
+            Me.TXTPrdID.Text = FnChkDBNull(drSAM_tPDC("PrdID"), "String")
             Me.DTXTAcctID.Text = FnChkDBNull(drSAM_tPDC("DAcctID"), "String")
-            CType(Me.TXTAcctID, TextBox).Text = FnChkDBNull(drSAM_tPDC("AcctID"), "String")
+            Me.TXTAcctID.Text = FnChkDBNull(drSAM_tPDC("AcctID"), "String")
             Me.TTDPDCReceiptDt.Text = FnChkDBNull(drSAM_tPDC("PDCReceiptDt"), "String")
-            CType(Me.TXTPDCReceiptRefNo, TextBox).Text = FnChkDBNull(drSAM_tPDC("PDCReceiptRefNo"), "String")
+            Me.TXTPDCReceiptRefNo.Text = FnChkDBNull(drSAM_tPDC("PDCReceiptRefNo"), "String")
             Me.HDNPDC_DraweeBranch.Value = FnChkDBNull(drSAM_tPDC("PDC_DraweeBranch"), "String")
             Me.DTXTBankName.Text = FnChkDBNull(drSAM_tPDC("DBankName"), "String")
-            CType(Me.TXTBankName, TextBox).Text = FnChkDBNull(drSAM_tPDC("BankName"), "String")
-            CType(Me.TXTDraweeBranch, TextBox).Text = FnChkDBNull(drSAM_tPDC("DraweeBranch"), "String")
+            Me.TXTBankName.Text = FnChkDBNull(drSAM_tPDC("BankName"), "String")
+            Me.TXTDraweeBranch.Text = FnChkDBNull(drSAM_tPDC("DraweeBranch"), "String")
 
             ' Clearing first leaves exactly one item selected after the next line.
             Me.CBOChequeType.ClearSelection()
@@ -52,7 +52,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             ' Nothing otherwise, and setting Selected on it throws.
             Me.CBOChequeType.Items.FindByValue(FnChkDBNull(drSAM_tPDC("ChequeType"), "String")).Selected = True
 
-            CType(Me.TTNAmount, TextBox).Text = FnChkDBNull(drSAM_tPDC("Amount"), "Double")
+            Me.TTNAmount.Text = FnChkDBNull(drSAM_tPDC("Amount"), "Double")
 
             Me.CBOChequeStatus.ClearSelection()
             ' Same rule as the cheque type: the stored status must be one of the list's item
@@ -80,11 +80,11 @@ Partial Public Class UL_PDC_IssueScreen_Add
             Dim drTBLCONTROL As DataRow = dsFlds.Tables("TBLCONTROL").Rows(0)
 
 
-            CType(Me.TXTMemLName, TextBox).Text = FnChkDBNull(drTBLCONTROL("MemLName"), "String")
+            Me.TXTMemLName.Text = FnChkDBNull(drTBLCONTROL("MemLName"), "String")
             Me.HDNOprBrId.Value = FnChkDBNull(drTBLCONTROL("OprBrId"), "String")
-            CType(Me.TTNTotalPDCChequeAmount, TextBox).Text = FnChkDBNull(drTBLCONTROL("TotalPDCChequeAmount"), "Double")
+            Me.TTNTotalPDCChequeAmount.Text = FnChkDBNull(drTBLCONTROL("TotalPDCChequeAmount"), "Double")
             Me.FnSetBlnValue(Me.CHKMulti_Bank, FnChkDBNull(drTBLCONTROL("Multi_Bank"), "String"))
-            CType(Me.TXTNo_Bank, TextBox).Text = FnChkDBNull(drTBLCONTROL("No_Bank"), "String")
+            Me.TXTNo_Bank.Text = FnChkDBNull(drTBLCONTROL("No_Bank"), "String")
             ' The grid's XML, totals XML, deleted rows and record count are restored together from
             ' TBLCONTROL. FnClearDataset resets the same four columns.
             Me.GRDBankDetails.GetGridXml = FnChkDBNull(drTBLCONTROL("BankDetails_GrdXml"), "String")
@@ -92,9 +92,9 @@ Partial Public Class UL_PDC_IssueScreen_Add
             Me.GRDBankDetails.GetDelRows = FnChkDBNull(drTBLCONTROL("BankDetails_DelRows"), "String")
             ' The record count is read as Int32, and FnClearDataset resets it to 0.
             Me.GRDBankDetails.GetRecCnt = FnChkDBNull(drTBLCONTROL("BankDetails_GridRecCnt"), "Int32")
-            CType(Me.TTNFromChequeNo, TextBox).Text = FnChkDBNull(drTBLCONTROL("FromChequeNo"), "Double")
-            CType(Me.TTNToChequeNo, TextBox).Text = FnChkDBNull(drTBLCONTROL("ToChequeNo"), "Double")
-            CType(Me.TTNTotalChequeAmount, TextBox).Text = FnChkDBNull(drTBLCONTROL("TotalChequeAmount"), "Double")
+            Me.TTNFromChequeNo.Text = FnChkDBNull(drTBLCONTROL("FromChequeNo"), "Double")
+            Me.TTNToChequeNo.Text = FnChkDBNull(drTBLCONTROL("ToChequeNo"), "Double")
+            Me.TTNTotalChequeAmount.Text = FnChkDBNull(drTBLCONTROL("TotalChequeAmount"), "Double")
             Me.GRDDetails.GetGridXml = FnChkDBNull(drTBLCONTROL("Details_GrdXml"), "String")
             Me.GRDDetails.GetTotXml = FnChkDBNull(drTBLCONTROL("Details_TotXml"), "String")
             Me.GRDDetails.GetDelRows = FnChkDBNull(drTBLCONTROL("Details_DelRows"), "String")
@@ -109,7 +109,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
             End If
             Dim drLON_tAcctSchDetl As DataRow = dsFlds.Tables("LON_tAcctSchDetl").Rows(0)
 
-            CType(Me.TTNEMIAmt, TextBox).Text = FnChkDBNull(drLON_tAcctSchDetl("EMIAmt"), "Double")
+            Me.TTNEMIAmt.Text = FnChkDBNull(drLON_tAcctSchDetl("EMIAmt"), "Double")
             drLON_tAcctSchDetl = Nothing
 
 
@@ -142,10 +142,10 @@ Partial Public Class UL_PDC_IssueScreen_Add
             ' Nothing and this line throws.
             Me.CBOMICRTYPE.ClearSelection()
             Me.CBOMICRTYPE.Items.FindByValue(FnChkDBNull(drSAM_tMICRTEST("MICR_TYPE"), "String")).Selected = True
-            CType(Me.TXTMICRNO, TextBox).Text = FnChkDBNull(drSAM_tMICRTEST("MICRNO"), "String")
-            CType(Me.TXTBRSPrdId, TextBox).Text = FnChkDBNull(drSAM_tMICRTEST("ProductId"), "String")
-            CType(Me.TXTBRSAcctId, TextBox).Text = FnChkDBNull(drSAM_tMICRTEST("AcctId"), "String")
-            CType(Me.TXTECSAccttype, TextBox).Text = FnChkDBNull(drSAM_tMICRTEST("ECSAccountType"), "String")
+            Me.TXTMICRNO.Text = FnChkDBNull(drSAM_tMICRTEST("MICRNO"), "String")
+            Me.TXTBRSPrdId.Text = FnChkDBNull(drSAM_tMICRTEST("ProductId"), "String")
+            Me.TXTBRSAcctId.Text = FnChkDBNull(drSAM_tMICRTEST("AcctId"), "String")
+            Me.TXTECSAccttype.Text = FnChkDBNull(drSAM_tMICRTEST("ECSAccountType"), "String")
             drSAM_tMICRTEST = Nothing
 
         Catch
@@ -225,43 +225,43 @@ Partial Public Class UL_PDC_IssueScreen_Add
         Try
             'Clear Key controls here.
 
-            CType(Me.TXTAcctID, TextBox).Text = ""
-            CType(Me.TXTMemLName, TextBox).Text = ""
-            CType(Me.TTNEMIAmt, TextBox).Text = ""
+            Me.TXTAcctID.Text = ""
+            Me.TXTMemLName.Text = ""
+            Me.TTNEMIAmt.Text = ""
 
-            CType(Me.TXTPDCReceiptRefNo, TextBox).Text = ""
+            Me.TXTPDCReceiptRefNo.Text = ""
             Me.DTXTPrdID.Text = ""
-            CType(Me.TXTPrdID, TextBox).Text = ""
+            Me.TXTPrdID.Text = ""
             Me.DTXTAcctID.Text = ""
-            CType(Me.TXTAcctID, TextBox).Text = ""
-            CType(Me.TXTMemLName, TextBox).Text = ""
-            CType(Me.TTNEMIAmt, TextBox).Text = ""
-            CType(Me.TTNTotalPDCChequeAmount, TextBox).Text = ""
-            CType(Me.TXTPDCReceiptRefNo, TextBox).Text = ""
+            Me.TXTAcctID.Text = ""
+            Me.TXTMemLName.Text = ""
+            Me.TTNEMIAmt.Text = ""
+            Me.TTNTotalPDCChequeAmount.Text = ""
+            Me.TXTPDCReceiptRefNo.Text = ""
             ' Multi_Bank is passed a Boolean here, while FnRetriveFromDs passes the stored string.
             Me.FnSetBlnValue(Me.CHKMulti_Bank, False)
-            CType(Me.TXTNo_Bank, TextBox).Text = ""
+            Me.TXTNo_Bank.Text = ""
             Me.GRDBankDetails.ClearGrid()
             Me.DTXTBankName.Text = ""
-            CType(Me.TXTBankName, TextBox).Text = ""
-            CType(Me.TXTDraweeBranch, TextBox).Text = ""
+            Me.TXTBankName.Text = ""
+            Me.TXTDraweeBranch.Text = ""
             ' Only the selection is cleared; the list items stay loaded for the next record.
             Me.CBOChequeType.ClearSelection()
 
-            CType(Me.TTNFromChequeNo, TextBox).Text = ""
-            CType(Me.TTNToChequeNo, TextBox).Text = ""
-            CType(Me.TTNAmount, TextBox).Text = ""
-            CType(Me.TTNTotalChequeAmount, TextBox).Text = ""
+            Me.TTNFromChequeNo.Text = ""
+            Me.TTNToChequeNo.Text = ""
+            Me.TTNAmount.Text = ""
+            Me.TTNTotalChequeAmount.Text = ""
             Me.CBOChequeStatus.ClearSelection()
             Me.TTDChequeDt.Text = ""
             Me.TTDToChequeDt.Text = ""
 
             Me.CBOMICRTYPE.ClearSelection()
-            CType(Me.TXTMICRNO, TextBox).Text = ""
-            CType(Me.TXTBRSPrdId, TextBox).Text = ""
-            CType(Me.TXTBRSAcctId, TextBox).Text = ""
-            CType(Me.TXTECSAcctID, TextBox).Text = ""
-            CType(Me.TXTAcctHLDName, TextBox).Text = ""
+            Me.TXTMICRNO.Text = ""
+            Me.TXTBRSPrdId.Text = ""
+            Me.TXTBRSAcctId.Text = ""
+            Me.TXTECSAcctID.Text = ""
+            Me.TXTAcctHLDName.Text = ""
 
             Me.DTXTBRSPrdId.Text = ""
             Me.DTXTBRSAcctId.Text = ""
@@ -370,25 +370,25 @@ Partial Public Class UL_PDC_IssueScreen_Add
         Try
             'Disable/Enable Key controls here.
 
-            CType(Me.TXTBrID, WebControl).Enabled = Enabled
-            CType(Me.TXTPrdID, WebControl).Enabled = Enabled
-            CType(Me.TXTAcctID, WebControl).Enabled = Enabled
-            CType(Me.TXTMemLName, WebControl).Enabled = Enabled
-            CType(Me.TTNEMIAmt, WebControl).Enabled = Enabled
+            Me.TXTBrID.Enabled = Enabled
+            Me.TXTPrdID.Enabled = Enabled
+            Me.TXTAcctID.Enabled = Enabled
+            Me.TXTMemLName.Enabled = Enabled
+            Me.TTNEMIAmt.Enabled = Enabled
 
-            CType(Me.TTNTotalPDCChequeAmount, WebControl).Enabled = Enabled
-            CType(Me.TXTPDCReceiptRefNo, WebControl).Enabled = Enabled
+            Me.TTNTotalPDCChequeAmount.Enabled = Enabled
+            Me.TXTPDCReceiptRefNo.Enabled = Enabled
             Me.CHKMulti_Bank.Enabled = Enabled
-            CType(Me.TXTNo_Bank, WebControl).Enabled = Enabled
+            Me.TXTNo_Bank.Enabled = Enabled
             Me.GRDBankDetails.Enabled = Enabled
             Me.btnAddToGRDBankDetails.Disabled = Not Enabled
-            CType(Me.TXTBankName, WebControl).Enabled = Enabled
-            CType(Me.TXTDraweeBranch, WebControl).Enabled = Enabled
+            Me.TXTBankName.Enabled = Enabled
+            Me.TXTDraweeBranch.Enabled = Enabled
             Me.CBOChequeType.Enabled = Enabled
-            CType(Me.TTNFromChequeNo, WebControl).Enabled = Enabled
-            CType(Me.TTNToChequeNo, WebControl).Enabled = Enabled
-            CType(Me.TTNAmount, WebControl).Enabled = Enabled
-            CType(Me.TTNTotalChequeAmount, WebControl).Enabled = Enabled
+            Me.TTNFromChequeNo.Enabled = Enabled
+            Me.TTNToChequeNo.Enabled = Enabled
+            Me.TTNAmount.Enabled = Enabled
+            Me.TTNTotalChequeAmount.Enabled = Enabled
             Me.CBOChequeStatus.Enabled = Enabled
             Me.TTDChequeDt.Enabled = Enabled
             Me.TTDToChequeDt.Enabled = Enabled

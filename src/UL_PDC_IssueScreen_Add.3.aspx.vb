@@ -83,7 +83,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 HdnScrType.Value = Trim(CStr(Me.ViewState("ScrType")))
             End If
 
-            GetEntColFrmStorage()   'CODE GENRLZTN-DONE ON 30 SEP 2010 TO RETRIEVE ENTIRE COLLECTIONS FROM STRG
+            GetEntColFrmStorage()   'TO RETRIEVE ENTIRE COLLECTIONS FROM STRG
             ProcRefreshSessions()   'TO REFRESH SELECTED SESSION FOR EVERYTIME
 
             'TO RUN THE CODES INSIDE AT FIRST PAGE LOAD ONLY
@@ -213,13 +213,10 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 StrXmlCaption = Me.ViewState("StrXmlCaption")
                 objOMan.ScrXmlCaption = StrXmlCaption
                 objOMan.ScrXmlSchema = StrDetXmlSchema
-                'REM-CODE-GENRLZTN 
-                GetEntColFrmStorage()   'CODE GENRLZTN-DONE ON 30 SEP 2010 TO RETRIEVE ENTIRE COLLECTIONS FROM STRG
-                'REM-CODE-GENRLZTN
+                GetEntColFrmStorage()   'TO RETRIEVE ENTIRE COLLECTIONS FROM STRG
                 GetDsfldsFrmSession()
             End If      ' FOR NOT ISPOSTBACK ENDS HERE...
 
-            'REM-CODE-GENRLZTN 
             AsgnEntColintoStorage() ' TO PUT ENTITY COLL VALUES INTO STORAGE AFTER LOADING INTO ENTITY COLL OBJECT
             AsgnDsfldsintoSession() ' TO RETAIN DSFLDS INTO SESSION
 
@@ -272,7 +269,6 @@ Partial Public Class UL_PDC_IssueScreen_Add
     End Sub
     Private Sub btnToolHidden_ServerClick(sender As Object, e As System.EventArgs) Handles btnToolHidden.ServerClick
         Try
-            'REM-CODE-GENRLZTN
             FnToolbarActions(ToolTxt.Value.Trim, False)
         Catch ex As Exception
             WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)

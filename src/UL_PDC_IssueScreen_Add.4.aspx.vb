@@ -202,7 +202,6 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
             'Page caption
             LTXTPGCaption.Text = FnAsgnCaptn(xmlDoc, "Post Dated Cheque", "PGCaption", objTdll.FNReadResource(pStrPgID & "_PGCaption", strlang, "CAPTION"))
-            ' code added for EMI_VALUE
 
             LTTNEMIAmt.Text = FnAsgnCaptn(xmlDoc, "EMI Amount", "EMIAmt", objTdll.FNReadResource(pStrPgID & "_EMIAmt", strlang, "CAPTION"))
 

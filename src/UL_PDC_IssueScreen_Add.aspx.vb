@@ -122,7 +122,6 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
 #Region "Variable Declaration"
 
-    'Added for multipage
 #End Region
 
 End Class

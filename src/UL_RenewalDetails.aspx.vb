@@ -476,7 +476,7 @@ Partial Class UL_RenewalDetails_View
             'Clear Key ctls
             FnClearKeyCtls()
 
-            'changed to control defaults-IssueNo 545 &317
+            'changed to control defaults
             FnShowNonKeyFlds(False, True)
         Catch
             Throw

@@ -83,7 +83,7 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 HdnScrType.Value = Trim(CStr(Me.ViewState("ScrType")))
             End If
 
-            GetEntColFrmStorage()   'CODE GENRLZTN-DONE ON 30 SEP 2010 TO RETRIEVE ENTIRE COLLECTIONS FROM STRG
+            GetEntColFrmStorage()   'TO RETRIEVE ENTIRE COLLECTIONS FROM STRG
             ProcRefreshSessions()   'TO REFRESH SELECTED SESSION FOR EVERYTIME
 
             'TO RUN THE CODES INSIDE AT FIRST PAGE LOAD ONLY
@@ -213,13 +213,10 @@ Partial Public Class UL_PDC_IssueScreen_Add
                 StrXmlCaption = Me.ViewState("StrXmlCaption")
                 objOMan.ScrXmlCaption = StrXmlCaption
                 objOMan.ScrXmlSchema = StrDetXmlSchema
-                'REM-CODE-GENRLZTN 
-                GetEntColFrmStorage()   'CODE GENRLZTN-DONE ON 30 SEP 2010 TO RETRIEVE ENTIRE COLLECTIONS FROM STRG
-                'REM-CODE-GENRLZTN
+                GetEntColFrmStorage()   'TO RETRIEVE ENTIRE COLLECTIONS FROM STRG
                 GetDsfldsFrmSession()
             End If      ' FOR NOT ISPOSTBACK ENDS HERE...
 
-            'REM-CODE-GENRLZTN 
             AsgnEntColintoStorage() ' TO PUT ENTITY COLL VALUES INTO STORAGE AFTER LOADING INTO ENTITY COLL OBJECT
             AsgnDsfldsintoSession() ' TO RETAIN DSFLDS INTO SESSION
 
@@ -232,21 +229,21 @@ Partial Public Class UL_PDC_IssueScreen_Add
 
     Private Sub Page_PreRender(sender As System.Object, e As System.EventArgs) Handles Me.PreRender
         Dim strScript As String
-        Dim StrCALLED As String
+        Dim strScrId As String
         Try
 
             ' The second part of the hidden query-string value prefixes the session keys shared
             ' with the calling page.
-            StrCALLED = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            strScrId = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
             If Not IsPostBack Then
                 ' Page_Load reads PrntTlBarAXN before this runs; removing it here, on first load
                 ' only, keeps a parent action from being replayed on a later visit.
-                If Not Session(StrCALLED + "PrntTlBarAXN") Is Nothing Then
-                    Session.Remove(StrCALLED + "PrntTlBarAXN")
+                If Not Session(strScrId + "PrntTlBarAXN") Is Nothing Then
+                    Session.Remove(strScrId + "PrntTlBarAXN")
                 End If
 
-                If Not Session(StrCALLED + "CALLED") Is Nothing Then
-                    Session.Remove(StrCALLED + "CALLED")
+                If Not Session(strScrId + "CALLED") Is Nothing Then
+                    Session.Remove(strScrId + "CALLED")
                 End If
             End If
             'TO EXECUTE TASK,EVEN IF IN POSTBACK OR NOT
@@ -272,7 +269,6 @@ Partial Public Class UL_PDC_IssueScreen_Add
     End Sub
     Private Sub btnToolHidden_ServerClick(sender As Object, e As System.EventArgs) Handles btnToolHidden.ServerClick
         Try
-            'REM-CODE-GENRLZTN
             FnToolbarActions(ToolTxt.Value.Trim, False)
         Catch ex As Exception
             WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)

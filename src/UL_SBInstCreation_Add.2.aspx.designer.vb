@@ -1,4 +1,0 @@
-Partial Public Class UL_SBInstCreation_Add
-    Inherits System.Web.UI.Page
-
-End Class

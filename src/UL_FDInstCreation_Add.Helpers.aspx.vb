@@ -463,9 +463,8 @@ Partial Public Class UL_FDInstCreation_Add
             End If
             ' The earlier value is selected again when it exists among the reloaded items. With no
             ' earlier selection the value is "", which selects the "<Select>" entry.
-            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String"))) Then
-                ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String")).Selected = True
-            End If
+            Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(CtrlValue, "String"))
+            If Not IsNothing(PrevItem) Then PrevItem.Selected = True
         Catch
             Throw
         End Try

@@ -284,7 +284,8 @@ Partial Class UL_FRWprdIRDetail_Add
                 End If
                 dt = Nothing
             End If
-            If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(strCValue, "String"))) Then ctrlName.Items.FindByValue(FnChkDBNull(strCValue, "String")).Selected = True
+            Dim PrevItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strCValue, "String"))
+            If Not IsNothing(PrevItem) Then PrevItem.Selected = True
         Catch
             Throw
         End Try

@@ -299,7 +299,7 @@ Partial Public Class UL_ProductEnt_View
     'Return:    None    
     '********************************************************************
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPrefix As String = Nothing
+        Dim strPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim cnt As Integer
             Dim i As Integer
@@ -313,9 +313,8 @@ Partial Public Class UL_ProductEnt_View
             cnt = DView.Count - 1
             For i = 0 To cnt
 
-                ' strPrefix is always Nothing here, so Len gives 0 and Mid starts at position
-                ' 2, dropping the first character of the name. For example, "XPrdID" is matched
-                ' against PageCtlName "PrdID".
+                ' Mid is 1-based, so starting at the menu id's length plus 2 drops the menu id
+                ' and one separator character from the name before it is matched to PageCtlName.
                 xPath = "DETAIL/Table[PageCtlName='" & Mid(DView(i).Item("Name"), Len(strPrefix) + 2) & "']/PageCtlName"
                 xNode = xmlDoc.SelectSingleNode(xPath)
                 If Not IsNothing(xNode) Then
